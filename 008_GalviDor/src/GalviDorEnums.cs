@@ -69,4 +69,14 @@ namespace GalviDor
         /// </summary>
         HB_Extension = 0x80,    // N/A
     };
+
+    /// <summary>
+    /// Range of the user defined OBEX header IDs, 0x30 - 0x3F. The top two bits of a header
+    /// byte carry the DataEncode, so the ID is compared after masking with 0x3F.
+    /// </summary>
+    public enum UserDefHdrs
+    {
+        USERHDR_FIRST = 0x30,
+        USERHDR_LAST = 0x3F,
+    };
 }
