@@ -129,17 +129,17 @@ Namespace BLL.AleSoundSettings
         End Property
 
 
-        Public Property SoundingControl() As Constants.SoundingControlEnum
+        Public Property SoundingControl() As SoundingControlEnum
             Get
                 If m_Row(PARAM_SOUNDING_CONTROL) Is DBNull.Value Then
-                    Return Constants.SoundingControlEnum.Disable
+                    Return SoundingControlEnum.Disable
                 Else
                     ' The column holds a plain integer, so it is converted to Integer before being
                     ' cast to the enum.
-                    Return CType(CType(m_Row(PARAM_SOUNDING_CONTROL), Integer), Constants.SoundingControlEnum)
+                    Return CType(CType(m_Row(PARAM_SOUNDING_CONTROL), Integer), SoundingControlEnum)
                 End If
             End Get
-            Set(ByVal Value As Constants.SoundingControlEnum)
+            Set(ByVal Value As SoundingControlEnum)
                 m_Row(PARAM_SOUNDING_CONTROL) = Value
                 RaiseEvent SoundingControlChanged(Me, New EventArgs)
                 RaiseEvent AleSoundSettingsChanged(Me, New EventArgs)
