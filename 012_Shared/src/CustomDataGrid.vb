@@ -1,0 +1,86 @@
+Namespace CustomDataGrid
+
+    ''' <summary>
+    ''' A DataGrid whose rows are picked whole by a click on any cell, as a list: a plain click
+    ''' selects that row only, Ctrl+click adds or removes it, Shift+click selects the rows from the
+    ''' current one to it. RowClicked holds the row of the last click, or -1 when the click was on
+    ''' no data row (header, empty space), so a double-click handler can tell the two apart.
+    ''' </summary>
+    Public Class CustomDataGrid
+        Inherits System.Windows.Forms.DataGrid
+
+        Private m_RowClicked As Integer = -1
+
+        ''' <summary>
+        ''' The row under the last mouse press, or -1 when it was on no data row.
+        ''' </summary>
+        Public ReadOnly Property RowClicked() As Integer
+            Get
+                Return m_RowClicked
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The number of rows in the bound list (0 when nothing is bound).
+        ''' </summary>
+        Private ReadOnly Property RowCount() As Integer
+            Get
+                If Me.DataSource Is Nothing OrElse Me.BindingContext Is Nothing Then Return 0
+                Return Me.BindingContext(Me.DataSource, Me.DataMember).Count
+            End Get
+        End Property
+
+        Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
+            Dim hit As HitTestInfo = Me.HitTest(e.X, e.Y)
+            Dim count As Integer = RowCount
+            Dim onRow As Boolean = (hit.Type = HitTestType.Cell OrElse hit.Type = HitTestType.RowHeader) _
+                AndAlso hit.Row >= 0 AndAlso hit.Row < count
+
+            If Not onRow Then
+                m_RowClicked = -1
+                MyBase.OnMouseDown(e)
+                Exit Sub
+            End If
+
+            ' Remember the selection and the anchor row before the base grid moves the current cell.
+            Dim anchor As Integer = Me.CurrentRowIndex
+            Dim selected As New List(Of Integer)
+            For i As Integer = 0 To count - 1
+                If Me.IsSelected(i) Then selected.Add(i)
+            Next
+
+            m_RowClicked = hit.Row
+            MyBase.OnMouseDown(e)
+            If e.Button <> MouseButtons.Left Then Exit Sub
+
+            Dim modifiers As Keys = Control.ModifierKeys
+            If (modifiers And Keys.Control) = Keys.Control Then
+                If selected.Contains(hit.Row) Then
+                    selected.Remove(hit.Row)
+                Else
+                    selected.Add(hit.Row)
+                End If
+            ElseIf (modifiers And Keys.Shift) = Keys.Shift AndAlso anchor >= 0 AndAlso anchor < count Then
+                selected.Clear()
+                For i As Integer = Math.Min(anchor, hit.Row) To Math.Max(anchor, hit.Row)
+                    selected.Add(i)
+                Next
+            Else
+                selected.Clear()
+                selected.Add(hit.Row)
+            End If
+
+            If Me.CurrentRowIndex <> hit.Row Then Me.CurrentRowIndex = hit.Row
+            For i As Integer = 0 To count - 1
+                If selected.Contains(i) Then
+                    Me.Select(i)
+                Else
+                    Me.UnSelect(i)
+                End If
+            Next
+            Me.Invalidate()
+        End Sub
+
+    End Class
+
+End Namespace
