@@ -1,0 +1,76 @@
+' Stand-in for CSLA 1.x, written from its callers in 003_ALEGui and 005_ALELibrary.
+' The data portal, in process: the business class is the class the Criteria class is nested in;
+' the portal makes an instance of it (through its private constructor) and calls its
+' DataPortal_Create, _Fetch, _Update or _Delete method.
+
+Imports System.Reflection
+Imports System.Runtime.ExceptionServices
+
+Public NotInheritable Class DataPortal
+
+    Private Const MethodFlags As BindingFlags = _
+        BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Private Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' A new object, initialised by its DataPortal_Create.
+    ''' </summary>
+    Public Shared Function Create(ByVal Criteria As Object) As Object
+        Dim obj As Object = NewBusinessObject(Criteria)
+        CallMethod(obj, "DataPortal_Create", Criteria)
+        Return obj
+    End Function
+
+    ''' <summary>
+    ''' An object loaded by its DataPortal_Fetch.
+    ''' </summary>
+    Public Shared Function Fetch(ByVal Criteria As Object) As Object
+        Dim obj As Object = NewBusinessObject(Criteria)
+        CallMethod(obj, "DataPortal_Fetch", Criteria)
+        Return obj
+    End Function
+
+    ''' <summary>
+    ''' Writes the object through its DataPortal_Update and returns it.
+    ''' </summary>
+    Public Shared Function Update(ByVal obj As Object) As Object
+        CallMethod(obj, "DataPortal_Update")
+        Return obj
+    End Function
+
+    ''' <summary>
+    ''' Deletes what the criteria name, through DataPortal_Delete of a fresh instance.
+    ''' </summary>
+    Public Shared Sub Delete(ByVal Criteria As Object)
+        Dim obj As Object = NewBusinessObject(Criteria)
+        CallMethod(obj, "DataPortal_Delete", Criteria)
+    End Sub
+
+    Private Shared Function NewBusinessObject(ByVal Criteria As Object) As Object
+        Dim businessType As Type = Criteria.GetType.DeclaringType
+        If businessType Is Nothing Then
+            Throw New ArgumentException("The criteria class " & Criteria.GetType.Name & " is not nested in a business class")
+        End If
+        Return Activator.CreateInstance(businessType, True)
+    End Function
+
+    Private Shared Sub CallMethod(ByVal obj As Object, ByVal MethodName As String, ByVal ParamArray args() As Object)
+        Dim argTypes(args.Length - 1) As Type
+        For i As Integer = 0 To args.Length - 1
+            argTypes(i) = GetType(Object)
+        Next
+        Dim method As MethodInfo = obj.GetType.GetMethod(MethodName, MethodFlags, Nothing, argTypes, Nothing)
+        If method Is Nothing Then
+            Throw New NotSupportedException(obj.GetType.Name & " has no " & MethodName)
+        End If
+        Try
+            method.Invoke(obj, args)
+        Catch ex As TargetInvocationException
+            ' The business object's own exception goes to the caller as it was thrown.
+            ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+        End Try
+    End Sub
+
+End Class

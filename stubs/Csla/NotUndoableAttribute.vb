@@ -1,0 +1,7 @@
+' Stand-in for CSLA 1.x, written from its callers in 003_ALEGui and 005_ALELibrary.
+' Marks a field that BeginEdit/CancelEdit leave alone.
+
+<AttributeUsage(AttributeTargets.Field)> _
+Public NotInheritable Class NotUndoableAttribute
+    Inherits Attribute
+End Class
