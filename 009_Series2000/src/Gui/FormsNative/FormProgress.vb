@@ -16,6 +16,13 @@ Public Class FormProgress
     ' Manages the closebox activity
     Private m_CloseBoxActive As Boolean = True
 
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+    End Sub
+
     ' --------------------------------------------------------------------------
     ' SetTitle
     ' Allows the caller to set the progress bar title
