@@ -16,6 +16,10 @@ Public Class Util
         ''' fail.
         ''' </summary>
         Private SecondsPerHour As Integer = SecondsPerMinute * MinutesPerHour
+        ''' <summary>
+        ''' The longest sounding interval; a next sound time lies below it.
+        ''' </summary>
+        Public Const SecondsInADay As Integer = 24 * 60 * 60
 
         Public Sub New(ByVal SecondsPastMidnight As Integer)
             ' Integer division: 3725 gives 1 hour, 2 minutes, 5 seconds. Hours has no upper
