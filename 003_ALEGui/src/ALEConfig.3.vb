@@ -466,7 +466,7 @@ Partial Public Class ALEConfig
     End Sub
 
 
-    Private Sub PopulateAddressListGUI(ByVal list As ALE.Library.AddressList, ByRef AddressToPositionCursorAt As ALE.Library.Address, ByRef AddressCollection() As ALE.Library.Address)
+    Private Sub PopulateAddressListGUI(ByVal list As ALE.Library.AddressList, Optional ByRef AddressToPositionCursorAt As ALE.Library.Address = Nothing, Optional ByRef AddressCollection() As ALE.Library.Address = Nothing)
         ' add data to grid
         Me.dgAddress.DataSource = list
         ' An empty DataMember binds the list itself. The table style applies only once its
@@ -570,7 +570,7 @@ Partial Public Class ALEConfig
 
     End Sub
 
-    Private Sub PopulateChannelPresetListGUI(ByVal list As ALE.Library.ChannelPresetList, ByRef ChannelPresetToPositionCursorAt As ALE.Library.ChannelPreset, ByRef ChannelPresetCollection() As ALE.Library.ChannelPreset)
+    Private Sub PopulateChannelPresetListGUI(ByVal list As ALE.Library.ChannelPresetList, Optional ByRef ChannelPresetToPositionCursorAt As ALE.Library.ChannelPreset = Nothing, Optional ByRef ChannelPresetCollection() As ALE.Library.ChannelPreset = Nothing)
         ' add data to grid
         Me.dgChannelPresets.DataSource = list
         Me.dgChannelPresets.DataMember = String.Empty
@@ -609,7 +609,7 @@ Partial Public Class ALEConfig
     ''' Rebuilds the list box from scratch on every call. Items are the map objects themselves, and
     ''' each shows its Alias.
     ''' </summary>
-    Private Sub PopulatePresetMapListGUI(ByVal list As ALE.Library.PresetMapList, ByVal MapID As System.Guid)
+    Private Sub PopulatePresetMapListGUI(ByVal list As ALE.Library.PresetMapList, Optional ByVal MapID As System.Guid = Nothing)
         ' add data to list
         Me.lstPresetMap.BeginUpdate()
         Me.lstPresetMap.Items.Clear()
@@ -641,7 +641,7 @@ Partial Public Class ALEConfig
     ''' The channel detail labels are cleared first, so details of the previously selected
     ''' assignment do not linger.
     ''' </summary>
-    Private Sub PopulatePresetMapChannelsListGUI(ByVal PresetMap As PresetMap, ByVal ChannelPresetID As System.Guid)
+    Private Sub PopulatePresetMapChannelsListGUI(ByVal PresetMap As PresetMap, Optional ByVal ChannelPresetID As System.Guid = Nothing)
         ' Clear the channel info
         ResetPresetMapChannelInfo()
 

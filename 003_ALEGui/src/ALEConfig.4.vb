@@ -18,10 +18,10 @@ Partial Public Class ALEConfig
         ' where it was. The combo box order must match these indexes here and in
         ' cboScanRate_SelectedIndexChanged.
         Select Case info.ScanRate
-            Case SystemSettings.AleScanRateEnum.ITS_Fast
+            Case SystemSettings.AleScanRateEnum._2_ScansPerSecond
                 cboScanRate.SelectedIndex = 0
 
-            Case SystemSettings.AleScanRateEnum.ITS_Normal
+            Case SystemSettings.AleScanRateEnum._5_ScansPerSecond
                 cboScanRate.SelectedIndex = 1
 
         End Select
@@ -72,10 +72,10 @@ Partial Public Class ALEConfig
 
         ' "Scan and Auto Transmit"
         Select Case info.AutomaticTransmit
-            Case SystemSettings.AutomaticTransmitEnum.ITS_Disable
+            Case SystemSettings.AutomaticTransmitEnum.Disable
                 cboAutoTransmit.SelectedIndex = 0
 
-            Case SystemSettings.AutomaticTransmitEnum.ITS_Enable
+            Case SystemSettings.AutomaticTransmitEnum.Enable
                 cboAutoTransmit.SelectedIndex = 1
 
         End Select
@@ -111,49 +111,49 @@ Partial Public Class ALEConfig
         chkLQAExchangeEnabled.Checked = AleUtility.StateEnumToBoolean(info.LQAExchange)
 
         Select Case info.LQAExchangeMode
-            Case SystemSettings.LQAExchangeModeEnum.ITS_OneWay
+            Case SystemSettings.LQAExchangeModeEnum.ImmediateMeasurement
                 cboLQAExchangeMode.SelectedIndex = 0
 
-            Case SystemSettings.LQAExchangeModeEnum.ITS_TwoWay
+            Case SystemSettings.LQAExchangeModeEnum.LQAMemory
                 cboLQAExchangeMode.SelectedIndex = 1
 
         End Select
 
         Select Case info.LQADecayRate
-            Case SystemSettings.LQADecayRateEnum.ITS_NoDecay
+            Case SystemSettings.LQADecayRateEnum.Disable
                 cboLQADecayRate.SelectedIndex = 0
 
-            Case SystemSettings.LQADecayRateEnum.ITS_10PerHour
+            Case SystemSettings.LQADecayRateEnum._1_hr
                 cboLQADecayRate.SelectedIndex = 1
 
-            Case SystemSettings.LQADecayRateEnum.ITS_05PerHour
+            Case SystemSettings.LQADecayRateEnum._2_hr
                 cboLQADecayRate.SelectedIndex = 2
 
-            Case SystemSettings.LQADecayRateEnum.ITS_02PerHour
+            Case SystemSettings.LQADecayRateEnum._4_hr
                 cboLQADecayRate.SelectedIndex = 3
 
-            Case SystemSettings.LQADecayRateEnum.ITS_01PerHour
+            Case SystemSettings.LQADecayRateEnum._8_hr
                 cboLQADecayRate.SelectedIndex = 4
 
-            Case SystemSettings.LQADecayRateEnum.ITS_005PerHour
+            Case SystemSettings.LQADecayRateEnum._24_hr
                 cboLQADecayRate.SelectedIndex = 5
 
-            Case SystemSettings.LQADecayRateEnum.ITS_Infinity
+            Case SystemSettings.LQADecayRateEnum._48_hr
                 cboLQADecayRate.SelectedIndex = 6
 
         End Select
 
         Select Case info.LQAAveraging
-            Case SystemSettings.LQAAveragingEnum.ITS_None
+            Case SystemSettings.LQAAveragingEnum.Disable
                 cboLQAAveraging.SelectedIndex = 0
 
-            Case SystemSettings.LQAAveragingEnum.ITS_Short
+            Case SystemSettings.LQAAveragingEnum.StdAvg
                 cboLQAAveraging.SelectedIndex = 1
 
-            Case SystemSettings.LQAAveragingEnum.ITS_Medium
+            Case SystemSettings.LQAAveragingEnum.OldDominant
                 cboLQAAveraging.SelectedIndex = 2
 
-            Case SystemSettings.LQAAveragingEnum.ITS_Long
+            Case SystemSettings.LQAAveragingEnum.OldVeryDominant
                 cboLQAAveraging.SelectedIndex = 3
 
         End Select
@@ -169,29 +169,29 @@ Partial Public Class ALEConfig
         End Select
 
         Select Case info.SINADVsBER
-            Case SystemSettings.SINADVsBEREnum.ITS_Dominant
+            Case SystemSettings.SINADVsBEREnum.None
                 cboSinadVsBER.SelectedIndex = 0
 
-            Case SystemSettings.SINADVsBEREnum.ITS_Hybrid
+            Case SystemSettings.SINADVsBEREnum.BER
                 cboSinadVsBER.SelectedIndex = 1
 
-            Case SystemSettings.SINADVsBEREnum.ITS_BERLQS
+            Case SystemSettings.SINADVsBEREnum.SINAD
                 cboSinadVsBER.SelectedIndex = 2
 
-            Case SystemSettings.SINADVsBEREnum.ITS_LQS
+            Case SystemSettings.SINADVsBEREnum.Both
                 cboSinadVsBER.SelectedIndex = 3
 
         End Select
 
         ' "Global Auto Response"
         Select Case info.GlobalAutoResponse
-            Case SystemSettings.GlobalAutomaticResponseEnum.ITS_Disable
+            Case SystemSettings.GlobalAutomaticResponseEnum.Disable
                 cboGlobalAutoResponse.SelectedIndex = 0
 
-            Case SystemSettings.GlobalAutomaticResponseEnum.ITS_Short
+            Case SystemSettings.GlobalAutomaticResponseEnum.Enable
                 cboGlobalAutoResponse.SelectedIndex = 1
 
-            Case SystemSettings.GlobalAutomaticResponseEnum.ITS_Extended
+            Case SystemSettings.GlobalAutomaticResponseEnum.IndividualPreset
                 cboGlobalAutoResponse.SelectedIndex = 2
 
         End Select
@@ -207,10 +207,10 @@ Partial Public Class ALEConfig
 
         Select Case cboScanRate.SelectedIndex
             Case 0
-                m_SystemSettings.ScanRate = SystemSettings.AleScanRateEnum.ITS_Fast
+                m_SystemSettings.ScanRate = SystemSettings.AleScanRateEnum._2_ScansPerSecond
 
             Case 1
-                m_SystemSettings.ScanRate = SystemSettings.AleScanRateEnum.ITS_Normal
+                m_SystemSettings.ScanRate = SystemSettings.AleScanRateEnum._5_ScansPerSecond
 
         End Select
 
@@ -262,10 +262,10 @@ Partial Public Class ALEConfig
 
         Select Case cboAutoTransmit.SelectedIndex
             Case 0
-                m_SystemSettings.AutomaticTransmit = SystemSettings.AutomaticTransmitEnum.ITS_Disable
+                m_SystemSettings.AutomaticTransmit = SystemSettings.AutomaticTransmitEnum.Disable
 
             Case 1
-                m_SystemSettings.AutomaticTransmit = SystemSettings.AutomaticTransmitEnum.ITS_Enable
+                m_SystemSettings.AutomaticTransmit = SystemSettings.AutomaticTransmitEnum.Enable
 
         End Select
 
@@ -333,10 +333,10 @@ Partial Public Class ALEConfig
 
         Select Case cboLQAExchangeMode.SelectedIndex
             Case 0
-                m_SystemSettings.LQAExchangeMode = SystemSettings.LQAExchangeModeEnum.ITS_OneWay
+                m_SystemSettings.LQAExchangeMode = SystemSettings.LQAExchangeModeEnum.ImmediateMeasurement
 
             Case 1
-                m_SystemSettings.LQAExchangeMode = SystemSettings.LQAExchangeModeEnum.ITS_TwoWay
+                m_SystemSettings.LQAExchangeMode = SystemSettings.LQAExchangeModeEnum.LQAMemory
 
         End Select
 
@@ -348,25 +348,25 @@ Partial Public Class ALEConfig
 
         Select Case cboLQADecayRate.SelectedIndex
             Case 0
-                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum.ITS_NoDecay
+                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum.Disable
 
             Case 1
-                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum.ITS_10PerHour
+                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum._1_hr
 
             Case 2
-                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum.ITS_05PerHour
+                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum._2_hr
 
             Case 3
-                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum.ITS_02PerHour
+                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum._4_hr
 
             Case 4
-                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum.ITS_01PerHour
+                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum._8_hr
 
             Case 5
-                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum.ITS_005PerHour
+                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum._24_hr
 
             Case 6
-                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum.ITS_Infinity
+                m_SystemSettings.LQADecayRate = SystemSettings.LQADecayRateEnum._48_hr
 
         End Select
 
@@ -378,16 +378,16 @@ Partial Public Class ALEConfig
 
         Select Case cboLQAAveraging.SelectedIndex
             Case 0
-                m_SystemSettings.LQAAveraging = SystemSettings.LQAAveragingEnum.ITS_None
+                m_SystemSettings.LQAAveraging = SystemSettings.LQAAveragingEnum.Disable
 
             Case 1
-                m_SystemSettings.LQAAveraging = SystemSettings.LQAAveragingEnum.ITS_Short
+                m_SystemSettings.LQAAveraging = SystemSettings.LQAAveragingEnum.StdAvg
 
             Case 2
-                m_SystemSettings.LQAAveraging = SystemSettings.LQAAveragingEnum.ITS_Medium
+                m_SystemSettings.LQAAveraging = SystemSettings.LQAAveragingEnum.OldDominant
 
             Case 3
-                m_SystemSettings.LQAAveraging = SystemSettings.LQAAveragingEnum.ITS_Long
+                m_SystemSettings.LQAAveraging = SystemSettings.LQAAveragingEnum.OldVeryDominant
 
         End Select
 
@@ -399,16 +399,16 @@ Partial Public Class ALEConfig
 
         Select Case cboSinadVsBER.SelectedIndex
             Case 0
-                m_SystemSettings.SINADVsBER = SystemSettings.SINADVsBEREnum.ITS_Dominant
+                m_SystemSettings.SINADVsBER = SystemSettings.SINADVsBEREnum.None
 
             Case 1
-                m_SystemSettings.SINADVsBER = SystemSettings.SINADVsBEREnum.ITS_Hybrid
+                m_SystemSettings.SINADVsBER = SystemSettings.SINADVsBEREnum.BER
 
             Case 2
-                m_SystemSettings.SINADVsBER = SystemSettings.SINADVsBEREnum.ITS_BERLQS
+                m_SystemSettings.SINADVsBER = SystemSettings.SINADVsBEREnum.SINAD
 
             Case 3
-                m_SystemSettings.SINADVsBER = SystemSettings.SINADVsBEREnum.ITS_LQS
+                m_SystemSettings.SINADVsBER = SystemSettings.SINADVsBEREnum.Both
 
         End Select
 
@@ -434,13 +434,13 @@ Partial Public Class ALEConfig
 
         Select Case cboGlobalAutoResponse.SelectedIndex
             Case 0
-                m_SystemSettings.GlobalAutoResponse = SystemSettings.GlobalAutomaticResponseEnum.ITS_Disable
+                m_SystemSettings.GlobalAutoResponse = SystemSettings.GlobalAutomaticResponseEnum.Disable
 
             Case 1
-                m_SystemSettings.GlobalAutoResponse = SystemSettings.GlobalAutomaticResponseEnum.ITS_Short
+                m_SystemSettings.GlobalAutoResponse = SystemSettings.GlobalAutomaticResponseEnum.Enable
 
             Case 2
-                m_SystemSettings.GlobalAutoResponse = SystemSettings.GlobalAutomaticResponseEnum.ITS_Extended
+                m_SystemSettings.GlobalAutoResponse = SystemSettings.GlobalAutomaticResponseEnum.IndividualPreset
 
         End Select
 
@@ -467,7 +467,7 @@ Partial Public Class ALEConfig
 
 #Region " Sounding Settings GUI Event Handlers "
 
-    Private Sub PopulateSoundingInterval(ByVal SoundingInterval As Util.Time)
+    Private Sub PopulateSoundingInterval(ByVal SoundingInterval As ALE.Library.Util.Time)
         ' The combo box index is used as the value, so each combo box's item at index n must stand
         ' for n units.
         cboSoundingInterval_hours.SelectedIndex = SoundingInterval.Hours
@@ -475,7 +475,7 @@ Partial Public Class ALEConfig
         cboSoundingInterval_seconds.SelectedIndex = SoundingInterval.Seconds
     End Sub
 
-    Private Sub PopulateNextSound(ByVal NextSound As Util.Time)
+    Private Sub PopulateNextSound(ByVal NextSound As ALE.Library.Util.Time)
         cboNextSound_hours.SelectedIndex = NextSound.Hours
         cboNextSound_minutes.SelectedIndex = NextSound.Minutes
         cboNextSound_seconds.SelectedIndex = NextSound.Seconds
@@ -487,13 +487,13 @@ Partial Public Class ALEConfig
     Private Sub PopulateSoundingSettingsGUI(ByVal info As SoundingSettings)
         ' "Sounding Control"
         Select Case info.SoundingControl
-            Case SoundingSettings.SoundingControlEnum.ITS_Disable
+            Case SoundingSettings.SoundingControlEnum.Disable
                 cboSoundingControl.SelectedIndex = 0
 
-            Case SoundingSettings.SoundingControlEnum.ITS_Enable
+            Case SoundingSettings.SoundingControlEnum.Enable
                 cboSoundingControl.SelectedIndex = 1
 
-            Case SoundingSettings.SoundingControlEnum.ITS_Auto
+            Case SoundingSettings.SoundingControlEnum.IndividualPreset
                 cboSoundingControl.SelectedIndex = 2
 
         End Select
@@ -526,7 +526,7 @@ Partial Public Class ALEConfig
         Dim l As AddressList = AddressList.GetAddressList(m_TransceiverID, m_ConnectionString)
         Dim a As AddressList.AddressInfo
         For Each a In l
-            If a.AddressType = AddressTypeEnum.Individual Then
+            If a.AddressType = AddressTypeEnum.Self Then
                 cboSoundingAddress.Items.Add(a)
                 If info.SoundingAddressID.Equals(a.ID) Then cboSoundingAddress.SelectedItem = a
             End If
@@ -536,8 +536,8 @@ Partial Public Class ALEConfig
 
         ' Both values are stored as a count of seconds and are split into hours, minutes and
         ' seconds for the three combo boxes.
-        PopulateSoundingInterval(New Util.Time(info.SoundingInterval))
-        PopulateNextSound(New Util.Time(info.NextSound))
+        PopulateSoundingInterval(New ALE.Library.Util.Time(info.SoundingInterval))
+        PopulateNextSound(New ALE.Library.Util.Time(info.NextSound))
     End Sub
 
     Private Sub cboSoundingControl_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
@@ -546,13 +546,13 @@ Partial Public Class ALEConfig
 
         Select Case cboSoundingControl.SelectedIndex
             Case 0
-                m_SoundingSettings.SoundingControl = SoundingSettings.SoundingControlEnum.ITS_Disable
+                m_SoundingSettings.SoundingControl = SoundingSettings.SoundingControlEnum.Disable
 
             Case 1
-                m_SoundingSettings.SoundingControl = SoundingSettings.SoundingControlEnum.ITS_Enable
+                m_SoundingSettings.SoundingControl = SoundingSettings.SoundingControlEnum.Enable
 
             Case 2
-                m_SoundingSettings.SoundingControl = SoundingSettings.SoundingControlEnum.ITS_Auto
+                m_SoundingSettings.SoundingControl = SoundingSettings.SoundingControlEnum.IndividualPreset
 
         End Select
     End Sub
@@ -607,36 +607,36 @@ Partial Public Class ALEConfig
     ''' The interval is kept between 1 second and Util.Time.SecondsInADay inclusive, so a zero
     ''' interval is never stored.
     ''' </summary>
-    Private Function CropSoundingInterval(ByVal SoundingInterval As Util.Time) As Util.Time
+    Private Function CropSoundingInterval(ByVal SoundingInterval As ALE.Library.Util.Time) As ALE.Library.Util.Time
         Dim SecondsPastMidnight As Integer = SoundingInterval.ToSecondsPastMidnight
 
-        If SecondsPastMidnight > Util.Time.SecondsInADay Then
-            SecondsPastMidnight = Util.Time.SecondsInADay
+        If SecondsPastMidnight > ALE.Library.Util.Time.SecondsInADay Then
+            SecondsPastMidnight = ALE.Library.Util.Time.SecondsInADay
         ElseIf SecondsPastMidnight < 1 Then
             SecondsPastMidnight = 1
         End If
 
-        Return New Util.Time(SecondsPastMidnight)
+        Return New ALE.Library.Util.Time(SecondsPastMidnight)
     End Function
 
     ''' <summary>
     ''' The next sound is a time of day, so it is kept in 0 to SecondsInADay - 1. Unlike the
     ''' interval, it excludes a full day and allows zero.
     ''' </summary>
-    Private Function CropNextSound(ByVal NextSound As Util.Time) As Util.Time
+    Private Function CropNextSound(ByVal NextSound As ALE.Library.Util.Time) As ALE.Library.Util.Time
         Dim SecondsPastMidnight As Integer = NextSound.ToSecondsPastMidnight
 
-        If SecondsPastMidnight > (Util.Time.SecondsInADay - 1) Then
-            SecondsPastMidnight = Util.Time.SecondsInADay - 1
+        If SecondsPastMidnight > (ALE.Library.Util.Time.SecondsInADay - 1) Then
+            SecondsPastMidnight = ALE.Library.Util.Time.SecondsInADay - 1
         ElseIf SecondsPastMidnight < 0 Then
             SecondsPastMidnight = 0
         End If
 
-        Return New Util.Time(SecondsPastMidnight)
+        Return New ALE.Library.Util.Time(SecondsPastMidnight)
     End Function
 
     Private Sub ValidateSoundingInterval()
-        Dim SoundingInterval As Util.Time = CropSoundingInterval(New Util.Time(cboSoundingInterval_hours.Text, cboSoundingInterval_minutes.Text, cboSoundingInterval_seconds.Text))
+        Dim SoundingInterval As ALE.Library.Util.Time = CropSoundingInterval(New ALE.Library.Util.Time(cboSoundingInterval_hours.Text, cboSoundingInterval_minutes.Text, cboSoundingInterval_seconds.Text))
 
         ' The cropped value is written back to the combo boxes so the screen shows what is
         ' actually stored.
@@ -645,7 +645,7 @@ Partial Public Class ALEConfig
     End Sub
 
     Private Sub ValidateNextSound()
-        Dim NextSound As Util.Time = CropNextSound(New Util.Time(cboNextSound_hours.Text, cboNextSound_minutes.Text, cboNextSound_seconds.Text))
+        Dim NextSound As ALE.Library.Util.Time = CropNextSound(New ALE.Library.Util.Time(cboNextSound_hours.Text, cboNextSound_minutes.Text, cboNextSound_seconds.Text))
 
         PopulateNextSound(NextSound)
         m_SoundingSettings.NextSound = NextSound.ToSecondsPastMidnight

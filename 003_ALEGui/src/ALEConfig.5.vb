@@ -290,7 +290,7 @@ Partial Public Class ALEConfig
         Dim blockingConditions As New ArrayList
 
         For Each addressInfo In addresses
-            If addressInfo.AddressType = AddressTypeEnum.SelfAddress Then
+            If addressInfo.AddressType = AddressTypeEnum.Self Then
 
                 ' Only the self address is checked against channel presets and sounding settings.
                 ' Any address type is checked against network assignments.
@@ -390,7 +390,7 @@ Partial Public Class ALEConfig
             addressinfo = m_AddressList(i)
 
             ' Only OtherAddress entries are offered as replacements.
-            If addressinfo.AddressType = AddressTypeEnum.OtherAddress Then
+            If addressinfo.AddressType = AddressTypeEnum.Other Then
                 otherAddresses.Add(m_AddressList(i))
             End If
 
@@ -454,7 +454,7 @@ Partial Public Class ALEConfig
                     affectedNetwork = Network.GetNetwork(CType(m_NetworkList(networkIndex).ID, Guid), m_ConnectionString)
                     selectedNetworkSlot = -1
                     For assignmentIndex = 0 To affectedNetwork.Assignments.Count - 1
-                        If ReassignedAddressType(CType(addressHashTable(affectedNetwork.Assignments(assignmentIndex).AddressID), AddressList.AddressInfo), selfAddress, selectAddressDialog.SelectedAddress) = AddressTypeEnum.SelfAddress Then
+                        If ReassignedAddressType(CType(addressHashTable(affectedNetwork.Assignments(assignmentIndex).AddressID), AddressList.AddressInfo), selfAddress, selectAddressDialog.SelectedAddress) = AddressTypeEnum.Self Then
                             If selectedNetworkSlot <> -1 Then
                                 ' maxAlerts is shared by both alert kinds, so the message holds 20
                                 ' lines in total.
@@ -530,12 +530,12 @@ Partial Public Class ALEConfig
                     ' The old self address is demoted and saved before the replacement is
                     ' promoted. If the second save throws, the first save is already stored and
                     ' the catch below reports the error.
-                    selfAddress.AddressType = AddressTypeEnum.OtherAddress
+                    selfAddress.AddressType = AddressTypeEnum.Other
                     selfAddress.Save()
 
                     Dim otherSelfAddress As Address = ALE.Library.Address.GetAddress(selectAddressDialog.SelectedAddress.ID, m_ConnectionString)
 
-                    otherSelfAddress.AddressType = AddressTypeEnum.SelfAddress
+                    otherSelfAddress.AddressType = AddressTypeEnum.Self
                     ' The new self address starts with zero tune time and zero wait-for-reply
                     ' time.
                     otherSelfAddress.TuneTime = 0

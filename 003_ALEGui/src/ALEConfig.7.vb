@@ -190,7 +190,7 @@ Partial Public Class ALEConfig
 #Region " IClient methods "
 
 #Region " Backgorund.IClient "
-        Private Sub Start(ByVal Controller As ALEGui.Background.Controller) Implements ALEGui.Background.IClient.Start
+        Private Sub Start(ByVal Controller As Background.Controller) Implements Background.IClient.Start
             m_OpenALEPackActive = True
             lblDescription.Text = String.Empty
             ProgressBar.Value = 0
@@ -211,7 +211,7 @@ Partial Public Class ALEConfig
         ''' The cursor is reset and the form closed before TaskError is raised, so handlers run with
         ''' the dialog already closed.
         ''' </summary>
-        Private Sub Failed(ByVal e As System.Exception) Implements ALEGui.Background.IClient.Failed
+        Private Sub Failed(ByVal e As System.Exception) Implements Background.IClient.Failed
             Me.Cursor = Cursors.Default
             m_OpenALEPackActive = False
             Me.Close()
@@ -222,7 +222,7 @@ Partial Public Class ALEConfig
         ''' The form stays open after completion, and TaskFinished is raised whether or not the task
         ''' was cancelled. The user closes it with Exit.
         ''' </summary>
-        Private Sub Completed(ByVal Cancelled As Boolean) Implements ALEGui.Background.IClient.Completed
+        Private Sub Completed(ByVal Cancelled As Boolean) Implements Background.IClient.Completed
             lblDescription.Text = "Completed"
             ProgressBar.Value = m_Controller.Percent.ToString
             lblPercentage.Text = m_Controller.Percent.ToString + "%"

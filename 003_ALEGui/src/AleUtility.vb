@@ -2,11 +2,11 @@ Imports ALE.Library
 
 Public Class AleUtility
     ''' <summary>
-    ''' Off and any value other than On return False.
+    ''' Disable and any value other than Enable return False.
     ''' </summary>
     Public Shared Function StateEnumToBoolean(ByVal state As ALE.Library.SystemSettings.StateEnum)
         Select Case state
-            Case ALE.Library.SystemSettings.StateEnum.[On]
+            Case ALE.Library.SystemSettings.StateEnum.Enable
                 Return True
             Case Else
                 Return False
@@ -14,9 +14,9 @@ Public Class AleUtility
     End Function
     Public Shared Function BooleanToStateEnum(ByVal IsChecked As Boolean)
         If IsChecked Then
-            Return ALE.Library.SystemSettings.StateEnum.[On]
+            Return ALE.Library.SystemSettings.StateEnum.Enable
         Else
-            Return ALE.Library.SystemSettings.StateEnum.Off
+            Return ALE.Library.SystemSettings.StateEnum.Disable
         End If
     End Function
 End Class

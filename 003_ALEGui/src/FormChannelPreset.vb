@@ -483,10 +483,10 @@ Partial Public Class FormChannelPreset
         Else
             'grab value
             Select Case m_ChannelPreset.AutomaticResponse
-                Case ALE.Library.ChannelPreset.AutomaticResponseEnum.Normal
+                Case ALE.Library.ChannelPreset.AutomaticResponseEnum.NormalRxTxMode
                     ActivateAutomaticResponse()
                     cboAutomaticResponse.SelectedIndex = 0
-                Case ALE.Library.ChannelPreset.AutomaticResponseEnum.Block
+                Case ALE.Library.ChannelPreset.AutomaticResponseEnum.BlockAutomaticTransmissions
                     ActivateAutomaticResponse()
                     cboAutomaticResponse.SelectedIndex = 1
                 ' A value outside Normal/Block leaves the field inactive, so OK does not overwrite
@@ -575,9 +575,9 @@ Partial Public Class FormChannelPreset
         If m_AutomaticResponse_FieldActive Then
             Select Case cboAutomaticResponse.SelectedIndex
                 Case 0
-                    m_ChannelPreset.AutomaticResponse = ALE.Library.ChannelPreset.AutomaticResponseEnum.Normal
+                    m_ChannelPreset.AutomaticResponse = ALE.Library.ChannelPreset.AutomaticResponseEnum.NormalRxTxMode
                 Case 1
-                    m_ChannelPreset.AutomaticResponse = ALE.Library.ChannelPreset.AutomaticResponseEnum.Block
+                    m_ChannelPreset.AutomaticResponse = ALE.Library.ChannelPreset.AutomaticResponseEnum.BlockAutomaticTransmissions
             End Select
         End If
 

@@ -36,9 +36,9 @@ Friend Module Util
                 strMode = "CW"
             ' Shows only the first sideband of the pair, so LSB_USB reads "LSB" and USB_LSB
             ' reads "USB".
-            Case ModeEnum.LSB_USB
+            Case ModeEnum.LSB
                 strMode = "LSB"
-            Case ModeEnum.USB_LSB
+            Case ModeEnum.USB
                 strMode = "USB"
             Case Else
                 strMode = "Unknown"

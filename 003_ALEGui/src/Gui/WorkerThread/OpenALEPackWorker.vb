@@ -1,4 +1,4 @@
-Imports ALEGui.Gui.Background
+Imports Background
 Imports ALE.Library
 Namespace Gui.WorkerThread
     ''' <summary>
@@ -31,11 +31,11 @@ Namespace Gui.WorkerThread
 
 
         'Interface commands
-        Public Sub Initialize(ByVal Controller As ALEGui.Gui.Background.IController) Implements ALEGui.Gui.Background.IWorker.Initialize
+        Public Sub Initialize(ByVal Controller As Background.IController) Implements Background.IWorker.Initialize
             m_Controller = Controller
         End Sub
 
-        Public Sub Start() Implements ALEGui.Gui.Background.IWorker.Start
+        Public Sub Start() Implements Background.IWorker.Start
             Try
 
                 'if the controller says the thread is not running, dont proceed to run
