@@ -6,6 +6,10 @@ Public Enum ComDeviceType
     Unknown = -1
     'The port is connected directly. It exists in the serial port list.
     Serial
+    'The transceiver is reached through the infrared link (TransceiverIRControl).
+    Infrared
+    'The transceiver is reached through a USB link.
+    USB
 
 End Enum
 
