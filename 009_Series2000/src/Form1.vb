@@ -214,12 +214,12 @@ Public Class ApplicationSettings
         Try
             ' The type is saved as its numeric value, because CStr of an enum gives the
             ' number, and CType parses that number back. A missing key yields "", which fails
-            ' conversion and leaves NotSet.
+            ' conversion and leaves Unknown.
             ComDevice.GetInstance().DeviceType = CType(GetSetting(Registry.APP_NAME, _
                                     Registry.SECTION_COMM_DEVICE_SETTINGS, _
                                     Registry.KEY_COMM_DEVICE_TYPE, ""), ComDeviceType)
         Catch ex As Exception
-            ComDevice.GetInstance().DeviceType = ComDeviceType.NotSet
+            ComDevice.GetInstance().DeviceType = ComDeviceType.Unknown
         End Try
         ' Separate Try blocks mean a bad device type does not reset a valid port, and a bad
         ' port does not reset a valid type.

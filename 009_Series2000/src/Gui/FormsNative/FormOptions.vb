@@ -45,9 +45,9 @@ Namespace Gui.FormsNative
                         ' 4 open, "COMM 4" sits at index 1.
                         itemAddedCommPortIndex += 1
 
-                        ' The current port is preselected only when the active device is WinComm
+                        ' The current port is preselected only when the active device is Serial
                         ' and its port was found available.
-                        If selectedComPort.DeviceType = Comms.ComDeviceType.WinComm Then
+                        If selectedComPort.DeviceType = Comms.ComDeviceType.Serial Then
                             If selectedComPort.ComPort = CommPortIndex Then
                                 cboTransportMedium.SelectedIndex = itemAddedCommPortIndex
                             End If
@@ -67,7 +67,7 @@ Namespace Gui.FormsNative
             Try
                 Dim myRs232 As New Comms.Rs232
                 myRs232.Open(ComPort, 115200, _
-                    8, Comms.Rs232.DataParity.NoParity, Comms.Rs232.DataStopBit.StopBit1, 4096)
+                    8, Comms.Rs232.DataParity.parNone, Comms.Rs232.DataStopBit.stopBit_1, 4096)
                 myRs232.Close()
                 Return True
             Catch
@@ -91,13 +91,13 @@ Namespace Gui.FormsNative
         End Function
 
         ''' <summary>
-        ''' Any item containing the COMM prefix maps to WinComm, and everything else maps to None.
+        ''' Any item containing the COMM prefix maps to Serial, and everything else maps to Unknown.
         ''' </summary>
         Private Function GetSelectedDevice(ByVal strDevice As String) As Comms.ComDeviceType
             If strDevice.IndexOf(Me.PREFIX_COMM_STRING) >= 0 Then
-                Return Comms.ComDeviceType.WinComm
+                Return Comms.ComDeviceType.Serial
             Else
-                Return Comms.ComDeviceType.None
+                Return Comms.ComDeviceType.Unknown
             End If
         End Function
 

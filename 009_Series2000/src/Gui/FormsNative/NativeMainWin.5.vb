@@ -409,7 +409,7 @@ Partial Public Class NativeMainWin
                     ' item just added. For example, if ports 2 and 5 open, they get indexes 0 and
                     ' 1.
                     activeCommPort += 1
-                    If CommDevice.DeviceType = ComDeviceType.COMM AndAlso CommDevice.ComPort = CommPort Then
+                    If CommDevice.DeviceType = ComDeviceType.Serial AndAlso CommDevice.ComPort = CommPort Then
                         cboTransportMedium.SelectedIndex = activeCommPort
                     End If
                 End If
@@ -447,7 +447,7 @@ Partial Public Class NativeMainWin
     Private Function GetSelectedDevice(ByVal strDevice As String) As ComDeviceType
         ' Any text without "COMM" is treated as USB.
         If strDevice.IndexOf("COMM") >= 0 Then
-            Return Comms.ComDeviceType.COMM
+            Return Comms.ComDeviceType.Serial
         Else
             Return ComDeviceType.USB
         End If

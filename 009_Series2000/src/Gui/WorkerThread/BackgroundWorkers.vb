@@ -31,7 +31,7 @@ Public Class SendFirmwareWorker
 
             ' Only the serial device type has a transport. Any other type fails the run through
             ' the Catch below.
-            If (comms.comdevice.GetInstance.DeviceType = Comms.COMDEVICETYPE.RADIODEVICETYPE_SERIAL) Then
+            If (comms.comdevice.GetInstance.DeviceType = Comms.ComDeviceType.Serial) Then
                 m_comTransport = New Comms.SerialTransceiverTransport(comms.comdevice.GetInstance.ComPort)
 
             Else
@@ -227,7 +227,7 @@ Public Class UnlockTransceiverWorker
      Implements Background.IWorker.Start
         Try
 
-            If (comms.comdevice.GetInstance.DeviceType = Comms.COMDEVICETYPE.RADIODEVICETYPE_SERIAL) Then
+            If (comms.comdevice.GetInstance.DeviceType = Comms.ComDeviceType.Serial) Then
                 m_comTransport = New Comms.SerialTransceiverTransport(comms.comdevice.GetInstance.ComPort)
 
             Else

@@ -57,9 +57,9 @@ Namespace Gui.WorkerThread
                 m_Controller.Display("Initialising")
                 m_Controller.SetPercent(0)
 
-                ' Only a serial transport is supported. NULL and any other device type raise the
+                ' Only a serial transport is supported. Unknown and any other device type raise the
                 ' same error, which the Catch passes to Failed.
-                If m_CommDevice.DeviceType = ComDeviceType.NULL Then
+                If m_CommDevice.DeviceType = ComDeviceType.Unknown Then
                     Throw New Exception("Error - Communication Transport Not Specified")
                 ElseIf m_CommDevice.DeviceType = ComDeviceType.SERIAL Then
                     m_comTransport = New SerialTransceiverTransport(m_CommDevice.ComPort)
