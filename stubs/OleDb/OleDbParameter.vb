@@ -1,0 +1,464 @@
+' Stand-in for System.Data.OleDb.OleDbParameter and OleDbParameterCollection of the Jet engine,
+' whose work is handed to SQLite (Mono.Data.Sqlite). As in Jet, parameters are bound by position,
+' never by name, and each value is turned into what Jet would store: Yes/No as -1/0, dates as
+' text SQLite orders and reads back, GUIDs as text.
+Option Strict On
+Option Explicit On
+
+Imports System.Collections.Generic
+Imports System.Data.Common
+Imports System.Globalization
+
+Namespace Global.System.Data.OleDb
+
+    Public NotInheritable Class OleDbParameter
+        Inherits DbParameter
+        Implements ICloneable
+
+        Private m_Name As String = String.Empty
+        Private m_OleDbType As OleDbType = OleDbType.VarWChar
+        Private m_TypeSet As Boolean
+        Private m_Size As Integer
+        Private m_SourceColumn As String = String.Empty
+        Private m_SourceVersion As DataRowVersion = DataRowVersion.Current
+        Private m_SourceColumnNullMapping As Boolean
+        Private m_Direction As ParameterDirection = ParameterDirection.Input
+        Private m_IsNullable As Boolean
+        Private m_Value As Object
+        Private m_Precision As Byte
+        Private m_Scale As Byte
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal name As String, ByVal value As Object)
+            m_Name = name
+            m_Value = value
+        End Sub
+
+        Public Sub New(ByVal name As String, ByVal dataType As OleDbType)
+            m_Name = name
+            Me.OleDbType = dataType
+        End Sub
+
+        Public Sub New(ByVal name As String, ByVal dataType As OleDbType, ByVal size As Integer)
+            Me.New(name, dataType)
+            m_Size = size
+        End Sub
+
+        Public Sub New(ByVal name As String, ByVal dataType As OleDbType, ByVal size As Integer, ByVal srcColumn As String)
+            Me.New(name, dataType, size)
+            m_SourceColumn = If(srcColumn, String.Empty)
+        End Sub
+
+#Region "Properties"
+        Public Overrides Property ParameterName() As String
+            Get
+                Return m_Name
+            End Get
+            Set(ByVal value As String)
+                m_Name = If(value, String.Empty)
+            End Set
+        End Property
+
+        ''' <summary>The type set on the parameter or, when none was set, the one its value implies.</summary>
+        Public Property OleDbType() As OleDbType
+            Get
+                If m_TypeSet Then Return m_OleDbType
+                Return InferType(m_Value)
+            End Get
+            Set(ByVal value As OleDbType)
+                m_OleDbType = value
+                m_TypeSet = True
+            End Set
+        End Property
+
+        Public Overrides Property DbType() As DbType
+            Get
+                Select Case OleDbType
+                    Case OleDbType.Boolean : Return DbType.Boolean
+                    Case OleDbType.TinyInt : Return DbType.SByte
+                    Case OleDbType.UnsignedTinyInt : Return DbType.Byte
+                    Case OleDbType.SmallInt : Return DbType.Int16
+                    Case OleDbType.Integer : Return DbType.Int32
+                    Case OleDbType.BigInt : Return DbType.Int64
+                    Case OleDbType.Single : Return DbType.Single
+                    Case OleDbType.Double : Return DbType.Double
+                    Case OleDbType.Currency : Return DbType.Currency
+                    Case OleDbType.Decimal, OleDbType.Numeric : Return DbType.Decimal
+                    Case OleDbType.Date, OleDbType.DBTimeStamp : Return DbType.DateTime
+                    Case OleDbType.DBDate : Return DbType.Date
+                    Case OleDbType.DBTime : Return DbType.Time
+                    Case OleDbType.Guid : Return DbType.Guid
+                    Case OleDbType.Char, OleDbType.VarChar, OleDbType.LongVarChar : Return DbType.AnsiString
+                    Case OleDbType.Binary, OleDbType.VarBinary, OleDbType.LongVarBinary : Return DbType.Binary
+                    Case OleDbType.Variant : Return DbType.Object
+                    Case Else : Return DbType.String
+                End Select
+            End Get
+            Set(ByVal value As DbType)
+                Select Case value
+                    Case DbType.Boolean : OleDbType = OleDbType.Boolean
+                    Case DbType.SByte : OleDbType = OleDbType.TinyInt
+                    Case DbType.Byte : OleDbType = OleDbType.UnsignedTinyInt
+                    Case DbType.Int16 : OleDbType = OleDbType.SmallInt
+                    Case DbType.Int32 : OleDbType = OleDbType.Integer
+                    Case DbType.Int64 : OleDbType = OleDbType.BigInt
+                    Case DbType.Single : OleDbType = OleDbType.Single
+                    Case DbType.Double : OleDbType = OleDbType.Double
+                    Case DbType.Currency : OleDbType = OleDbType.Currency
+                    Case DbType.Decimal : OleDbType = OleDbType.Decimal
+                    Case DbType.DateTime : OleDbType = OleDbType.DBTimeStamp
+                    Case DbType.Date : OleDbType = OleDbType.DBDate
+                    Case DbType.Time : OleDbType = OleDbType.DBTime
+                    Case DbType.Guid : OleDbType = OleDbType.Guid
+                    Case DbType.AnsiString, DbType.AnsiStringFixedLength : OleDbType = OleDbType.VarChar
+                    Case DbType.Binary : OleDbType = OleDbType.VarBinary
+                    Case DbType.Object : OleDbType = OleDbType.Variant
+                    Case Else : OleDbType = OleDbType.VarWChar
+                End Select
+            End Set
+        End Property
+
+        Public Overrides Sub ResetDbType()
+            m_TypeSet = False
+            m_OleDbType = OleDbType.VarWChar
+        End Sub
+
+        Public Sub ResetOleDbType()
+            ResetDbType()
+        End Sub
+
+        Public Overrides Property Direction() As ParameterDirection
+            Get
+                Return m_Direction
+            End Get
+            Set(ByVal value As ParameterDirection)
+                m_Direction = value
+            End Set
+        End Property
+
+        Public Overrides Property IsNullable() As Boolean
+            Get
+                Return m_IsNullable
+            End Get
+            Set(ByVal value As Boolean)
+                m_IsNullable = value
+            End Set
+        End Property
+
+        Public Overrides Property Size() As Integer
+            Get
+                Return m_Size
+            End Get
+            Set(ByVal value As Integer)
+                m_Size = value
+            End Set
+        End Property
+
+        Public Shadows Property Precision() As Byte
+            Get
+                Return m_Precision
+            End Get
+            Set(ByVal value As Byte)
+                m_Precision = value
+            End Set
+        End Property
+
+        Public Shadows Property Scale() As Byte
+            Get
+                Return m_Scale
+            End Get
+            Set(ByVal value As Byte)
+                m_Scale = value
+            End Set
+        End Property
+
+        Public Overrides Property SourceColumn() As String
+            Get
+                Return m_SourceColumn
+            End Get
+            Set(ByVal value As String)
+                m_SourceColumn = If(value, String.Empty)
+            End Set
+        End Property
+
+        Public Overrides Property SourceColumnNullMapping() As Boolean
+            Get
+                Return m_SourceColumnNullMapping
+            End Get
+            Set(ByVal value As Boolean)
+                m_SourceColumnNullMapping = value
+            End Set
+        End Property
+
+        Public Overrides Property SourceVersion() As DataRowVersion
+            Get
+                Return m_SourceVersion
+            End Get
+            Set(ByVal value As DataRowVersion)
+                m_SourceVersion = value
+            End Set
+        End Property
+
+        Public Overrides Property Value() As Object
+            Get
+                Return m_Value
+            End Get
+            Set(ByVal value As Object)
+                m_Value = value
+            End Set
+        End Property
+#End Region
+
+        Public Overrides Function ToString() As String
+            Return m_Name
+        End Function
+
+        Public Function Clone() As Object Implements ICloneable.Clone
+            Dim p As New OleDbParameter(m_Name, m_Value)
+            p.m_OleDbType = m_OleDbType
+            p.m_TypeSet = m_TypeSet
+            p.m_Size = m_Size
+            p.m_SourceColumn = m_SourceColumn
+            p.m_SourceVersion = m_SourceVersion
+            p.m_SourceColumnNullMapping = m_SourceColumnNullMapping
+            p.m_Direction = m_Direction
+            p.m_IsNullable = m_IsNullable
+            p.m_Precision = m_Precision
+            p.m_Scale = m_Scale
+            Return p
+        End Function
+
+        Private Shared Function InferType(ByVal value As Object) As OleDbType
+            If value Is Nothing OrElse TypeOf value Is DBNull Then Return OleDbType.VarWChar
+            If TypeOf value Is [Enum] Then value = Convert.ChangeType(value, [Enum].GetUnderlyingType(value.GetType()), CultureInfo.InvariantCulture)
+            Select Case Type.GetTypeCode(value.GetType())
+                Case TypeCode.Boolean : Return OleDbType.Boolean
+                Case TypeCode.Byte : Return OleDbType.UnsignedTinyInt
+                Case TypeCode.SByte : Return OleDbType.TinyInt
+                Case TypeCode.Int16 : Return OleDbType.SmallInt
+                Case TypeCode.UInt16, TypeCode.Int32 : Return OleDbType.Integer
+                Case TypeCode.UInt32, TypeCode.Int64, TypeCode.UInt64 : Return OleDbType.BigInt
+                Case TypeCode.Single : Return OleDbType.Single
+                Case TypeCode.Double : Return OleDbType.Double
+                Case TypeCode.Decimal : Return OleDbType.Decimal
+                Case TypeCode.DateTime : Return OleDbType.DBTimeStamp
+                Case TypeCode.Char, TypeCode.String : Return OleDbType.VarWChar
+            End Select
+            If TypeOf value Is Guid Then Return OleDbType.Guid
+            If TypeOf value Is Byte() Then Return OleDbType.VarBinary
+            Return OleDbType.Variant
+        End Function
+
+        ''' <summary>
+        ''' The value as SQLite is to store it, converted to the parameter's type the way Jet
+        ''' converts: True is -1, a GUID is its text, a date stays a date (written by Mono.Data.Sqlite
+        ''' in the text form it reads back).
+        ''' </summary>
+        Friend Function StoredValue() As Object
+            Dim v As Object = m_Value
+            If v Is Nothing Then Throw New OleDbException("Parameter " & m_Name & " has no default value.")
+            If TypeOf v Is DBNull Then Return DBNull.Value
+            If TypeOf v Is [Enum] Then v = Convert.ChangeType(v, [Enum].GetUnderlyingType(v.GetType()), CultureInfo.InvariantCulture)
+            Try
+                Select Case OleDbType
+                    Case OleDbType.Boolean
+                        Return If(CBool(v), -1L, 0L)
+                    Case OleDbType.TinyInt, OleDbType.UnsignedTinyInt, OleDbType.SmallInt, OleDbType.UnsignedSmallInt, _
+                         OleDbType.Integer, OleDbType.UnsignedInt, OleDbType.BigInt, OleDbType.UnsignedBigInt
+                        Return CLng(v)
+                    Case OleDbType.Single, OleDbType.Double, OleDbType.Decimal, OleDbType.Numeric, OleDbType.Currency, OleDbType.VarNumeric
+                        Return CDbl(v)
+                    Case OleDbType.Date, OleDbType.DBDate, OleDbType.DBTime, OleDbType.DBTimeStamp, OleDbType.Filetime
+                        Return CDate(v)
+                    Case OleDbType.Guid
+                        If TypeOf v Is Guid Then Return DirectCast(v, Guid).ToString("D")
+                        Return New Guid(CStr(v)).ToString("D")
+                    Case OleDbType.Char, OleDbType.VarChar, OleDbType.LongVarChar, OleDbType.WChar, OleDbType.VarWChar, OleDbType.LongVarWChar, OleDbType.BSTR
+                        If TypeOf v Is Guid Then Return DirectCast(v, Guid).ToString("D")
+                        Return CStr(v)
+                    Case OleDbType.Binary, OleDbType.VarBinary, OleDbType.LongVarBinary
+                        Return DirectCast(v, Byte())
+                End Select
+            Catch ex As InvalidCastException
+                Throw New OleDbException("Data type mismatch in criteria expression.", ex)
+            Catch ex As FormatException
+                Throw New OleDbException("Data type mismatch in criteria expression.", ex)
+            End Try
+            If TypeOf v Is Boolean Then Return If(CBool(v), -1L, 0L)
+            If TypeOf v Is Guid Then Return DirectCast(v, Guid).ToString("D")
+            If TypeOf v Is Decimal OrElse TypeOf v Is Single Then Return CDbl(v)
+            Return v
+        End Function
+
+    End Class
+
+    Public NotInheritable Class OleDbParameterCollection
+        Inherits DbParameterCollection
+
+        Private ReadOnly m_Items As New List(Of OleDbParameter)
+
+        Friend Sub New()
+        End Sub
+
+        Default Public Shadows Property Item(ByVal index As Integer) As OleDbParameter
+            Get
+                Return m_Items(index)
+            End Get
+            Set(ByVal value As OleDbParameter)
+                m_Items(index) = value
+            End Set
+        End Property
+
+        Default Public Shadows Property Item(ByVal parameterName As String) As OleDbParameter
+            Get
+                Return m_Items(IndexOrFail(parameterName))
+            End Get
+            Set(ByVal value As OleDbParameter)
+                m_Items(IndexOrFail(parameterName)) = value
+            End Set
+        End Property
+
+        Public Overloads Function Add(ByVal value As OleDbParameter) As OleDbParameter
+            If value Is Nothing Then Throw New ArgumentNullException("value")
+            m_Items.Add(value)
+            Return value
+        End Function
+
+        Public Overloads Function Add(ByVal parameterName As String, ByVal value As Object) As OleDbParameter
+            Return Add(New OleDbParameter(parameterName, value))
+        End Function
+
+        Public Overloads Function Add(ByVal parameterName As String, ByVal oleDbType As OleDbType) As OleDbParameter
+            Return Add(New OleDbParameter(parameterName, oleDbType))
+        End Function
+
+        Public Overloads Function Add(ByVal parameterName As String, ByVal oleDbType As OleDbType, ByVal size As Integer) As OleDbParameter
+            Return Add(New OleDbParameter(parameterName, oleDbType, size))
+        End Function
+
+        Public Overloads Function Add(ByVal parameterName As String, ByVal oleDbType As OleDbType, ByVal size As Integer, ByVal sourceColumn As String) As OleDbParameter
+            Return Add(New OleDbParameter(parameterName, oleDbType, size, sourceColumn))
+        End Function
+
+        Public Function AddWithValue(ByVal parameterName As String, ByVal value As Object) As OleDbParameter
+            Return Add(New OleDbParameter(parameterName, value))
+        End Function
+
+        Public Overloads Overrides Function Add(ByVal value As Object) As Integer
+            m_Items.Add(DirectCast(value, OleDbParameter))
+            Return m_Items.Count - 1
+        End Function
+
+        Public Overrides Sub AddRange(ByVal values As Array)
+            For Each v As Object In values
+                Add(v)
+            Next
+        End Sub
+
+        Public Overrides Sub Clear()
+            m_Items.Clear()
+        End Sub
+
+        Public Overloads Overrides Function Contains(ByVal value As Object) As Boolean
+            Return IndexOf(value) >= 0
+        End Function
+
+        Public Overloads Overrides Function Contains(ByVal value As String) As Boolean
+            Return IndexOf(value) >= 0
+        End Function
+
+        Public Overrides Sub CopyTo(ByVal array As Array, ByVal index As Integer)
+            DirectCast(m_Items, ICollection).CopyTo(array, index)
+        End Sub
+
+        Public Overrides ReadOnly Property Count() As Integer
+            Get
+                Return m_Items.Count
+            End Get
+        End Property
+
+        Public Overrides Function GetEnumerator() As IEnumerator
+            Return m_Items.GetEnumerator()
+        End Function
+
+        Protected Overloads Overrides Function GetParameter(ByVal index As Integer) As DbParameter
+            Return m_Items(index)
+        End Function
+
+        Protected Overloads Overrides Function GetParameter(ByVal parameterName As String) As DbParameter
+            Return m_Items(IndexOrFail(parameterName))
+        End Function
+
+        Public Overloads Overrides Function IndexOf(ByVal value As Object) As Integer
+            For i As Integer = 0 To m_Items.Count - 1
+                If m_Items(i) Is value Then Return i
+            Next
+            Return -1
+        End Function
+
+        Public Overloads Overrides Function IndexOf(ByVal parameterName As String) As Integer
+            For i As Integer = 0 To m_Items.Count - 1
+                If String.Equals(m_Items(i).ParameterName, parameterName, StringComparison.OrdinalIgnoreCase) Then Return i
+            Next
+            Return -1
+        End Function
+
+        Public Overrides Sub Insert(ByVal index As Integer, ByVal value As Object)
+            m_Items.Insert(index, DirectCast(value, OleDbParameter))
+        End Sub
+
+        Public Overrides ReadOnly Property IsFixedSize() As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property IsReadOnly() As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property IsSynchronized() As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+
+        Public Overrides Sub Remove(ByVal value As Object)
+            m_Items.Remove(DirectCast(value, OleDbParameter))
+        End Sub
+
+        Public Overloads Overrides Sub RemoveAt(ByVal index As Integer)
+            m_Items.RemoveAt(index)
+        End Sub
+
+        Public Overloads Overrides Sub RemoveAt(ByVal parameterName As String)
+            m_Items.RemoveAt(IndexOrFail(parameterName))
+        End Sub
+
+        Protected Overloads Overrides Sub SetParameter(ByVal index As Integer, ByVal value As DbParameter)
+            m_Items(index) = DirectCast(value, OleDbParameter)
+        End Sub
+
+        Protected Overloads Overrides Sub SetParameter(ByVal parameterName As String, ByVal value As DbParameter)
+            m_Items(IndexOrFail(parameterName)) = DirectCast(value, OleDbParameter)
+        End Sub
+
+        Public Overrides ReadOnly Property SyncRoot() As Object
+            Get
+                Return DirectCast(m_Items, ICollection).SyncRoot
+            End Get
+        End Property
+
+        Private Function IndexOrFail(ByVal parameterName As String) As Integer
+            Dim i As Integer = IndexOf(parameterName)
+            If i < 0 Then Throw New IndexOutOfRangeException("An OleDbParameter with ParameterName '" & parameterName & "' is not contained by this OleDbParameterCollection.")
+            Return i
+        End Function
+
+    End Class
+
+End Namespace
