@@ -47,10 +47,15 @@ Public Class Catalog
         path = IO.Path.GetFullPath(path)
         If File.Exists(path) Then Throw New COMException("Database already exists.")
         m_Path = path
-        Using conn As SqliteConnection = Open(False)
-            ' Writes the file header, so the new file is a database even before its first table.
-            Exec(conn, "PRAGMA user_version = 0")
-        End Using
+        Try
+            Using conn As SqliteConnection = Open(False)
+                ' Writes the file header, so the new file is a database even before its first table.
+                Exec(conn, "PRAGMA user_version = 0")
+            End Using
+        Catch ex As SqliteException
+            m_Path = Nothing
+            Throw New COMException(ex.Message, ex)
+        End Try
         Return ConnectString
     End Function
 

@@ -184,6 +184,8 @@ Namespace Global.System.Data.OleDb
             End SyncLock
             Dim stmt As JetStatement = Build(jetSql)
             SyncLock m_Cache
+                ' Texts built with values in them would grow the cache without end.
+                If m_Cache.Count >= 2000 Then m_Cache.Clear()
                 m_Cache(jetSql) = stmt
             End SyncLock
             Return stmt
