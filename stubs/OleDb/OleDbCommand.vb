@@ -12,7 +12,6 @@ Namespace Global.System.Data.OleDb
 
     Public NotInheritable Class OleDbCommand
         Inherits DbCommand
-        Implements ICloneable
 
         Private m_CommandText As String = String.Empty
         Private m_CommandType As CommandType = CommandType.Text
@@ -152,18 +151,6 @@ Namespace Global.System.Data.OleDb
         Public Overrides Sub Prepare()
             Statement()
         End Sub
-
-        Public Function Clone() As Object Implements ICloneable.Clone
-            Dim c As New OleDbCommand(m_CommandText, m_Connection, m_Transaction)
-            c.m_CommandType = m_CommandType
-            c.m_Timeout = m_Timeout
-            c.m_UpdatedRowSource = m_UpdatedRowSource
-            c.m_DesignTimeVisible = m_DesignTimeVisible
-            For Each p As OleDbParameter In m_Parameters
-                c.m_Parameters.Add(DirectCast(p.Clone(), OleDbParameter))
-            Next
-            Return c
-        End Function
 
 #Region "Execution"
         Public Overrides Function ExecuteNonQuery() As Integer

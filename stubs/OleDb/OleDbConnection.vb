@@ -15,7 +15,6 @@ Namespace Global.System.Data.OleDb
 
     Public NotInheritable Class OleDbConnection
         Inherits DbConnection
-        Implements ICloneable
 
         Private m_ConnectionString As String = String.Empty
         Private m_State As ConnectionState = ConnectionState.Closed
@@ -43,14 +42,6 @@ Namespace Global.System.Data.OleDb
             End Set
         End Property
 
-        Public Overrides ReadOnly Property ConnectionTimeout() As Integer
-            Get
-                Dim value As String = Setting("Connect Timeout")
-                If value Is Nothing Then Return 15
-                Return Integer.Parse(value, CultureInfo.InvariantCulture)
-            End Get
-        End Property
-
         Public Overrides ReadOnly Property Database() As String
             Get
                 Return String.Empty
@@ -61,12 +52,6 @@ Namespace Global.System.Data.OleDb
         Public Overrides ReadOnly Property DataSource() As String
             Get
                 Return If(Setting("Data Source"), String.Empty)
-            End Get
-        End Property
-
-        Public ReadOnly Property Provider() As String
-            Get
-                Return If(Setting("Provider"), String.Empty)
             End Get
         End Property
 
@@ -205,9 +190,6 @@ Namespace Global.System.Data.OleDb
             End Using
         End Sub
 
-        Public Function Clone() As Object Implements ICloneable.Clone
-            Return New OleDbConnection(m_ConnectionString)
-        End Function
 #End Region
 
 #Region "Schema"

@@ -13,7 +13,6 @@ Namespace Global.System.Data.OleDb
 
     Public NotInheritable Class OleDbParameter
         Inherits DbParameter
-        Implements ICloneable
 
         Private m_Name As String = String.Empty
         Private m_OleDbType As OleDbType = OleDbType.VarWChar
@@ -25,8 +24,6 @@ Namespace Global.System.Data.OleDb
         Private m_Direction As ParameterDirection = ParameterDirection.Input
         Private m_IsNullable As Boolean
         Private m_Value As Object
-        Private m_Precision As Byte
-        Private m_Scale As Byte
 
         Public Sub New()
         End Sub
@@ -125,10 +122,6 @@ Namespace Global.System.Data.OleDb
             m_OleDbType = OleDbType.VarWChar
         End Sub
 
-        Public Sub ResetOleDbType()
-            ResetDbType()
-        End Sub
-
         Public Overrides Property Direction() As ParameterDirection
             Get
                 Return m_Direction
@@ -153,24 +146,6 @@ Namespace Global.System.Data.OleDb
             End Get
             Set(ByVal value As Integer)
                 m_Size = value
-            End Set
-        End Property
-
-        Public Shadows Property Precision() As Byte
-            Get
-                Return m_Precision
-            End Get
-            Set(ByVal value As Byte)
-                m_Precision = value
-            End Set
-        End Property
-
-        Public Shadows Property Scale() As Byte
-            Get
-                Return m_Scale
-            End Get
-            Set(ByVal value As Byte)
-                m_Scale = value
             End Set
         End Property
 
@@ -213,21 +188,6 @@ Namespace Global.System.Data.OleDb
 
         Public Overrides Function ToString() As String
             Return m_Name
-        End Function
-
-        Public Function Clone() As Object Implements ICloneable.Clone
-            Dim p As New OleDbParameter(m_Name, m_Value)
-            p.m_OleDbType = m_OleDbType
-            p.m_TypeSet = m_TypeSet
-            p.m_Size = m_Size
-            p.m_SourceColumn = m_SourceColumn
-            p.m_SourceVersion = m_SourceVersion
-            p.m_SourceColumnNullMapping = m_SourceColumnNullMapping
-            p.m_Direction = m_Direction
-            p.m_IsNullable = m_IsNullable
-            p.m_Precision = m_Precision
-            p.m_Scale = m_Scale
-            Return p
         End Function
 
         Private Shared Function InferType(ByVal value As Object) As OleDbType
