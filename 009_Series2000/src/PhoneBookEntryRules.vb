@@ -1,6 +1,6 @@
 Option Explicit On 
 Option Strict On
-Imports Series2000.BLL.PhoneBookEntry
+Imports BLL.PhoneBookEntry
 Imports SharedConstants.Constants
 
 ''' <summary>

@@ -9,7 +9,7 @@ Imports System.Data.OleDb
 
 Imports Series2000.CoreBLL
 Imports Series2000.Gui.Grid
-Imports Series2000.BLL
+Imports BLL
 Imports ALE.Library
 
 Namespace Gui.FormsNative

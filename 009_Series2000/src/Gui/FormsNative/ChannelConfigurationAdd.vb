@@ -1,10 +1,10 @@
-Imports Series2000.BLL.Channel
-Imports Series2000.SharedConstants.Constants
-Imports Series2000.BLL
-Imports Series2000.BLL.ChannelLabel
-Imports Series2000.BLL.ScanTable
-Imports Series2000.BLL.ScanTableLabel
-Imports Series2000.BLL.Transceiver
+Imports BLL.Channel
+Imports SharedConstants.Constants
+Imports BLL
+Imports BLL.ChannelLabel
+Imports BLL.ScanTable
+Imports BLL.ScanTableLabel
+Imports BLL.Transceiver
 Imports Series2000.TransceiverAppConfig
 Imports Series2000.Gui
 Imports System.ComponentModel

@@ -1,6 +1,6 @@
-Imports Series2000.SharedConstants.Constants
-Imports Series2000.Gui.FormsNative.GuiEnumerations
-Imports Series2000.BLL.ChannelLabel
+Imports SharedConstants.Constants
+Imports Series2000.GuiEnumerations
+Imports BLL.ChannelLabel
 
 Namespace Gui.FormsNative
     Partial Public Class ChannelLabelAdd

@@ -1,4 +1,4 @@
-Imports Series2000.Gui.FormsNative.GuiEnumerations
+Imports Series2000.GuiEnumerations
 
 Namespace Gui.FormsNative
     Partial Public Class CommunicationsPasswordPrompt

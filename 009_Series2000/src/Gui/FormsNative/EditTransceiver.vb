@@ -1,13 +1,13 @@
-Imports Series2000.BLL.Transceiver
-Imports Series2000.BLL.SelfId
+Imports BLL.Transceiver
+Imports BLL.SelfId
 Imports System.ComponentModel
 Imports System.Data.OleDb
 Imports Series2000.Gui
-Imports Series2000.BLL
-Imports Series2000.DAL
+Imports BLL
+Imports DAL
 Imports Series2000.DBConfig
 Imports System.Data.Common
-Imports Series2000.Tools
+Imports Tools
 Imports Series2000.Gui.CustomDataGrid
 
 Namespace Gui.FormsNative

@@ -1,8 +1,8 @@
 #Region " Imports "
 
-Imports Series2000.BLL
-Imports Series2000.BLL.IdBookEntry
-Imports Series2000.BLL.SelfId
+Imports BLL
+Imports BLL.IdBookEntry
+Imports BLL.SelfId
 
 #End Region
 

@@ -1,4 +1,4 @@
-Imports Series2000.BLL
+Imports BLL
 Imports System.ComponentModel
 Imports CustomDataGrid
 Imports ALE.ComCtl

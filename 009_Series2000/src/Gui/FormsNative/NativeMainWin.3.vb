@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports BLL = BusinessLogicLayer
+Imports BusinessLogicLayer = BLL
 Imports CustomDataGrid
 Imports Comms
 Imports SeriesSoftware.ALE

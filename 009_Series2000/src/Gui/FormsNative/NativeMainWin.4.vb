@@ -10,10 +10,10 @@ Imports System.Globalization
 Imports ALEGui
 Imports Microsoft.Win32
 
-Imports Series2000.BLL.ClientDataSet
-Imports Series2000.BLL.Transceiver
-Imports Series2000.BLL
-Imports Series2000.Comms
+Imports BLL.ClientDataSet
+Imports BLL.Transceiver
+Imports BLL
+Imports Comms
 Imports Series2000.Gui.Datagrid
 Imports Series2000.Gui.Datagrid.Column
 
@@ -532,7 +532,7 @@ Partial Public Class NativeMainWin
     ''' <summary>
     ''' Firmware update and unlock are enabled only while the active device is infrared.
     ''' </summary>
-    Private Sub ComDevice_DeviceChanged(ByVal Sender As Object, ByVal ActiveComDevice As Series2000.Comms.ComDeviceType)
+    Private Sub ComDevice_DeviceChanged(ByVal Sender As Object, ByVal ActiveComDevice As Comms.ComDeviceType)
         If ActiveComDevice = ComDeviceType.Infrared Then
             Me.MenuItemTransceiverUpdateFirmware.Enabled = True
             Me.MenuItemTransceiverUnlock.Enabled = True

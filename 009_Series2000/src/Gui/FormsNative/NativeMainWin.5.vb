@@ -1,11 +1,11 @@
 Imports System.Runtime.InteropServices
 Imports System.ComponentModel
-Imports Series2000.BLL
+Imports BLL
 Imports Series2000.Gui.WorkerThread
 Imports Series2000.DB
-Imports Series2000.Comms
+Imports Comms
 Imports Series2000.Util
-Imports Series2000.BLL.Transceiver
+Imports BLL.Transceiver
 Imports Series2000.ALE
 Imports ALEGui.ALEConfig
 Imports Series2000.Gui

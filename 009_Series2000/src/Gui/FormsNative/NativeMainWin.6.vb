@@ -1,10 +1,11 @@
 Imports System.Windows.Forms
 Imports Series2000.Gui.FormsNative.TabControls
+Imports Background
 Imports System.Threading
-Imports Series2000.BLL.Transceiver
+Imports BLL.Transceiver
 Imports Series2000.Gui.WorkerThread
-Imports Series2000.Comms
-Imports Series2000.BLL.TransceiverParameters
+Imports Comms
+Imports BLL.TransceiverParameters
 Imports Series2000.Constants
 
 Namespace Gui.FormsNative
@@ -458,13 +459,13 @@ Namespace Gui.FormsNative
 
             Public Event TaskFinished(ByVal sender As Object, ByVal Cancelled As Boolean)
 
-            Private m_Transceiver As Series2000.BLL.Transceiver.TransceiverInfo
+            Private m_Transceiver As BLL.Transceiver.TransceiverInfo
             Private m_TaskCompletedSuccessfully As Boolean = False
             Private m_OpenTransceiverPackActive As Boolean = False
             Private m_Controller As Background.Controller
             Private m_OpenTransceiverPackWorker As Gui.WorkerThread.OpenTransceiverPackWorker
 
-            Public Sub New(ByVal Transceiver As Series2000.BLL.Transceiver.TransceiverInfo)
+            Public Sub New(ByVal Transceiver As BLL.Transceiver.TransceiverInfo)
                 MyBase.New()
 
                 m_Transceiver = Transceiver
@@ -595,15 +596,15 @@ Namespace Gui.FormsNative
 
             Public Event TaskFinished(ByVal sender As Object, ByVal Cancelled As Boolean)
 
-            Private m_Transceiver As Series2000.BLL.Transceiver.TransceiverInfo
-            Private m_NewTransceiver As Series2000.BLL.Transceiver.TransceiverInfo
+            Private m_Transceiver As BLL.Transceiver.TransceiverInfo
+            Private m_NewTransceiver As BLL.Transceiver.TransceiverInfo
 
             Private m_CopyTransceiverActive As Boolean = False
             Private m_Controller As Background.Controller
             Private m_CopyTransceiverWorker As Gui.WorkerThread.CopyTransceiverWorker
 
-            Public Sub New(ByVal Transceiver As Series2000.BLL.Transceiver.TransceiverInfo, _
-                           ByVal TransceiverCollection As Series2000.BLL.Transceiver.TransceiverInfoCollection)
+            Public Sub New(ByVal Transceiver As BLL.Transceiver.TransceiverInfo, _
+                           ByVal TransceiverCollection As BLL.Transceiver.TransceiverInfoCollection)
                 MyBase.New()
 
                 m_Transceiver = Transceiver
@@ -706,7 +707,7 @@ Namespace Gui.FormsNative
             ''' Holds the entry created in New. After Failed it refers to a deleted entry, so check
             ''' for DialogResult Abort before using it.
             ''' </summary>
-            ReadOnly Property TransceiverCreated() As Series2000.BLL.Transceiver.TransceiverInfo
+            ReadOnly Property TransceiverCreated() As BLL.Transceiver.TransceiverInfo
                 Get
                     Return m_NewTransceiver
                 End Get
@@ -733,13 +734,13 @@ Namespace Gui.FormsNative
             Private m_Controller As Controller
             Private m_ConvertTransceiverWorker As Gui.WorkerThread.ConvertTransceiverWorker
             Private m_SourceConnectionString As String
-            Private m_TargetTransceiver As Series2000.BLL.Transceiver.TransceiverInfo
+            Private m_TargetTransceiver As BLL.Transceiver.TransceiverInfo
             Private m_ClientID As Integer
             ''' <summary>
             ''' Only the object reference passed in is kept. A later reassignment of the caller's
             ''' variable is not seen by the worker.
             ''' </summary>
-            Public Sub New(ByVal SourceConnectionString As String, ByVal Title As String, ByRef TargetTransceiver As Series2000.BLL.Transceiver.TransceiverInfo, ByVal ClientID As Integer)
+            Public Sub New(ByVal SourceConnectionString As String, ByVal Title As String, ByRef TargetTransceiver As BLL.Transceiver.TransceiverInfo, ByVal ClientID As Integer)
 
                 MyBase.New()
                 m_SourceConnectionString = SourceConnectionString

@@ -1,9 +1,9 @@
 Imports System.ComponentModel
 Imports System.Resources
-Imports Series2000.Tools
-Imports Series2000.BLL.Transceiver
-Imports Series2000.BLL
-Imports Series2000.BLL.SelfId
+Imports Tools
+Imports BLL.Transceiver
+Imports BLL
+Imports BLL.SelfId
 
 Namespace Gui.FormsNative
     Public Class SelfIDBookAdd

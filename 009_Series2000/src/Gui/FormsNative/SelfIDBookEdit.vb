@@ -1,6 +1,6 @@
 #Region "Imports Statements"
 
-Imports Series2000.BLL.SelfId
+Imports BLL.SelfId
 
 
 #End Region

@@ -4,9 +4,9 @@ Imports ALE.Database
 Imports Symbol.Radio
 Imports Symbol.Radio.InfoBase
 Imports Series2000.Constants
-Imports Series2000.BLL
-Imports Series2000.DAL
-Imports Series2000.Tools
+Imports BLL
+Imports DAL
+Imports Tools
 
 
 Namespace Gui.FormsNative

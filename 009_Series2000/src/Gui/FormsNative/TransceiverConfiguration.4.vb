@@ -1,4 +1,3 @@
-Imports Series2000.SharedConstants
 Imports SharedConstants
 Imports SystemConfiguration
 Imports Series2000.Business

@@ -1,9 +1,9 @@
 Imports System.Windows.Forms
 Imports System.Drawing
 Imports Series2000.Configuration.FileUtilities
-Imports Series2000.Tools
+Imports Tools
 Imports SharedConstants.Constants
-Imports Series2000.BLL
+Imports BLL
 Imports Series2000.Tree.ChannelsListTree
 Imports ALE.ComController
 Imports System.Collections.Generic

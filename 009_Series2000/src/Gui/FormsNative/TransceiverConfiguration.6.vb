@@ -1,5 +1,5 @@
 Imports Series2000.GuiEnumerations
-Imports Series2000.SharedConstants
+Imports SharedConstants
 Imports Series2000.DatabaseConfiguration
 Imports Series2000.GuiTools
 

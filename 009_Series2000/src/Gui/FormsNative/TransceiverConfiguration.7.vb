@@ -3,10 +3,10 @@
 Imports Series2000.Gui.Datagrid.Column
 Imports Series2000.Constants
 Imports Series2000.Gui.Utilities
-Imports Series2000.Comms
-Imports Series2000.Comms.TranEventArgs
+Imports Comms
+Imports Comms.TranEventArgs
 Imports System.ComponentModel
-Imports Series2000.Firmware.BLL
+Imports BLL
 #End Region
 
 Namespace Gui.FormsNative
@@ -472,37 +472,37 @@ Partial Public Class TransceiverConfiguration
         Select Case TrkBrScanRate.Value
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = Firmware.BLL.TransceiverSettings.ScanRateEnum.a200mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a200mseconds
                 'Set the screen text
                 lblScanRate.Text = "200ms"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = Firmware.BLL.TransceiverSettings.ScanRateEnum.a500mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a500mseconds
                 'Set the screen text
                 lblScanRate.Text = "500ms"
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = Firmware.BLL.TransceiverSettings.ScanRateEnum.a700mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a700mseconds
                 'Set the screen text
                 lblScanRate.Text = "700ms"
             Case 3
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = Firmware.BLL.TransceiverSettings.ScanRateEnum.a1000mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a1000mseconds
                 'Set the screen text
                 lblScanRate.Text = "1000ms"
             Case 4
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = Firmware.BLL.TransceiverSettings.ScanRateEnum.a1500mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a1500mseconds
                 'Set the screen text
                 lblScanRate.Text = "1500ms"
             Case 5
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = Firmware.BLL.TransceiverSettings.ScanRateEnum.a2000mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a2000mseconds
                 'Set the screen text
                 lblScanRate.Text = "2000ms"
             Case 6
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = Firmware.BLL.TransceiverSettings.ScanRateEnum.a5000mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a5000mseconds
                 'Set the screen text
                 lblScanRate.Text = "5000ms"
 
@@ -568,47 +568,47 @@ Partial Public Class TransceiverConfiguration
         Select Case TrkBrScanResume.Value
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = Firmware.BLL.TransceiverSettings.ScanResumeEnum.Off
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.Off
                 'Set the screen text
                 lblScanResume.Text = "Off"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = Firmware.BLL.TransceiverSettings.ScanResumeEnum.a1min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a1min
                 'Set the screen text
                 lblScanResume.Text = "1 min"
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = Firmware.BLL.TransceiverSettings.ScanResumeEnum.a2min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a2min
                 'Set the screen text
                 lblScanResume.Text = "2 min"
             Case 3
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = Firmware.BLL.TransceiverSettings.ScanResumeEnum.a3min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a3min
                 'Set the screen text
                 lblScanResume.Text = "3 min"
             Case 4
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = Firmware.BLL.TransceiverSettings.ScanResumeEnum.a5min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a5min
                 'Set the screen text
                 lblScanResume.Text = "5 min"
             Case 5
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = Firmware.BLL.TransceiverSettings.ScanResumeEnum.a10min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a10min
                 'Set the screen text
                 lblScanResume.Text = "10 min"
             Case 6
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = Firmware.BLL.TransceiverSettings.ScanResumeEnum.a15min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a15min
                 'Set the screen text
                 lblScanResume.Text = "15 min"
             Case 7
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = Firmware.BLL.TransceiverSettings.ScanResumeEnum.a20min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a20min
                 'Set the screen text
                 lblScanResume.Text = "20 min"
             Case 8
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = Firmware.BLL.TransceiverSettings.ScanResumeEnum.a30min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a30min
                 'Set the screen text
                 lblScanResume.Text = "30 min"
         End Select
@@ -672,22 +672,22 @@ Partial Public Class TransceiverConfiguration
             ' Position 0 fixes the clarifier. Positions 1 to 3 limit it to 50 Hz, 150 Hz or 1 kHz.
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.ClarifyLimit = Firmware.BLL.TransceiverSettings.ClarifyLimitEnum.FixedClarifier
+                transceiverSettings.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.FixedClarifier
                 'Set the screen text
                 lblClarifierLimit.Text = "Fixed Clarifer"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.ClarifyLimit = Firmware.BLL.TransceiverSettings.ClarifyLimitEnum.a50Hz
+                transceiverSettings.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.a50Hz
                 'Set the screen text
                 lblClarifierLimit.Text = "Limit To 50 hz"
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.ClarifyLimit = Firmware.BLL.TransceiverSettings.ClarifyLimitEnum.a150Hz
+                transceiverSettings.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.a150Hz
                 'Set the screen text
                 lblClarifierLimit.Text = "Limit To 150 hz"
             Case 3
                 'Set the value in the lookup
-                transceiverSettings.ClarifyLimit = Firmware.BLL.TransceiverSettings.ClarifyLimitEnum.a1000Hz
+                transceiverSettings.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.a1000Hz
                 'Set the screen text
                 lblClarifierLimit.Text = "Limit To 1 kHz"
         End Select
@@ -715,27 +715,27 @@ Partial Public Class TransceiverConfiguration
         Select Case TrkBrAudioBandwidth.Value
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.AudioBW = Firmware.BLL.TransceiverSettings.AudioBWEnum.a1_5Khz
+                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum.a1_5Khz
                 'Set the screen text
                 lblAudioBandwidth.Text = "1.5 kHz"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.AudioBW = Firmware.BLL.TransceiverSettings.AudioBWEnum.a2_0Khz
+                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum.a2_0Khz
                 'Set the screen text
                 lblAudioBandwidth.Text = "2.0 kHz"
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.AudioBW = Firmware.BLL.TransceiverSettings.AudioBWEnum.a2_5Khz
+                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum.a2_5Khz
                 'Set the screen text
                 lblAudioBandwidth.Text = "2.5 kHz"
             Case 3
                 'Set the value in the lookup
-                transceiverSettings.AudioBW = Firmware.BLL.TransceiverSettings.AudioBWEnum.a3_0Khz
+                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum.a3_0Khz
                 'Set the screen text
                 lblAudioBandwidth.Text = "3.0 kHz"
             Case Else
                 'Set the value in the lookup
-                transceiverSettings.AudioBW = Firmware.BLL.TransceiverSettings.AudioBWEnum.a1_5Khz
+                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum.a1_5Khz
                 'Set the screen text
                 lblAudioBandwidth.Text = "1.5 kHz"
         End Select
@@ -762,32 +762,32 @@ Partial Public Class TransceiverConfiguration
         Select Case TrkBrLineOutLevel.Value
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.LineOutLevel = Firmware.BLL.TransceiverSettings.LineOutLevelEnum.Neg6
+                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Neg6
                 'Set the screen text
                 lblLineOutLevel.Text = "-6 dBm"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.LineOutLevel = Firmware.BLL.TransceiverSettings.LineOutLevelEnum.Neg3
+                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Neg3
                 'Set the screen text
                 lblLineOutLevel.Text = "-3 dBm"
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.LineOutLevel = Firmware.BLL.TransceiverSettings.LineOutLevelEnum.Zero
+                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Zero
                 'Set the screen text
                 lblLineOutLevel.Text = "0 dBm"
             Case 3
                 'Set the value in the lookup
-                transceiverSettings.LineOutLevel = Firmware.BLL.TransceiverSettings.LineOutLevelEnum.Plus3
+                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Plus3
                 'Set the screen text
                 lblLineOutLevel.Text = "+3 dBm"
             Case 4
                 'Set the value in the lookup
-                transceiverSettings.LineOutLevel = Firmware.BLL.TransceiverSettings.LineOutLevelEnum.Plus6
+                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Plus6
                 'Set the screen text
                 lblLineOutLevel.Text = "+6 dBm"
             Case 5
                 'Set the value in the lookup
-                transceiverSettings.LineOutLevel = Firmware.BLL.TransceiverSettings.LineOutLevelEnum.Plus9
+                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Plus9
                 'Set the screen text
                 lblLineOutLevel.Text = "+9 dBm"
         End Select
@@ -814,27 +814,27 @@ Partial Public Class TransceiverConfiguration
         Select Case TrkBrLineInLevel.Value
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.LineInLevel = Firmware.BLL.TransceiverSettings.LineInLevelEnum.Neg24
+                transceiverSettings.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Neg24
                 'Set the screen text
                 lblLineInLevel.Text = "-24 dBm"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.LineInLevel = Firmware.BLL.TransceiverSettings.LineInLevelEnum.Neg18
+                transceiverSettings.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Neg18
                 'Set the screen text
                 lblLineInLevel.Text = "-18 dBm"
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.LineInLevel = Firmware.BLL.TransceiverSettings.LineInLevelEnum.Neg12
+                transceiverSettings.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Neg12
                 'Set the screen text
                 lblLineInLevel.Text = "-12 dBm"
             Case 3
                 'Set the value in the lookup
-                transceiverSettings.LineInLevel = Firmware.BLL.TransceiverSettings.LineInLevelEnum.Neg6
+                transceiverSettings.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Neg6
                 'Set the screen text
                 lblLineInLevel.Text = "-6 dBm"
             Case 4
                 'Set the value in the lookup
-                transceiverSettings.LineInLevel = Firmware.BLL.TransceiverSettings.LineInLevelEnum.Zero
+                transceiverSettings.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Zero
                 'Set the screen text
                 lblLineInLevel.Text = "0 dBm"
         End Select
@@ -862,13 +862,13 @@ Partial Public Class TransceiverConfiguration
         Select Case TrkBrTransmitPower.Value
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.TXPower = Firmware.BLL.TransceiverSettings.TxPowerEnum.Low
+                transceiverSettings.TXPower = BLL.TransceiverSettings.TxPowerEnum.Low
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.TXPower = Firmware.BLL.TransceiverSettings.TxPowerEnum.Medium
+                transceiverSettings.TXPower = BLL.TransceiverSettings.TxPowerEnum.Medium
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.TXPower = Firmware.BLL.TransceiverSettings.TxPowerEnum.High
+                transceiverSettings.TXPower = BLL.TransceiverSettings.TxPowerEnum.High
         End Select
 
         'Set the screen text
@@ -939,17 +939,17 @@ Partial Public Class TransceiverConfiguration
         Select Case TrkBrBacklightLevel.Value
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.BackLightLevel = Firmware.BLL.TransceiverSettings.BacklightLevelEnum.Low
+                transceiverSettings.BackLightLevel = BLL.TransceiverSettings.BacklightLevelEnum.Low
                 'Set the screen text
                 lblBacklightLevel.Text = "Low"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.BackLightLevel = Firmware.BLL.TransceiverSettings.BacklightLevelEnum.Med
+                transceiverSettings.BackLightLevel = BLL.TransceiverSettings.BacklightLevelEnum.Med
                 'Set the screen text
                 lblBacklightLevel.Text = "Medium"
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.BackLightLevel = Firmware.BLL.TransceiverSettings.BacklightLevelEnum.High
+                transceiverSettings.BackLightLevel = BLL.TransceiverSettings.BacklightLevelEnum.High
                 'Set the screen text
                 lblBacklightLevel.Text = "High"
         End Select
@@ -976,25 +976,25 @@ Partial Public Class TransceiverConfiguration
         Select Case TrkBrBacklightTimeout.Value
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.BackLightTimeout = Firmware.BLL.TransceiverSettings.BacklightTimeoutEnum.Off
+                transceiverSettings.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.Off
                 'Set the screen text
                 lblBacklightTimeout.Text = "Off"
 
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.BackLightTimeout = Firmware.BLL.TransceiverSettings.BacklightTimeoutEnum.Short
+                transceiverSettings.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.Short
                 'Set the screen text
                 lblBacklightTimeout.Text = "Short"
 
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.BackLightTimeout = Firmware.BLL.TransceiverSettings.BacklightTimeoutEnum.Long
+                transceiverSettings.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.Long
                 'Set the screen text
                 lblBacklightTimeout.Text = "Long"
 
             Case 3
                 'Set the value in the lookup
-                transceiverSettings.BackLightTimeout = Firmware.BLL.TransceiverSettings.BacklightTimeoutEnum.AlwaysOn
+                transceiverSettings.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.AlwaysOn
                 'Set the screen text
                 lblBacklightTimeout.Text = "Always On"
 
@@ -1024,15 +1024,15 @@ Partial Public Class TransceiverConfiguration
         ' every mapping after that point. An index of -1 or above 4 changes nothing.
         Select Case cboAntennaType.SelectedIndex
             Case 0
-                transceiverSettings.AntennaType = Firmware.BLL.TransceiverSettings.AntennaTypeEnum.HiF0
+                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.HiF0
             Case 1
-                transceiverSettings.AntennaType = Firmware.BLL.TransceiverSettings.AntennaTypeEnum.LoF1
+                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.LoF1
             Case 2
-                transceiverSettings.AntennaType = Firmware.BLL.TransceiverSettings.AntennaTypeEnum.CampBase
+                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.CampBase
             Case 3
-                transceiverSettings.AntennaType = Firmware.BLL.TransceiverSettings.AntennaTypeEnum.AirborneSpecial
+                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.AirborneSpecial
             Case 4
-                transceiverSettings.AntennaType = Firmware.BLL.TransceiverSettings.AntennaTypeEnum.SelectedLoF7
+                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.SelectedLoF7
         End Select
 
     End Sub
@@ -1057,9 +1057,9 @@ Partial Public Class TransceiverConfiguration
         ' unchanged.
         Select Case cboSecurityLevel.SelectedIndex
             Case 0
-                transceiverSettings.SecurityLevel = Firmware.BLL.TransceiverSettings.SecurityLevelEnum.Base
+                transceiverSettings.SecurityLevel = BLL.TransceiverSettings.SecurityLevelEnum.Base
             Case 1
-                transceiverSettings.SecurityLevel = Firmware.BLL.TransceiverSettings.SecurityLevelEnum.Mil
+                transceiverSettings.SecurityLevel = BLL.TransceiverSettings.SecurityLevelEnum.Mil
         End Select
 
     End Sub

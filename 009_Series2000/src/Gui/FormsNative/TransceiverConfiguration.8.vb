@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Imports Series2000.BLL
+Imports BLL
 
 Namespace Gui.FormsNative
 Partial Public Class TransceiverConfiguration
@@ -701,15 +701,15 @@ Partial Public Class TransceiverConfiguration
   End Sub
 
   Private Sub radBeepLevelOff_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radBeepLevelOff.CheckedChanged
-    m_Transceiver.TransceiverSettings(0).BeepState = Series2000.BLL.TransceiverSettings.BeepStateEnum.Off
+    m_Transceiver.TransceiverSettings(0).BeepState = BLL.TransceiverSettings.BeepStateEnum.Off
   End Sub
 
   Private Sub radBeepLevelLow_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radBeepLevelLow.CheckedChanged
-    m_Transceiver.TransceiverSettings(0).BeepState = Series2000.BLL.TransceiverSettings.BeepStateEnum.Low
+    m_Transceiver.TransceiverSettings(0).BeepState = BLL.TransceiverSettings.BeepStateEnum.Low
   End Sub
 
   Private Sub radBeepLevelHigh_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radBeepLevelHigh.CheckedChanged
-    m_Transceiver.TransceiverSettings(0).BeepState = Series2000.BLL.TransceiverSettings.BeepStateEnum.High
+    m_Transceiver.TransceiverSettings(0).BeepState = BLL.TransceiverSettings.BeepStateEnum.High
   End Sub
 
   Private Sub radRxConfigIntAudio_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radRxConfigIntAudio.CheckedChanged

@@ -1,9 +1,9 @@
 #Region " Imports "
 
 
-Imports Series2000.BLL
+Imports BLL
 Imports Series2000.Constants
-Imports Series2000.SharedConstants
+Imports SharedConstants
 Imports Series2000.DB
 Imports Series2000.Gui.FormsNative
 

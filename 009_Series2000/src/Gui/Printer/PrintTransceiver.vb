@@ -1,7 +1,7 @@
 Imports System.Drawing.Printing
-Imports Series2000.SharedConstants
-Imports Series2000.BLL
-Imports Series2000.DatabaseConfig
+Imports SharedConstants
+Imports BLL
+Imports DatabaseConfig
 
 Namespace Gui.Printer
 

@@ -1,5 +1,5 @@
 Imports System.Data.OleDb
-Imports Series2000.BLL
+Imports BLL
 
 Namespace Gui.WorkerThread
     ''' <summary>

@@ -1,4 +1,4 @@
-Imports Series2000.Background
+Imports Background
 
 Namespace Gui.WorkerThread
 ''' <summary>

@@ -1,7 +1,7 @@
 Imports DatabaseConfig
 
 Imports System.Data.OleDb
-Imports Series2000.Background
+Imports Background
 
 Namespace Gui.WorkerThread
 ''' <summary>

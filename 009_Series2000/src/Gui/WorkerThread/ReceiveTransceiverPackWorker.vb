@@ -1,11 +1,11 @@
 Imports Comms
-Imports Series2000.BLL
-Imports Series2000.BLL.NumberConversion
-Imports Series2000.Gui.Background
-Imports Series2000.ALEFillObjects
+Imports BLL
+Imports BLL.NumberConversion
+Imports Background
+Imports ALEFillObjects
 Imports Series2000.ALEFillControl.Methods
 Imports Series2000.ALEFillControl.Exceptions
-Imports Series2000.SharedConstants.Constants
+Imports SharedConstants.Constants
 
 Namespace Gui.WorkerThread
 

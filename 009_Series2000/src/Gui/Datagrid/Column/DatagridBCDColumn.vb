@@ -1,4 +1,4 @@
-Imports Series2000.BLL.Channel
+Imports BLL.Channel
 Namespace Gui.Datagrid.Column
 ''' <summary>
 ''' Holds a Long value. An empty cell is DBNull, and it is shown blank.

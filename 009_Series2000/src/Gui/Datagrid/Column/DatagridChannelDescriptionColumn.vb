@@ -1,4 +1,4 @@
-Imports Series2000.BLL.ChannelLabel
+Imports BLL.ChannelLabel
 Namespace Gui.Datagrid.Column
 ''' <summary>
 ''' The cell stores a channel number. The grid shows that channel's label from the collection passed

@@ -1,4 +1,4 @@
-Imports Series2000.BLL.Channel
+Imports BLL.Channel
 Namespace Gui.Datagrid.Column
 ''' <summary>
 ''' Stores the mode as an integer from 0 to 4 and shows its name: USB, LSB, AM, CW or AFSK.

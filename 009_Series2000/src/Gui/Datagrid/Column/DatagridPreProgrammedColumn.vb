@@ -1,4 +1,4 @@
-Imports Series2000.BLL
+Imports BLL
 Namespace Gui.Datagrid.Column
 ''' <summary>
 ''' Shows a stored Boolean as "Yes" or "No". An empty cell (DBNull) is shown blank.

@@ -1,4 +1,4 @@
-Imports Series2000.BLL
+Imports BLL
 
 Namespace Gui.Datagrid.Column
 ''' <summary>

@@ -1,4 +1,4 @@
-Imports Series2000.BLL.SelfId
+Imports BLL.SelfId
 Namespace Gui.Datagrid.Column
 Public Class DatagridSelfIDSelcallColumn
     Inherits System.Windows.Forms.DataGridTextBoxColumn

@@ -1,4 +1,4 @@
-Imports Series2000.BLL.Channel
+Imports BLL.Channel
 Namespace Gui.Datagrid.Column
 Public Class DatagridTxPowerColumn
     Inherits System.Windows.Forms.DataGridTextBoxColumn
