@@ -56,7 +56,7 @@ Public Class ScanTableFactory
 
         'Hook in the ScanTableChanged event to
         'update the return collection accordingly.
-        AddHandler m_ScanTableCollection.ScanTableChanged, AddressOf stl.ScanTableChanged
+        AddHandler m_ScanTableCollection.ScanTableChangedEvent, AddressOf stl.ScanTableChanged
 
         ' Each call attaches one more handler. The collection's event keeps a reference to
         ' every list handed out, and that list keeps updating for as long as the collection
@@ -89,7 +89,7 @@ Public Class ScanTableFactory
 
         'Hook in the ScanTableChanged event to
         'update the return collection accordingly.
-        AddHandler m_ScanTableCollection.ScanTableChanged, AddressOf stl.ScanTableChanged
+        AddHandler m_ScanTableCollection.ScanTableChangedEvent, AddressOf stl.ScanTableChanged
 
         Return stl
     End Function

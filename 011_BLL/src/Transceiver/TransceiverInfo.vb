@@ -142,10 +142,11 @@ Namespace BLL.Transceiver
             End If
         End Sub
 
-        Public Sub GetSelfIdEntries()
+        Public Function GetSelfIdEntries() As BLL.SelfId.SelfIdInfoCollection
             m_SelfIdCollection = New BLL.SelfId.SelfIdInfoCollection(Me)
             m_SelfIdCollection.GetSelfIDEntries(Parent.ConnectionString)
-        End Sub
+            Return m_SelfIdCollection
+        End Function
 
         Public Sub GetChannelEntries()
             m_ChannelCollection = New BLL.Channel.ChannelInfoCollection(Me)

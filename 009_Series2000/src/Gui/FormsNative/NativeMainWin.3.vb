@@ -247,7 +247,7 @@ Namespace Gui.FormsNative
         End Sub
 
         Private Sub ShowEditClientDialog(ByVal Transceiver As BLL.Transceiver.TransceiverInfo)
-            Dim allTemp As BusinessLogicLayer.SelfIdEntryCollection = Transceiver.GetSelfIdEntries()
+            Dim allTemp As BusinessLogicLayer.SelfId.SelfIdInfoCollection = Transceiver.GetSelfIdEntries()
             Dim form As EditTransceiver = New EditTransceiver(Transceiver, Transceiver.SelfIDs)
             form.ShowDialog(Me)
             Me.DataGridTransceiver.UnSelect(Me.DataGridTransceiver.CurrentRowIndex) ' Workaround for grid not refreshing

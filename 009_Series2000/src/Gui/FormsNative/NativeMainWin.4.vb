@@ -16,6 +16,7 @@ Imports BLL
 Imports Comms
 Imports Series2000.Gui.Datagrid
 Imports Series2000.Gui.Datagrid.Column
+Imports DataGridTextBoxColumnReadOnly = Series2000.Gui.Datagrid.Column.DataGridTextBoxColumnReadOnly
 
 Namespace Gui.FormsNative
 Partial Public Class NativeMainWin

@@ -281,7 +281,7 @@ Partial Public Class NativeMainWin
 
         ' No prompt is shown when no password is set, and the check passes.
         If (ApplicationSettings.GetInstance().IsTransceiverCommunicationsPasswordSet()) Then
-            Dim communicationsPasswordPrompt As New Series2000.Gui.CommunicationsPasswordPrompt()
+            Dim communicationsPasswordPrompt As New Series2000.Gui.FormsNative.CommunicationsPasswordPrompt()
             communicationsPasswordPrompt.ShowDialog(Me)
             ' The result is read before Dispose, because it is not read again after the prompt is
             ' disposed.

@@ -221,7 +221,7 @@ Partial Public Class TransceiverConfiguration
 
         Dim DatagridStyle As New DataGridTableStyle
         Dim column As DataGridColumnStyle
-        Dim DG As DataGrid = DatagridSelfID
+        Dim DG As System.Windows.Forms.DataGrid = DatagridSelfID
 
         column = New DataGridTextBoxColumnReadOnly()
         column.Width = 71
@@ -251,7 +251,7 @@ Partial Public Class TransceiverConfiguration
 
 
         'Add defaults
-        CopyDefaultTableStyle(DatagridStyle)
+        DatagridUtil.CopyDefaultTableStyle(DatagridStyle)
 
         'Add in the mapping name
         DatagridStyle.MappingName = transceiver.SelfIDs.GetType().Name
@@ -281,7 +281,7 @@ Partial Public Class TransceiverConfiguration
 
         Dim DatagridStyle As New DataGridTableStyle
         Dim column As DataGridColumnStyle
-        Dim DG As DataGrid = DatagridChannel
+        Dim DG As System.Windows.Forms.DataGrid = DatagridChannel
 
         column = New DatagridBcdColumn()
         column.Width = 50
@@ -348,7 +348,7 @@ Partial Public Class TransceiverConfiguration
         DatagridStyle.GridColumnStyles.Add(column)
 
         'Add defaults
-        CopyDefaultTableStyle(DatagridStyle)
+        DatagridUtil.CopyDefaultTableStyle(DatagridStyle)
 
         'Add in the mapping name
         DatagridStyle.MappingName = transceiver.Channels.GetType().Name
@@ -376,7 +376,7 @@ Partial Public Class TransceiverConfiguration
 
         Dim DatagridStyle As New DataGridTableStyle
         Dim column As DataGridColumnStyle
-        Dim DG As DataGrid = DatagridIDBook
+        Dim DG As System.Windows.Forms.DataGrid = DatagridIDBook
 
         column = New DataGridTextBoxColumnReadOnly()
         column.Width = 92
@@ -423,7 +423,7 @@ Partial Public Class TransceiverConfiguration
         DatagridStyle.GridColumnStyles.Add(column)
 
         'Add defaults
-        CopyDefaultTableStyle(DatagridStyle)
+        DatagridUtil.CopyDefaultTableStyle(DatagridStyle)
 
         'Add in the mapping name
         DatagridStyle.MappingName = transceiver.IdBookEntries.GetType().Name

@@ -686,7 +686,7 @@ Namespace Gui.FormsNative
             ' TableStyles(0) requires each grid to have at least one table style. This code is
             ' outside the Try, so an exception here skips both the ini Save and Close. DirectCast
             ' also throws if the grid does not derive from DataGrid.
-            For Each DatagridSelfIDcolumn In DirectCast(Me.DatagridSelfID, DataGrid).TableStyles(0).GridColumnStyles
+            For Each DatagridSelfIDcolumn In DirectCast(Me.DatagridSelfID, System.Windows.Forms.DataGrid).TableStyles(0).GridColumnStyles
                 ' Widths are keyed by the grid's Name and the column's MappingName, so renaming
                 ' either orphans the saved width. For example, a column mapped as "Label" that is
                 ' 80 pixels wide in DatagridIDBook is stored against DatagridIDBook and Label with
@@ -694,15 +694,15 @@ Namespace Gui.FormsNative
                 m_ApplicationIni.SetValue(Me.DatagridSelfID.Name, DatagridSelfIDcolumn.MappingName, DatagridSelfIDcolumn.Width)
             Next
 
-            For Each DatagridChannelcolumn In DirectCast(Me.DatagridChannel, DataGrid).TableStyles(0).GridColumnStyles
+            For Each DatagridChannelcolumn In DirectCast(Me.DatagridChannel, System.Windows.Forms.DataGrid).TableStyles(0).GridColumnStyles
                 m_ApplicationIni.SetValue(Me.DatagridChannel.Name, DatagridChannelcolumn.MappingName, DatagridChannelcolumn.Width)
             Next
 
-            For Each DatagridZonescolumn In DirectCast(Me.DataGridExclusionZone, DataGrid).TableStyles(0).GridColumnStyles
+            For Each DatagridZonescolumn In DirectCast(Me.DataGridExclusionZone, System.Windows.Forms.DataGrid).TableStyles(0).GridColumnStyles
                 m_ApplicationIni.SetValue(Me.DataGridExclusionZone.Name, DatagridZonescolumn.MappingName, DatagridZonescolumn.Width)
             Next
 
-            For Each DatagridIDBookcolumn In DirectCast(Me.DatagridIDBook, DataGrid).TableStyles(0).GridColumnStyles
+            For Each DatagridIDBookcolumn In DirectCast(Me.DatagridIDBook, System.Windows.Forms.DataGrid).TableStyles(0).GridColumnStyles
                 m_ApplicationIni.SetValue(Me.DatagridIDBook.Name, DatagridIDBookcolumn.MappingName, DatagridIDBookcolumn.Width)
             Next
 
