@@ -204,10 +204,10 @@ Public Class ScanTableList
         If ScanTableNumber <> m_ScanTableNumber Then Exit Sub
 
 
-        ' Only the single channel passed with the event is touched. For REMOVE_ALL_CHANNELS
-        ' and ADD_ALL_CHANNELS, only a NOT-IN list reacts, and only with that channel.
+        ' Only the single channel passed with the event is touched. For AddedChannel and
+        ' RemovedChannel, only a NOT-IN list reacts, and only with that channel.
         Select Case (Operation)
-            Case BLL.ScanTable.ScanTableOperation.ADD_CHANNEL
+            Case BLL.ScanTable.ScanTableOperation.AddedToScanTable
                 'A channel has been added to the scantable being tracked by this collection
                 If m_Type = ScanTableTypeEnum.TYPE_CHANNELS_IN_SCANTABLE Then
                     Me.Add(channel)
@@ -217,7 +217,7 @@ Public Class ScanTableList
 
                 End If
 
-            Case BLL.ScanTable.ScanTableOperation.REMOVE_CHANNEL
+            Case BLL.ScanTable.ScanTableOperation.RemovedFromScanTable
                 'A channel was removed from the scantable being tracked by this collection
                 If m_Type = ScanTableTypeEnum.TYPE_CHANNELS_IN_SCANTABLE Then
                     Me.Remove(channel)
@@ -227,17 +227,17 @@ Public Class ScanTableList
 
                 End If
 
-            Case BLL.ScanTable.ScanTableOperation.REMOVE_ALL_CHANNELS
-                'All channels have been removed from the scantable being tracked 
-                'by this collection
+            Case BLL.ScanTable.ScanTableOperation.AddedChannel
+                'A new channel has been added to the transceiver, so it is not in
+                'the scantable being tracked by this collection
 
                 If m_Type = ScanTableTypeEnum.TYPE_CHANNELS_NOT_IN_SCANTABLE Then
                     Me.Add(channel)
                 End If
 
-            Case BLL.ScanTable.ScanTableOperation.ADD_ALL_CHANNELS
-                'All channels have been added to the scantable
-                'being tracked by this collection
+            Case BLL.ScanTable.ScanTableOperation.RemovedChannel
+                'A channel has been deleted from the transceiver, so it leaves
+                'the list of channels not in the scantable
                 If m_Type = ScanTableTypeEnum.TYPE_CHANNELS_NOT_IN_SCANTABLE Then
                     Me.Remove(channel)
                 End If

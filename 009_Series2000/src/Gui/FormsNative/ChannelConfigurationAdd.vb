@@ -104,7 +104,7 @@ Public Class ChannelConfigurationAdd
     cboPowerLevel.SelectedIndex = cboPowerLevel.Items.Count - 1
     ' The power handler ignores events while m_DataLoading is True. The model is therefore set
     ' here to match the High item selected above.
-    m_ChannelInfo.PowerSelect = BLL.Channel.PowerEnum.High_Power
+    m_ChannelInfo.PowerSelect = BLL.Channel.PowerSelectEnum.High
     InitSelcallRadioButtons()
     InitModeRadioButtons()
     InitScanTableCheckBoxes()
@@ -185,7 +185,7 @@ Public Class ChannelConfigurationAdd
       Case SelcallEnum.OEM1
         radSelcallTypeOEM1.Checked = True
         lblSelcallType.Text = "Transmit Using I.D. 2"
-      Case SelcallEnum.RFDSAlarm
+      Case SelcallEnum.RFDS_Alarm
         radSelcallTypeRFDSAlarm.Checked = True
         lblSelcallType.Text = String.Empty
     End Select
@@ -415,7 +415,7 @@ Public Class ChannelConfigurationAdd
     ' available for FixScanTableChannelIDs.
     m_ChannelInfo.Parent.Update()
     For x As Integer = 1 To ConstSCANTABLE_NUMBER()
-      m_ChannelInfo.Transceiver.ScanTables.ScanTableModified(m_ChannelInfo, x, ScanTableOperation.Modified)
+      m_ChannelInfo.Transceiver.ScanTables.ScanTableModified(m_ChannelInfo, x, ScanTableOperation.AddedChannel)
     Next
 
     ' Scan-table entries were created with the ID the channel had when the form opened
@@ -430,7 +430,7 @@ Public Class ChannelConfigurationAdd
       ' Additions are registered only after ScanTables.Update. They cover only the table numbers
       ' that ProcessScanTableCheckBoxChange actually created.
       For x As Integer = 0 To m_ScanTableEntriesAdded.Count - 1  ' Go through the list of ScanTableEntries pending to be added as they've been clicked by the user
-        .ScanTableModified(m_ChannelInfo, Integer.Parse(m_ScanTableEntriesAdded(x)), ScanTableOperation.Added) ' Register the corresponding Scan Table modification in the Delta Collection as an Addition 
+        .ScanTableModified(m_ChannelInfo, Integer.Parse(m_ScanTableEntriesAdded(x)), ScanTableOperation.AddedToScanTable) ' Register the corresponding Scan Table modification in the Delta Collection as an Addition 
       Next
     End With
 
@@ -492,7 +492,7 @@ Public Class ChannelConfigurationAdd
     lblSelcallType.Text = "Transmit Using I.D. 1"
   End Sub
   Private Sub radSelcallTypeRFDSAlarm_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radSelcallTypeRFDSAlarm.CheckedChanged
-    m_ChannelInfo.SelcallType = SelcallEnum.RFDSAlarm
+    m_ChannelInfo.SelcallType = SelcallEnum.RFDS_Alarm
     lblSelcallType.Text = String.Empty
   End Sub
   Private Sub radSelcallTypeCCIR_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radSelcallTypeCCIR.CheckedChanged
@@ -579,11 +579,11 @@ Public Class ChannelConfigurationAdd
 
     Select Case Me.cboPowerLevel.SelectedIndex
       Case 0
-        m_ChannelInfo.PowerSelect = BLL.Channel.PowerEnum.Low_Power
+        m_ChannelInfo.PowerSelect = BLL.Channel.PowerSelectEnum.Low
       Case 1
-        m_ChannelInfo.PowerSelect = BLL.Channel.PowerEnum.Medium_Power
+        m_ChannelInfo.PowerSelect = BLL.Channel.PowerSelectEnum.Medium
       Case 2
-        m_ChannelInfo.PowerSelect = BLL.Channel.PowerEnum.High_Power
+        m_ChannelInfo.PowerSelect = BLL.Channel.PowerSelectEnum.High
     End Select
 
   End Sub

@@ -421,7 +421,7 @@ Public Class ChannelConfigurationEdit
             ElseIf radSelcallTypeOEM1.Checked Then
                 SelcallType = BLL.Channel.SelcallEnum.OEM1
             ElseIf radSelcallTypeRFDSAlarm.Checked Then
-                SelcallType = BLL.Channel.SelcallEnum.RFDSAlarm
+                SelcallType = BLL.Channel.SelcallEnum.RFDS_Alarm
             Else
                 ValidationSummaryMsg += "Select a Selcall Type" & vbCrLf
             End If
@@ -533,7 +533,7 @@ Public Class ChannelConfigurationEdit
                         ' ScanTableOnlyAdds and ScanTableOnlyDeletes_ChannelRecords are parallel
                         ' lists: the same index gives the table number, stored as text, and the
                         ' channel of each new entry.
-                        .ScanTableModified(DirectCast(ScanTableOnlyDeletes_ChannelRecords(refScanTableIdx), BLL.Channel.ChannelInfo), Integer.Parse(CStr(ScanTableOnlyAdds(refScanTableIdx))), BLL.ScanTable.ScanTableOperation.InsertMode)
+                        .ScanTableModified(DirectCast(ScanTableOnlyDeletes_ChannelRecords(refScanTableIdx), BLL.Channel.ChannelInfo), Integer.Parse(CStr(ScanTableOnlyAdds(refScanTableIdx))), BLL.ScanTable.ScanTableOperation.AddedToScanTable)
                     Next
                 End With
 
@@ -983,7 +983,7 @@ Public Class ChannelConfigurationEdit
                 Case BLL.Channel.SelcallEnum.International : radSelcallTypeInternational.Select()
                 Case BLL.Channel.SelcallEnum.CCIR : radSelcallTypeCCIR.Select()
                 Case BLL.Channel.SelcallEnum.OEM1 : radSelcallTypeOEM1.Select()
-                Case BLL.Channel.SelcallEnum.RFDSAlarm : radSelcallTypeRFDSAlarm.Select()
+                Case BLL.Channel.SelcallEnum.RFDS_Alarm : radSelcallTypeRFDSAlarm.Select()
                 Case Else
                     DeactivateSelcallType()
             End Select

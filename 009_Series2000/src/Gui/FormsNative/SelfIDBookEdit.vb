@@ -109,7 +109,7 @@ Public Class SelfIDBookEdit
 
         If m_SelcallTypes_FieldActive Then
             If radSelcallTypeInternational.Checked = True Then
-                locSelfID = BLL.SelfId.SelcallEnum.Selcall
+                locSelfID = BLL.SelfId.SelcallEnum.International
             ElseIf radSelcallTypeOEM1.Checked = True Then
                 locSelfID = BLL.SelfId.SelcallEnum.Oem1
             Else

@@ -545,7 +545,7 @@ Namespace Gui.FormsNative
                 For i = 1 To SharedConstants.Constants.ConstSCANTABLE_NUMBER()
                     ' An Update is logged for every scan table number, including tables where
                     ' nothing was deleted for this channel.
-                    _channelToDelete.Transceiver.ScanTables.ScanTableModified(_channelToDelete, i, BLL.ScanTable.ScanTableOperation.Update)
+                    _channelToDelete.Transceiver.ScanTables.ScanTableModified(_channelToDelete, i, BLL.ScanTable.ScanTableOperation.RemovedChannel)
                 Next
 
                 ' Now delete the channel

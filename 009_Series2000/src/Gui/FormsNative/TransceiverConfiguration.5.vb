@@ -102,10 +102,10 @@ Namespace Gui.FormsNative
                 ' The stored mute state is selected even when its button was just disabled, so a
                 ' disabled button can still show as the chosen state.
                 Select Case .MuteState
-                    Case TransceiverSettings.MuteStateEnum.None : radMuteStateNone.Checked = True
-                    Case TransceiverSettings.MuteStateEnum.Selcall : radMuteStateSelcallMute.Checked = True
-                    Case TransceiverSettings.MuteStateEnum.Syllabic : radMuteStateSyllabicMute.Checked = True
-                    Case TransceiverSettings.MuteStateEnum.Ssl : radMuteStateSSLMute.Checked = True
+                    Case TransceiverSettings.MuteStateEnum.MuteOff : radMuteStateNone.Checked = True
+                    Case TransceiverSettings.MuteStateEnum.SelcallMuteOn : radMuteStateSelcallMute.Checked = True
+                    Case TransceiverSettings.MuteStateEnum.AudioMuteOn : radMuteStateSyllabicMute.Checked = True
+                    Case TransceiverSettings.MuteStateEnum.SSLMuteOn : radMuteStateSSLMute.Checked = True
                 End Select
 
                 chkAntenna2Fitted.Checked = .IsAntenna2Enabled
@@ -120,21 +120,21 @@ Namespace Gui.FormsNative
                 ' which is -1 (nothing shown) on a freshly loaded list.
                 Select Case .AntennaType
                     Case TransceiverSettings.AntennaTypeEnum.BaseStation : cboAntennaType.SelectedIndex = 0
-                    Case TransceiverSettings.AntennaTypeEnum.Ant910 : cboAntennaType.SelectedIndex = 1
-                    Case TransceiverSettings.AntennaTypeEnum.Ant911 : cboAntennaType.SelectedIndex = 2
-                    Case TransceiverSettings.AntennaTypeEnum.LinearAmp : cboAntennaType.SelectedIndex = 3
-                    Case TransceiverSettings.AntennaTypeEnum.Ant2019 : cboAntennaType.SelectedIndex = 4
-                    Case TransceiverSettings.AntennaTypeEnum.Loop : cboAntennaType.SelectedIndex = 5
-                    Case TransceiverSettings.AntennaTypeEnum.Linear : cboAntennaType.SelectedIndex = 6
-                    Case TransceiverSettings.AntennaTypeEnum.Ant2017 : cboAntennaType.SelectedIndex = 7
+                    Case TransceiverSettings.AntennaTypeEnum.Tuner_910_Mobile_Antenna : cboAntennaType.SelectedIndex = 1
+                    Case TransceiverSettings.AntennaTypeEnum.Tuner_911_Auto_Tuner : cboAntennaType.SelectedIndex = 2
+                    Case TransceiverSettings.AntennaTypeEnum.LinearAmpFitted : cboAntennaType.SelectedIndex = 3
+                    Case TransceiverSettings.AntennaTypeEnum._2019_Mobile_Antenna : cboAntennaType.SelectedIndex = 4
+                    Case TransceiverSettings.AntennaTypeEnum.LoopAntenna : cboAntennaType.SelectedIndex = 5
+                    Case TransceiverSettings.AntennaTypeEnum.LinearWithATU : cboAntennaType.SelectedIndex = 6
+                    Case TransceiverSettings.AntennaTypeEnum._2017_Mobile_Antenna : cboAntennaType.SelectedIndex = 7
                 End Select
 
                 ' Low must be added before High so that indexes 0 and 1 line up with the Select
                 ' Case below.
-                cboSecurityLevel.Items.Add(.GetFriendlySecurityLevelName(TransceiverSettings.SecurityLevelEnum.Low))
+                cboSecurityLevel.Items.Add(.GetFriendlySecurityLevelName(TransceiverSettings.SecurityLevelEnum.Standard))
                 cboSecurityLevel.Items.Add(.GetFriendlySecurityLevelName(TransceiverSettings.SecurityLevelEnum.High))
                 Select Case .SecurityLevel
-                    Case TransceiverSettings.SecurityLevelEnum.Low : cboSecurityLevel.SelectedIndex = 0
+                    Case TransceiverSettings.SecurityLevelEnum.Standard : cboSecurityLevel.SelectedIndex = 0
                     Case TransceiverSettings.SecurityLevelEnum.High : cboSecurityLevel.SelectedIndex = 1
                 End Select
 
@@ -167,15 +167,15 @@ Namespace Gui.FormsNative
                 chkGroupCallsAllCalls.Checked = .IsSelcallAllLockEnabled
 
                 Select Case .MicFunction
-                    Case TransceiverSettings.MicFunctionEnum.ChannelChangingDisabled : radMicFunctionDisabled.Checked = True
-                    Case TransceiverSettings.MicFunctionEnum.ChannelControl : radMicFunctionChannelControl.Checked = True
-                    Case TransceiverSettings.MicFunctionEnum.VolumeControl : radMicFunctionVolumeControl.Checked = True
+                    Case TransceiverSettings.MicFunctionEnum.Disabled : radMicFunctionDisabled.Checked = True
+                    Case TransceiverSettings.MicFunctionEnum.Channel : radMicFunctionChannelControl.Checked = True
+                    Case TransceiverSettings.MicFunctionEnum.Volume : radMicFunctionVolumeControl.Checked = True
                 End Select
 
                 Select Case .BeepState
-                    Case TransceiverSettings.BeepStateEnum.BeepsOff : radBeepLevelOff.Checked = True
-                    Case TransceiverSettings.BeepStateEnum.BeepsLow : radBeepLevelLow.Checked = True
-                    Case TransceiverSettings.BeepStateEnum.BeepsHigh : radBeepLevelHigh.Checked = True
+                    Case TransceiverSettings.BeepStateEnum.Off : radBeepLevelOff.Checked = True
+                    Case TransceiverSettings.BeepStateEnum.Low : radBeepLevelLow.Checked = True
+                    Case TransceiverSettings.BeepStateEnum.High : radBeepLevelHigh.Checked = True
                 End Select
 
                 Select Case .SelAudioInTx
@@ -185,8 +185,8 @@ Namespace Gui.FormsNative
                 End Select
 
                 Select Case .RxConfiguration
-                    Case TransceiverSettings.RxConfigurationEnum.Internal_Audio : radRxConfigIntAudio.Checked = True
-                    Case TransceiverSettings.RxConfigurationEnum.External_Audio : radRxConfigExtAudio.Checked = True
+                    Case TransceiverSettings.RxConfigurationEnum.Local : radRxConfigIntAudio.Checked = True
+                    Case TransceiverSettings.RxConfigurationEnum.Remote : radRxConfigExtAudio.Checked = True
                 End Select
 
                 Select Case .TxConfiguration
@@ -202,10 +202,10 @@ Namespace Gui.FormsNative
                 TrkBrAudioBandwidth.Minimum = 0
                 TrkBrAudioBandwidth.Maximum = 3
                 Select Case .AudioBW
-                    Case TransceiverSettings.AudioBWEnum.PointFive : TrkBrAudioBandwidth.Value = 0 : lblAudioBandwidth.Text = "1.5 kHz"
-                    Case TransceiverSettings.AudioBWEnum.TwoPointZero : TrkBrAudioBandwidth.Value = 1 : lblAudioBandwidth.Text = "2.0 kHz"
-                    Case TransceiverSettings.AudioBWEnum.TwoPointFive : TrkBrAudioBandwidth.Value = 2 : lblAudioBandwidth.Text = "2.5 kHz"
-                    Case TransceiverSettings.AudioBWEnum.ThreePointZero : TrkBrAudioBandwidth.Value = 3 : lblAudioBandwidth.Text = "3.0 kHz"
+                    Case TransceiverSettings.AudioBWEnum._1K5 : TrkBrAudioBandwidth.Value = 0 : lblAudioBandwidth.Text = "1.5 kHz"
+                    Case TransceiverSettings.AudioBWEnum._2K0 : TrkBrAudioBandwidth.Value = 1 : lblAudioBandwidth.Text = "2.0 kHz"
+                    Case TransceiverSettings.AudioBWEnum._2K5 : TrkBrAudioBandwidth.Value = 2 : lblAudioBandwidth.Text = "2.5 kHz"
+                    Case TransceiverSettings.AudioBWEnum._3K0 : TrkBrAudioBandwidth.Value = 3 : lblAudioBandwidth.Text = "3.0 kHz"
                     ' An unrecognised AudioBW falls back to position 0 with the matching label, so
                     ' this slider always gets a value. The other sliders have no such fallback.
                     Case Else : TrkBrAudioBandwidth.Value = 0 : lblAudioBandwidth.Text = "1.5 kHz"
@@ -216,23 +216,23 @@ Namespace Gui.FormsNative
                 ' that matches no case leaves the slider and label untouched.
                 TrkBrLineOutLevel.Maximum = 5
                 Select Case m_Transceiver.TransceiverSettings(0).LineOutLevel
-                    Case TransceiverSettings.LineOutLevelEnum.Minus6dBm : TrkBrLineOutLevel.Value = 0 : lblLineOutLevel.Text = "-6 dBm"
-                    Case TransceiverSettings.LineOutLevelEnum.Minus3dBm : TrkBrLineOutLevel.Value = 1 : lblLineOutLevel.Text = "-3 dBm"
-                    Case TransceiverSettings.LineOutLevelEnum.ZerodBm : TrkBrLineOutLevel.Value = 2 : lblLineOutLevel.Text = "0 dBm"
-                    Case TransceiverSettings.LineOutLevelEnum.Plus3dBm : TrkBrLineOutLevel.Value = 3 : lblLineOutLevel.Text = "+3 dBm"
-                    Case TransceiverSettings.LineOutLevelEnum.Plus6dBm : TrkBrLineOutLevel.Value = 4 : lblLineOutLevel.Text = "+6 dBm"
-                    Case TransceiverSettings.LineOutLevelEnum.Plus9dBm : TrkBrLineOutLevel.Value = 5 : lblLineOutLevel.Text = "+9 dBm"
+                    Case TransceiverSettings.LineOutLevelEnum.Minus_6 : TrkBrLineOutLevel.Value = 0 : lblLineOutLevel.Text = "-6 dBm"
+                    Case TransceiverSettings.LineOutLevelEnum.Minus_3 : TrkBrLineOutLevel.Value = 1 : lblLineOutLevel.Text = "-3 dBm"
+                    Case TransceiverSettings.LineOutLevelEnum.Zero : TrkBrLineOutLevel.Value = 2 : lblLineOutLevel.Text = "0 dBm"
+                    Case TransceiverSettings.LineOutLevelEnum.Plus_3 : TrkBrLineOutLevel.Value = 3 : lblLineOutLevel.Text = "+3 dBm"
+                    Case TransceiverSettings.LineOutLevelEnum.Plus_6 : TrkBrLineOutLevel.Value = 4 : lblLineOutLevel.Text = "+6 dBm"
+                    Case TransceiverSettings.LineOutLevelEnum.Plus_9 : TrkBrLineOutLevel.Value = 5 : lblLineOutLevel.Text = "+9 dBm"
                 End Select
 
                 TrkBrLineInLevel.Minimum = 0
                 ' Five positions, from -24 dBm at 0 to 0 dBm at 4, in 6 dB steps.
                 TrkBrLineInLevel.Maximum = 4
                 Select Case m_Transceiver.TransceiverSettings(0).LineInLevel
-                    Case TransceiverSettings.LineInLevelEnum.Minus24dBm : TrkBrLineInLevel.Value = 0 : lblLineInLevel.Text = "-24 dBm"
-                    Case TransceiverSettings.LineInLevelEnum.Minus18dBm : TrkBrLineInLevel.Value = 1 : lblLineInLevel.Text = "-18 dBm"
-                    Case TransceiverSettings.LineInLevelEnum.Minus12dBm : TrkBrLineInLevel.Value = 2 : lblLineInLevel.Text = "-12 dBm"
-                    Case TransceiverSettings.LineInLevelEnum.Minus6dBm : TrkBrLineInLevel.Value = 3 : lblLineInLevel.Text = "-6 dBm"
-                    Case TransceiverSettings.LineInLevelEnum.ZerodBm : TrkBrLineInLevel.Value = 4 : lblLineInLevel.Text = "0 dBm"
+                    Case TransceiverSettings.LineInLevelEnum.Minus_24 : TrkBrLineInLevel.Value = 0 : lblLineInLevel.Text = "-24 dBm"
+                    Case TransceiverSettings.LineInLevelEnum.Minus_18 : TrkBrLineInLevel.Value = 1 : lblLineInLevel.Text = "-18 dBm"
+                    Case TransceiverSettings.LineInLevelEnum.Minus_12 : TrkBrLineInLevel.Value = 2 : lblLineInLevel.Text = "-12 dBm"
+                    Case TransceiverSettings.LineInLevelEnum.Minus_6 : TrkBrLineInLevel.Value = 3 : lblLineInLevel.Text = "-6 dBm"
+                    Case TransceiverSettings.LineInLevelEnum.Zero : TrkBrLineInLevel.Value = 4 : lblLineInLevel.Text = "0 dBm"
                 End Select
 
                 chkScanning.Checked = .IsScanningEnabled
@@ -252,13 +252,13 @@ Namespace Gui.FormsNative
                 ' spaced, but the times they stand for are not.
                 TrkBrScanRate.Maximum = 6
                 Select Case .ScanRate
-                    Case TransceiverSettings.ScanRateEnum.rate200ms : TrkBrScanRate.Value = 0 : lblScanRate.Text = "200ms"
-                    Case TransceiverSettings.ScanRateEnum.rate500ms : TrkBrScanRate.Value = 1 : lblScanRate.Text = "500ms"
-                    Case TransceiverSettings.ScanRateEnum.rate700ms : TrkBrScanRate.Value = 2 : lblScanRate.Text = "700ms"
-                    Case TransceiverSettings.ScanRateEnum.rate1000ms : TrkBrScanRate.Value = 3 : lblScanRate.Text = "1000ms"
-                    Case TransceiverSettings.ScanRateEnum.rate1500ms : TrkBrScanRate.Value = 4 : lblScanRate.Text = "1500ms"
-                    Case TransceiverSettings.ScanRateEnum.rate2000ms : TrkBrScanRate.Value = 5 : lblScanRate.Text = "2000ms"
-                    Case TransceiverSettings.ScanRateEnum.rate5000ms : TrkBrScanRate.Value = 6 : lblScanRate.Text = "5000ms"
+                    Case TransceiverSettings.ScanRateEnum._200 : TrkBrScanRate.Value = 0 : lblScanRate.Text = "200ms"
+                    Case TransceiverSettings.ScanRateEnum._500 : TrkBrScanRate.Value = 1 : lblScanRate.Text = "500ms"
+                    Case TransceiverSettings.ScanRateEnum._700 : TrkBrScanRate.Value = 2 : lblScanRate.Text = "700ms"
+                    Case TransceiverSettings.ScanRateEnum._1000 : TrkBrScanRate.Value = 3 : lblScanRate.Text = "1000ms"
+                    Case TransceiverSettings.ScanRateEnum._1500 : TrkBrScanRate.Value = 4 : lblScanRate.Text = "1500ms"
+                    Case TransceiverSettings.ScanRateEnum._2000 : TrkBrScanRate.Value = 5 : lblScanRate.Text = "2000ms"
+                    Case TransceiverSettings.ScanRateEnum._5000 : TrkBrScanRate.Value = 6 : lblScanRate.Text = "5000ms"
                 End Select
 
                 TrkBrScanDwell.Minimum = 0
@@ -280,22 +280,22 @@ Namespace Gui.FormsNative
                 TrkBrScanResume.Maximum = 8
                 Select Case .ScanResume
                     Case TransceiverSettings.ScanResumeEnum.off : TrkBrScanResume.Value = 0 : lblScanResume.Text = "Off"
-                    Case TransceiverSettings.ScanResumeEnum.min_1 : TrkBrScanResume.Value = 1 : lblScanResume.Text = "1 min"
-                    Case TransceiverSettings.ScanResumeEnum.mins_2 : TrkBrScanResume.Value = 2 : lblScanResume.Text = "2 min"
-                    Case TransceiverSettings.ScanResumeEnum.mins_3 : TrkBrScanResume.Value = 3 : lblScanResume.Text = "3 min"
-                    Case TransceiverSettings.ScanResumeEnum.mins_5 : TrkBrScanResume.Value = 4 : lblScanResume.Text = "5 min"
-                    Case TransceiverSettings.ScanResumeEnum.mins_10 : TrkBrScanResume.Value = 5 : lblScanResume.Text = "10 min"
-                    Case TransceiverSettings.ScanResumeEnum.mins_15 : TrkBrScanResume.Value = 6 : lblScanResume.Text = "15 min"
-                    Case TransceiverSettings.ScanResumeEnum.mins_20 : TrkBrScanResume.Value = 7 : lblScanResume.Text = "20 min"
-                    Case TransceiverSettings.ScanResumeEnum.mins_30 : TrkBrScanResume.Value = 8 : lblScanResume.Text = "30 min"
+                    Case TransceiverSettings.ScanResumeEnum._1_Min : TrkBrScanResume.Value = 1 : lblScanResume.Text = "1 min"
+                    Case TransceiverSettings.ScanResumeEnum._2_Min : TrkBrScanResume.Value = 2 : lblScanResume.Text = "2 min"
+                    Case TransceiverSettings.ScanResumeEnum._3_Min : TrkBrScanResume.Value = 3 : lblScanResume.Text = "3 min"
+                    Case TransceiverSettings.ScanResumeEnum._5_Min : TrkBrScanResume.Value = 4 : lblScanResume.Text = "5 min"
+                    Case TransceiverSettings.ScanResumeEnum._10_Min : TrkBrScanResume.Value = 5 : lblScanResume.Text = "10 min"
+                    Case TransceiverSettings.ScanResumeEnum._15_Min : TrkBrScanResume.Value = 6 : lblScanResume.Text = "15 min"
+                    Case TransceiverSettings.ScanResumeEnum._20_Min : TrkBrScanResume.Value = 7 : lblScanResume.Text = "20 min"
+                    Case TransceiverSettings.ScanResumeEnum._30_Min : TrkBrScanResume.Value = 8 : lblScanResume.Text = "30 min"
                 End Select
 
                 TrkBrTransmitPower.Minimum = 0
                 TrkBrTransmitPower.Maximum = 2
                 Select Case .TXPower
-                    Case TransceiverSettings.TxPowerEnum.Low : TrkBrTransmitPower.Value = 0
-                    Case TransceiverSettings.TxPowerEnum.Medium : TrkBrTransmitPower.Value = 1
-                    Case TransceiverSettings.TxPowerEnum.High : TrkBrTransmitPower.Value = 2
+                    Case TransceiverSettings.TxPowerEnum._10Watt : TrkBrTransmitPower.Value = 0
+                    Case TransceiverSettings.TxPowerEnum._30Watt : TrkBrTransmitPower.Value = 1
+                    Case TransceiverSettings.TxPowerEnum._125Watt : TrkBrTransmitPower.Value = 2
                 End Select
                 ' The label is built by casting the slider position back to TxPowerEnum. It only
                 ' matches the setting while Low, Medium and High have the underlying values 0, 1
@@ -321,15 +321,15 @@ Namespace Gui.FormsNative
                 Select Case .BackLightLevel
                     Case TransceiverSettings.BacklightLevelEnum.Low : TrkBrBacklightLevel.Value = 0 : lblBacklightLevel.Text = "Low"
                     Case TransceiverSettings.BacklightLevelEnum.Medium : TrkBrBacklightLevel.Value = 1 : lblBacklightLevel.Text = "Medium"
-                    Case TransceiverSettings.BacklightLevelEnum.High : TrkBrBacklightLevel.Value = 2 : lblBacklightLevel.Text = "High"
+                    Case TransceiverSettings.BacklightLevelEnum.Full : TrkBrBacklightLevel.Value = 2 : lblBacklightLevel.Text = "High"
                 End Select
 
                 TrkBrBacklightTimeout.Minimum = 0
                 TrkBrBacklightTimeout.Maximum = 3
                 Select Case .BackLightTimeout
                     Case TransceiverSettings.BacklightTimeoutEnum.Off : TrkBrBacklightTimeout.Value = 0 : lblBacklightTimeout.Text = "Off"
-                    Case TransceiverSettings.BacklightTimeoutEnum.Short : TrkBrBacklightTimeout.Value = 1 : lblBacklightTimeout.Text = "Short"
-                    Case TransceiverSettings.BacklightTimeoutEnum.Long : TrkBrBacklightTimeout.Value = 2 : lblBacklightTimeout.Text = "Long"
+                    Case TransceiverSettings.BacklightTimeoutEnum.Short_Timeout : TrkBrBacklightTimeout.Value = 1 : lblBacklightTimeout.Text = "Short"
+                    Case TransceiverSettings.BacklightTimeoutEnum.Long_Timeout : TrkBrBacklightTimeout.Value = 2 : lblBacklightTimeout.Text = "Long"
                     Case TransceiverSettings.BacklightTimeoutEnum.AlwaysOn : TrkBrBacklightTimeout.Value = 3 : lblBacklightTimeout.Text = "Always On"
                 End Select
 
@@ -344,10 +344,10 @@ Namespace Gui.FormsNative
                 ' and 1 kHz.
                 TrkBrClarifierLimit.Maximum = 3
                 Select Case .ClarifyLimit
-                    Case TransceiverSettings.ClarifyLimitEnum.FixedClarifier : TrkBrClarifierLimit.Value = 0 : lblClarifierLimit.Text = "Fixed Clarifer"
-                    Case TransceiverSettings.ClarifyLimitEnum.Fifty : TrkBrClarifierLimit.Value = 1 : lblClarifierLimit.Text = "Limit To 50 hz"
-                    Case TransceiverSettings.ClarifyLimitEnum.OneHundredAndFifty : TrkBrClarifierLimit.Value = 2 : lblClarifierLimit.Text = "Limit To 150 hz"
-                    Case TransceiverSettings.ClarifyLimitEnum.OneKHz : TrkBrClarifierLimit.Value = 3 : lblClarifierLimit.Text = "Limit To 1 kHz"
+                    Case TransceiverSettings.ClarifyLimitEnum.Fixed : TrkBrClarifierLimit.Value = 0 : lblClarifierLimit.Text = "Fixed Clarifer"
+                    Case TransceiverSettings.ClarifyLimitEnum.LimitTo50hz : TrkBrClarifierLimit.Value = 1 : lblClarifierLimit.Text = "Limit To 50 hz"
+                    Case TransceiverSettings.ClarifyLimitEnum.LimitTo150hz : TrkBrClarifierLimit.Value = 2 : lblClarifierLimit.Text = "Limit To 150 hz"
+                    Case TransceiverSettings.ClarifyLimitEnum.LimitTo1kHz : TrkBrClarifierLimit.Value = 3 : lblClarifierLimit.Text = "Limit To 1 kHz"
                 End Select
 
                 chkNoiseReductionEnabled.Checked = .IsNoiseReductionEnabled
@@ -362,9 +362,9 @@ Namespace Gui.FormsNative
                 End If
                 ' The stored level is selected even when the buttons were disabled above.
                 Select Case .NoiseReductionLevel
-                    Case TransceiverSettings.NoiseReductionLevelEnum.Minus10dB : radNoiseReductionWeak.Checked = True
-                    Case TransceiverSettings.NoiseReductionLevelEnum.Minus20dB : radNoiseReductionMedium.Checked = True
-                    Case TransceiverSettings.NoiseReductionLevelEnum.Minus30dB : radNoiseReductionStrong.Checked = True
+                    Case TransceiverSettings.NoiseReductionLevelEnum.Weak : radNoiseReductionWeak.Checked = True
+                    Case TransceiverSettings.NoiseReductionLevelEnum.Medium : radNoiseReductionMedium.Checked = True
+                    Case TransceiverSettings.NoiseReductionLevelEnum.Strong : radNoiseReductionStrong.Checked = True
                 End Select
                 ' One of the two line audio buttons is always checked, so this group never loads
                 ' with nothing selected.

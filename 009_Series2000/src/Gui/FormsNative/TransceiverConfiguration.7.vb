@@ -472,37 +472,37 @@ Partial Public Class TransceiverConfiguration
         Select Case TrkBrScanRate.Value
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a200mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum._200
                 'Set the screen text
                 lblScanRate.Text = "200ms"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a500mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum._500
                 'Set the screen text
                 lblScanRate.Text = "500ms"
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a700mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum._700
                 'Set the screen text
                 lblScanRate.Text = "700ms"
             Case 3
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a1000mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum._1000
                 'Set the screen text
                 lblScanRate.Text = "1000ms"
             Case 4
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a1500mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum._1500
                 'Set the screen text
                 lblScanRate.Text = "1500ms"
             Case 5
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a2000mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum._2000
                 'Set the screen text
                 lblScanRate.Text = "2000ms"
             Case 6
                 'Set the value in the lookup
-                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum.a5000mseconds
+                transceiverSettings.ScanRate = BLL.TransceiverSettings.ScanRateEnum._5000
                 'Set the screen text
                 lblScanRate.Text = "5000ms"
 
@@ -573,42 +573,42 @@ Partial Public Class TransceiverConfiguration
                 lblScanResume.Text = "Off"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a1min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum._1_Min
                 'Set the screen text
                 lblScanResume.Text = "1 min"
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a2min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum._2_Min
                 'Set the screen text
                 lblScanResume.Text = "2 min"
             Case 3
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a3min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum._3_Min
                 'Set the screen text
                 lblScanResume.Text = "3 min"
             Case 4
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a5min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum._5_Min
                 'Set the screen text
                 lblScanResume.Text = "5 min"
             Case 5
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a10min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum._10_Min
                 'Set the screen text
                 lblScanResume.Text = "10 min"
             Case 6
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a15min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum._15_Min
                 'Set the screen text
                 lblScanResume.Text = "15 min"
             Case 7
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a20min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum._20_Min
                 'Set the screen text
                 lblScanResume.Text = "20 min"
             Case 8
                 'Set the value in the lookup
-                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.a30min
+                transceiverSettings.ScanResume = BLL.TransceiverSettings.ScanResumeEnum._30_Min
                 'Set the screen text
                 lblScanResume.Text = "30 min"
         End Select
@@ -672,22 +672,22 @@ Partial Public Class TransceiverConfiguration
             ' Position 0 fixes the clarifier. Positions 1 to 3 limit it to 50 Hz, 150 Hz or 1 kHz.
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.FixedClarifier
+                transceiverSettings.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.Fixed
                 'Set the screen text
                 lblClarifierLimit.Text = "Fixed Clarifer"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.a50Hz
+                transceiverSettings.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.LimitTo50hz
                 'Set the screen text
                 lblClarifierLimit.Text = "Limit To 50 hz"
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.a150Hz
+                transceiverSettings.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.LimitTo150hz
                 'Set the screen text
                 lblClarifierLimit.Text = "Limit To 150 hz"
             Case 3
                 'Set the value in the lookup
-                transceiverSettings.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.a1000Hz
+                transceiverSettings.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.LimitTo1kHz
                 'Set the screen text
                 lblClarifierLimit.Text = "Limit To 1 kHz"
         End Select
@@ -715,27 +715,27 @@ Partial Public Class TransceiverConfiguration
         Select Case TrkBrAudioBandwidth.Value
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum.a1_5Khz
+                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum._1K5
                 'Set the screen text
                 lblAudioBandwidth.Text = "1.5 kHz"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum.a2_0Khz
+                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum._2K0
                 'Set the screen text
                 lblAudioBandwidth.Text = "2.0 kHz"
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum.a2_5Khz
+                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum._2K5
                 'Set the screen text
                 lblAudioBandwidth.Text = "2.5 kHz"
             Case 3
                 'Set the value in the lookup
-                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum.a3_0Khz
+                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum._3K0
                 'Set the screen text
                 lblAudioBandwidth.Text = "3.0 kHz"
             Case Else
                 'Set the value in the lookup
-                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum.a1_5Khz
+                transceiverSettings.AudioBW = BLL.TransceiverSettings.AudioBWEnum._1K5
                 'Set the screen text
                 lblAudioBandwidth.Text = "1.5 kHz"
         End Select
@@ -762,12 +762,12 @@ Partial Public Class TransceiverConfiguration
         Select Case TrkBrLineOutLevel.Value
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Neg6
+                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Minus_6
                 'Set the screen text
                 lblLineOutLevel.Text = "-6 dBm"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Neg3
+                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Minus_3
                 'Set the screen text
                 lblLineOutLevel.Text = "-3 dBm"
             Case 2
@@ -777,17 +777,17 @@ Partial Public Class TransceiverConfiguration
                 lblLineOutLevel.Text = "0 dBm"
             Case 3
                 'Set the value in the lookup
-                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Plus3
+                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Plus_3
                 'Set the screen text
                 lblLineOutLevel.Text = "+3 dBm"
             Case 4
                 'Set the value in the lookup
-                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Plus6
+                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Plus_6
                 'Set the screen text
                 lblLineOutLevel.Text = "+6 dBm"
             Case 5
                 'Set the value in the lookup
-                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Plus9
+                transceiverSettings.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Plus_9
                 'Set the screen text
                 lblLineOutLevel.Text = "+9 dBm"
         End Select
@@ -814,22 +814,22 @@ Partial Public Class TransceiverConfiguration
         Select Case TrkBrLineInLevel.Value
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Neg24
+                transceiverSettings.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Minus_24
                 'Set the screen text
                 lblLineInLevel.Text = "-24 dBm"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Neg18
+                transceiverSettings.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Minus_18
                 'Set the screen text
                 lblLineInLevel.Text = "-18 dBm"
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Neg12
+                transceiverSettings.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Minus_12
                 'Set the screen text
                 lblLineInLevel.Text = "-12 dBm"
             Case 3
                 'Set the value in the lookup
-                transceiverSettings.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Neg6
+                transceiverSettings.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Minus_6
                 'Set the screen text
                 lblLineInLevel.Text = "-6 dBm"
             Case 4
@@ -862,13 +862,13 @@ Partial Public Class TransceiverConfiguration
         Select Case TrkBrTransmitPower.Value
             Case 0
                 'Set the value in the lookup
-                transceiverSettings.TXPower = BLL.TransceiverSettings.TxPowerEnum.Low
+                transceiverSettings.TXPower = BLL.TransceiverSettings.TxPowerEnum._10Watt
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.TXPower = BLL.TransceiverSettings.TxPowerEnum.Medium
+                transceiverSettings.TXPower = BLL.TransceiverSettings.TxPowerEnum._30Watt
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.TXPower = BLL.TransceiverSettings.TxPowerEnum.High
+                transceiverSettings.TXPower = BLL.TransceiverSettings.TxPowerEnum._125Watt
         End Select
 
         'Set the screen text
@@ -944,12 +944,12 @@ Partial Public Class TransceiverConfiguration
                 lblBacklightLevel.Text = "Low"
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.BackLightLevel = BLL.TransceiverSettings.BacklightLevelEnum.Med
+                transceiverSettings.BackLightLevel = BLL.TransceiverSettings.BacklightLevelEnum.Medium
                 'Set the screen text
                 lblBacklightLevel.Text = "Medium"
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.BackLightLevel = BLL.TransceiverSettings.BacklightLevelEnum.High
+                transceiverSettings.BackLightLevel = BLL.TransceiverSettings.BacklightLevelEnum.Full
                 'Set the screen text
                 lblBacklightLevel.Text = "High"
         End Select
@@ -982,13 +982,13 @@ Partial Public Class TransceiverConfiguration
 
             Case 1
                 'Set the value in the lookup
-                transceiverSettings.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.Short
+                transceiverSettings.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.Short_Timeout
                 'Set the screen text
                 lblBacklightTimeout.Text = "Short"
 
             Case 2
                 'Set the value in the lookup
-                transceiverSettings.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.Long
+                transceiverSettings.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.Long_Timeout
                 'Set the screen text
                 lblBacklightTimeout.Text = "Long"
 
@@ -1024,15 +1024,15 @@ Partial Public Class TransceiverConfiguration
         ' every mapping after that point. An index of -1 or above 4 changes nothing.
         Select Case cboAntennaType.SelectedIndex
             Case 0
-                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.HiF0
+                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.BaseStation
             Case 1
-                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.LoF1
+                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.Tuner_910_Mobile_Antenna
             Case 2
-                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.CampBase
+                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.Tuner_911_Auto_Tuner
             Case 3
-                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.AirborneSpecial
+                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.LinearAmpFitted
             Case 4
-                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.SelectedLoF7
+                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum._2019_Mobile_Antenna
         End Select
 
     End Sub
@@ -1053,13 +1053,13 @@ Partial Public Class TransceiverConfiguration
 
         Dim transceiverSettings As TransceiverSettings.TransceiverSettingsInfo = m_Transceiver.TransceiverSettings(0)
 
-        ' Index 0 is Base and index 1 is Mil. Any other index, including -1, leaves the setting
+        ' Index 0 is Standard and index 1 is High. Any other index, including -1, leaves the setting
         ' unchanged.
         Select Case cboSecurityLevel.SelectedIndex
             Case 0
-                transceiverSettings.SecurityLevel = BLL.TransceiverSettings.SecurityLevelEnum.Base
+                transceiverSettings.SecurityLevel = BLL.TransceiverSettings.SecurityLevelEnum.Standard
             Case 1
-                transceiverSettings.SecurityLevel = BLL.TransceiverSettings.SecurityLevelEnum.Mil
+                transceiverSettings.SecurityLevel = BLL.TransceiverSettings.SecurityLevelEnum.High
         End Select
 
     End Sub

@@ -685,11 +685,11 @@ Partial Public Class TransceiverConfiguration
   End Sub
 
   Private Sub radMicFunctionChannelControl_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radMicFunctionChannelControl.CheckedChanged
-    m_Transceiver.TransceiverSettings(0).MicFunction = BLL.TransceiverSettings.MicFunctionEnum.ChannelControl
+    m_Transceiver.TransceiverSettings(0).MicFunction = BLL.TransceiverSettings.MicFunctionEnum.Channel
   End Sub
 
   Private Sub radMicFunctionVolumeControl_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radMicFunctionVolumeControl.CheckedChanged
-    m_Transceiver.TransceiverSettings(0).MicFunction = BLL.TransceiverSettings.MicFunctionEnum.VolumeControl
+    m_Transceiver.TransceiverSettings(0).MicFunction = BLL.TransceiverSettings.MicFunctionEnum.Volume
   End Sub
 
   Private Sub chkScanning_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -713,11 +713,11 @@ Partial Public Class TransceiverConfiguration
   End Sub
 
   Private Sub radRxConfigIntAudio_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radRxConfigIntAudio.CheckedChanged
-    m_Transceiver.TransceiverSettings(0).RxConfiguration = BLL.TransceiverSettings.RxConfigurationEnum.InternalAudio
+    m_Transceiver.TransceiverSettings(0).RxConfiguration = BLL.TransceiverSettings.RxConfigurationEnum.Local
   End Sub
 
   Private Sub radRxConfigExtAudio_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radRxConfigExtAudio.CheckedChanged
-    m_Transceiver.TransceiverSettings(0).RxConfiguration = BLL.TransceiverSettings.RxConfigurationEnum.ExternalAudio
+    m_Transceiver.TransceiverSettings(0).RxConfiguration = BLL.TransceiverSettings.RxConfigurationEnum.Remote
   End Sub
 
   Private Sub radTxConfigLocal_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radTxConfigLocal.CheckedChanged

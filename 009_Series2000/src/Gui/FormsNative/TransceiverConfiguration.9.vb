@@ -61,22 +61,22 @@ Namespace Gui.FormsNative
 
         Private Sub radMuteStateNone_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
             'Here is where the Data Change goes
-            Me.m_Transceiver.TransceiverSettings(0).MuteState = TransceiverSettings.MuteStateEnum.None
+            Me.m_Transceiver.TransceiverSettings(0).MuteState = TransceiverSettings.MuteStateEnum.MuteOff
         End Sub
 
         Private Sub radMuteStateSSLMute_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
             'Here is where the Data Change goes
-            Me.m_Transceiver.TransceiverSettings(0).MuteState = TransceiverSettings.MuteStateEnum.SSLMute
+            Me.m_Transceiver.TransceiverSettings(0).MuteState = TransceiverSettings.MuteStateEnum.SSLMuteOn
         End Sub
 
         Private Sub radMuteStateSyllabicMute_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
             'Here is where the Data Change goes
-            Me.m_Transceiver.TransceiverSettings(0).MuteState = TransceiverSettings.MuteStateEnum.SyllabicMute
+            Me.m_Transceiver.TransceiverSettings(0).MuteState = TransceiverSettings.MuteStateEnum.AudioMuteOn
         End Sub
 
         Private Sub radMuteStateSelcallMute_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
             'Here is where the Data Change goes
-            Me.m_Transceiver.TransceiverSettings(0).MuteState = TransceiverSettings.MuteStateEnum.SelcallMute
+            Me.m_Transceiver.TransceiverSettings(0).MuteState = TransceiverSettings.MuteStateEnum.SelcallMuteOn
         End Sub
 
         Private Sub radLineAudioUnmuted_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -931,7 +931,7 @@ Namespace Gui.Printer
         ''' Any LockEnum value other than Disabled prints "Enabled".
         ''' </summary>
         Private Function LockEnumToEnabledDisabled(ByVal value As BLL.Enumerations.LockEnum) As String
-            If value = BLL.Enumerations.LockEnum.Disabled Then
+            If value = BLL.Enumerations.LockEnum.Locked Then
                 Return "Disabled"
             Else
                 Return "Enabled"

@@ -79,8 +79,8 @@ Namespace Gui.WorkerThread
                 MasterChan.ChannelNumber = 1
                 MasterChan.RXFrequency = 10000000
                 MasterChan.TXFrequency = 10000000
-                MasterChan.Mode = BLL.Enumerations.ModeEnum.CW
-                MasterChan.SelcallType = BLL.Channel.SelcallTypeEnum.FourChThreeChSelcall
+                MasterChan.Mode = BLL.Channel.ModeEnum.CW
+                MasterChan.SelcallType = BLL.Channel.SelcallEnum.International
                 MasterChan.PowerSelect = BLL.Channel.PowerSelectEnum.High
                 MasterChan.IsAntenna2 = False
                 MasterChan.IsEmergencyChannel = False
@@ -98,35 +98,35 @@ Namespace Gui.WorkerThread
                     MasterChan.RXFrequency = MasterRow.Item("Rx Frequency")
                     MasterChan.TXFrequency = MasterRow.Item("Tx Frequency")
 
-                    ' Source mode codes 0-4 map to AM, FSK, CW, LSB and USB; any other code
-                    ' becomes Error.
+                    ' Source mode codes 0-4 map to AM, AFSK, CW, LSB and USB; any other code
+                    ' becomes Unknown.
                     Select Case MasterRow.Item("Mode")
                         Case 0
-                            MasterChan.Mode = BLL.Enumerations.ModeEnum.AM
+                            MasterChan.Mode = BLL.Channel.ModeEnum.AM
                         Case 1
-                            MasterChan.Mode = BLL.Enumerations.ModeEnum.FSK
+                            MasterChan.Mode = BLL.Channel.ModeEnum.AFSK
                         Case 2
-                            MasterChan.Mode = BLL.Enumerations.ModeEnum.CW
+                            MasterChan.Mode = BLL.Channel.ModeEnum.CW
                         Case 3
-                            MasterChan.Mode = BLL.Enumerations.ModeEnum.LSB
+                            MasterChan.Mode = BLL.Channel.ModeEnum.LSB
                         Case 4
-                            MasterChan.Mode = BLL.Enumerations.ModeEnum.USB
+                            MasterChan.Mode = BLL.Channel.ModeEnum.USB
                         Case Else
-                            MasterChan.Mode = BLL.Enumerations.ModeEnum.Error
+                            MasterChan.Mode = BLL.Channel.ModeEnum.Unknown
                     End Select
 
                     ' An Alarm value of 2 overrides SelcallID. A SelcallID outside 0-2 leaves
                     ' SelcallType as Create set it.
                     If MasterRow.Item("Alarm") = 2 Then
-                        MasterChan.SelcallType = BLL.Channel.SelcallTypeEnum.EmergencyVHF
+                        MasterChan.SelcallType = BLL.Channel.SelcallEnum.RFDS_Alarm
                     Else
                         Select Case MasterRow.Item("SelcallID")
                             Case 0
-                                MasterChan.SelcallType = BLL.Channel.SelcallTypeEnum.None
+                                MasterChan.SelcallType = BLL.Channel.SelcallEnum.None
                             Case 1
-                                MasterChan.SelcallType = BLL.Channel.SelcallTypeEnum.FourChThreeChSelcall
+                                MasterChan.SelcallType = BLL.Channel.SelcallEnum.International
                             Case 2
-                                MasterChan.SelcallType = BLL.Channel.SelcallTypeEnum.SixChSelcall
+                                MasterChan.SelcallType = BLL.Channel.SelcallEnum.International
                         End Select
                     End If
 
@@ -216,7 +216,7 @@ Namespace Gui.WorkerThread
                 MasterChan.TransceiverID = TargetTransceiver.TransceiverID
                 MasterChan.SelcallID = CStr(intINT4)
                 MasterChan.Label = "International ID1"
-                MasterChan.SelcallType = BLL.SelfId.SelcallTypeEnum.International
+                MasterChan.SelcallType = BLL.SelfId.SelcallEnum.International
                 ' TargetTransceiver and m_TargetTransceiver are the same object when called from
                 ' Start, so mixing them here has no effect.
                 m_TargetTransceiver.SelfIDs.Add(MasterChan)
@@ -234,7 +234,7 @@ Namespace Gui.WorkerThread
                 MasterChan.TransceiverID = m_TargetTransceiver.TransceiverID
                 MasterChan.SelcallID = CStr(intINT6)
                 MasterChan.Label = "International ID2"
-                MasterChan.SelcallType = BLL.SelfId.SelcallTypeEnum.International
+                MasterChan.SelcallType = BLL.SelfId.SelcallEnum.International
                 m_TargetTransceiver.SelfIDs.Add(MasterChan)
                 m_TargetTransceiver.SelfIDINT6 = MasterChan.ID
             End If
@@ -309,9 +309,9 @@ Namespace Gui.WorkerThread
             MasterChan.IsPreProgrammedEnabled = MasterRow("Pre Programmed Overwrite")
             MasterChan.IsEmergencySelcallsEnabled = MasterRow("Emergency Selcall")
             If MasterRow("Silent Mode") Then
-                MasterChan.BeepState = BLL.TransceiverSettings.BeepStateEnum.AllOff
+                MasterChan.BeepState = BLL.TransceiverSettings.BeepStateEnum.Off
             Else
-                MasterChan.BeepState = BLL.TransceiverSettings.BeepStateEnum.Enabled
+                MasterChan.BeepState = BLL.TransceiverSettings.BeepStateEnum.Low
             End If
 
             If MasterRow("PTT Timeout") Then
@@ -323,37 +323,37 @@ Namespace Gui.WorkerThread
 
             MasterChan.IsRS232ControlEnabled = MasterRow("RS232 Selcall Output")
             If MasterRow("MIC UpDown Enable") Then
-                MasterChan.MicFunction = BLL.TransceiverSettings.MicFunctionEnum.ChannelSelect
+                MasterChan.MicFunction = BLL.TransceiverSettings.MicFunctionEnum.Channel
             Else
-                MasterChan.MicFunction = BLL.TransceiverSettings.MicFunctionEnum.Normal
+                MasterChan.MicFunction = BLL.TransceiverSettings.MicFunctionEnum.Disabled
             End If
 
             MasterChan.IsGPSFitted = MasterRow("External GPS")
-            ' Code 0 leaves ExternalAlarmType as it was.
+            ' Code 0 leaves IsExternalAlarmEnabled as it was.
             Select Case MasterRow("Ext Alarm")
                 Case 0
                 Case 1
-                    MasterChan.ExternalAlarmType = BLL.TransceiverSettings.ExternalAlarmTypeEnum.Enabled
+                    MasterChan.IsExternalAlarmEnabled = True
                 Case 2
-                    MasterChan.ExternalAlarmType = BLL.TransceiverSettings.ExternalAlarmTypeEnum.Disabled
+                    MasterChan.IsExternalAlarmEnabled = False
             End Select
 
             Select Case MasterRow("Backlight Level")
                 Case 1
-                    MasterChan.BackLightLevel = BLL.TransceiverSettings.BacklightLevelEnum.Level1
+                    MasterChan.BackLightLevel = BLL.TransceiverSettings.BacklightLevelEnum.Low
                 Case 2
-                    MasterChan.BackLightLevel = BLL.TransceiverSettings.BacklightLevelEnum.Level2
+                    MasterChan.BackLightLevel = BLL.TransceiverSettings.BacklightLevelEnum.Medium
                 Case 3
-                    MasterChan.BackLightLevel = BLL.TransceiverSettings.BacklightLevelEnum.Level3
+                    MasterChan.BackLightLevel = BLL.TransceiverSettings.BacklightLevelEnum.Full
             End Select
 
             Select Case MasterRow("Backlight Mode")
                 Case 0
-                    MasterChan.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.Constant
+                    MasterChan.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.AlwaysOn
                 Case 1
-                    MasterChan.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.AfterKeyPress
+                    MasterChan.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.Short_Timeout
                 Case 2
-                    MasterChan.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.ToggleOnOff
+                    MasterChan.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.Long_Timeout
                 Case 3
                     MasterChan.BackLightTimeout = BLL.TransceiverSettings.BacklightTimeoutEnum.Off
             End Select
@@ -363,34 +363,34 @@ Namespace Gui.WorkerThread
                 Case 1
                 Case 2
                 Case 3
-                    MasterChan.ScanRate = BLL.TransceiverSettings.ScanRateEnum.M3
+                    MasterChan.ScanRate = BLL.TransceiverSettings.ScanRateEnum._500
 
                 Case 4
-                    MasterChan.ScanRate = BLL.TransceiverSettings.ScanRateEnum.M1_2
+                    MasterChan.ScanRate = BLL.TransceiverSettings.ScanRateEnum._2000
 
                 Case 5
-                    MasterChan.ScanRate = BLL.TransceiverSettings.ScanRateEnum.M1_3
+                    MasterChan.ScanRate = BLL.TransceiverSettings.ScanRateEnum._2000
 
                 Case 6
-                    MasterChan.ScanRate = BLL.TransceiverSettings.ScanRateEnum.M1_4
+                    MasterChan.ScanRate = BLL.TransceiverSettings.ScanRateEnum._5000
 
                 Case 7
-                    MasterChan.ScanRate = BLL.TransceiverSettings.ScanRateEnum.M1_8
+                    MasterChan.ScanRate = BLL.TransceiverSettings.ScanRateEnum._5000
 
                 Case 8
-                    MasterChan.ScanRate = BLL.TransceiverSettings.ScanRateEnum.Individual
+                    MasterChan.ScanRate = BLL.TransceiverSettings.ScanRateEnum._200
 
             End Select
 
             Select Case MasterRow("Scan Resume")
                 Case 0
-                    MasterChan.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.Signal
+                    MasterChan.ScanResume = BLL.TransceiverSettings.ScanResumeEnum._1_Min
                 Case 1
-                    MasterChan.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.Dwell
+                    MasterChan.ScanResume = BLL.TransceiverSettings.ScanResumeEnum._1_Min
                 Case 2
-                    MasterChan.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.Pause
+                    MasterChan.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.Off
                 Case 3
-                    MasterChan.ScanResume = BLL.TransceiverSettings.ScanResumeEnum.Holdover
+                    MasterChan.ScanResume = BLL.TransceiverSettings.ScanResumeEnum._1_Min
             End Select
 
             ' Converts source values from 1-based to 0-based: a stored 3 becomes 2.
@@ -399,27 +399,27 @@ Namespace Gui.WorkerThread
 
             Select Case MasterRow("Clarifier Mode")
                 Case 0
-                    MasterChan.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.None
+                    MasterChan.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.Fixed
                 Case 1
-                    MasterChan.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.Limit10tp
+                    MasterChan.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.LimitTo50hz
                 Case 2
-                    MasterChan.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.Limit15tp
+                    MasterChan.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.LimitTo150hz
                 Case 3
-                    MasterChan.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.Limit1kHz
+                    MasterChan.ClarifyLimit = BLL.TransceiverSettings.ClarifyLimitEnum.LimitTo1kHz
             End Select
 
-            MasterChan.SSLMute = TransceiverSettings.SSLMuteEnum.Disabled
-            MasterChan.AudioMute = TransceiverSettings.AudioMuteEnum.Disabled
+            MasterChan.SSLMute = TransceiverSettings.SSLMuteEnum.Low
+            MasterChan.AudioMute = TransceiverSettings.AudioMuteEnum.Low
 
             Select Case MasterRow("Mute Type")
                 Case 0
-                    MasterChan.MuteState = BLL.TransceiverSettings.MuteStateEnum.LoudSpeaker
+                    MasterChan.MuteState = BLL.TransceiverSettings.MuteStateEnum.SelcallMuteOn
                 Case 1
-                    MasterChan.MuteState = BLL.TransceiverSettings.MuteStateEnum.Earpiece
+                    MasterChan.MuteState = BLL.TransceiverSettings.MuteStateEnum.SelcallMuteOn
                 Case 2
-                    MasterChan.MuteState = BLL.TransceiverSettings.MuteStateEnum.ExternalSpeaker
+                    MasterChan.MuteState = BLL.TransceiverSettings.MuteStateEnum.SelcallMuteOn
                 Case 3
-                    MasterChan.MuteState = BLL.TransceiverSettings.MuteStateEnum.None
+                    MasterChan.MuteState = BLL.TransceiverSettings.MuteStateEnum.MuteOff
             End Select
 
             ' Code 0 leaves AntennaType unchanged. Code 4 maps to the first enum value, ahead of
@@ -427,19 +427,19 @@ Namespace Gui.WorkerThread
             Select Case MasterRow("Antenna Type")
                 Case 0
                 Case 4
-                    MasterChan.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.Ptc_1022
+                    MasterChan.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.BaseStation
                 Case 1
-                    MasterChan.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.Ptc_1035
+                    MasterChan.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.Tuner_910_Mobile_Antenna
                 Case 2
-                    MasterChan.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.Ptc_1048
+                    MasterChan.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.Tuner_911_Auto_Tuner
                 Case 3
-                    MasterChan.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.Ptc_1088
+                    MasterChan.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.LinearAmpFitted
             End Select
 
-            MasterChan.AudioBW = TransceiverSettings.AudioBWEnum.FilterOff
-            MasterChan.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Normal
-            MasterChan.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Enabled
-            MasterChan.TXPower = BLL.TransceiverSettings.TxPowerEnum.High
+            MasterChan.AudioBW = TransceiverSettings.AudioBWEnum._3K0
+            MasterChan.LineOutLevel = BLL.TransceiverSettings.LineOutLevelEnum.Zero
+            MasterChan.LineInLevel = BLL.TransceiverSettings.LineInLevelEnum.Zero
+            MasterChan.TXPower = BLL.TransceiverSettings.TxPowerEnum._125Watt
 
             ' The test matches a Boolean True or a numeric -1, since VB converts True to -1 for
             ' the comparison.
@@ -450,7 +450,7 @@ Namespace Gui.WorkerThread
             End If
 
 
-            MasterChan.SelAudioInTx = BLL.TransceiverSettings.SelAudioInTxEnum.Normal
+            MasterChan.SelAudioInTx = BLL.TransceiverSettings.SelAudioInTxEnum.Low
             MasterChan.NoiseBlanker = False
             MasterChan.IsPreampEnabled = True
             MasterChan.ScanTable = 1
@@ -552,7 +552,7 @@ Namespace Gui.WorkerThread
                 MasterChan.FSKLockState = BLL.Enumerations.LockEnum.Locked
             End If
 
-            MasterChan.SelAudioInTx = BLL.TransceiverSettings.SelAudioInTxEnum.Normal
+            MasterChan.SelAudioInTx = BLL.TransceiverSettings.SelAudioInTxEnum.Low
 
             m_Controller.SetPercent(90)
             m_Controller.Display("Committing Transceiver Settings")

@@ -455,34 +455,34 @@ Namespace Gui.WorkerThread
                 ' had. The same applies to the other Select Case blocks below.
                 Select Case DllDeclarations.FuncGetTxcvrSettingsMember("SSLMute")
                     Case 0
-                        txcvrsettings.SSLMute = TransceiverSettings.SSLMuteEnum.Off
+                        txcvrsettings.SSLMute = TransceiverSettings.SSLMuteEnum.Low
                     Case 1
-                        txcvrsettings.SSLMute = TransceiverSettings.SSLMuteEnum.Mute
+                        txcvrsettings.SSLMute = TransceiverSettings.SSLMuteEnum.Medium
                     Case 2
-                        txcvrsettings.SSLMute = TransceiverSettings.SSLMuteEnum.Automatic
+                        txcvrsettings.SSLMute = TransceiverSettings.SSLMuteEnum.High
                 End Select
 
                 txcvrsettings.AudioMuteLockState = DllDeclarations.FuncGetTxcvrSettingsMember("AudMuteLock")
                 Select Case DllDeclarations.FuncGetTxcvrSettingsMember("AudioMute")
                     Case 0
-                        txcvrsettings.AudioMute = TransceiverSettings.AudioMuteEnum.Off
+                        txcvrsettings.AudioMute = TransceiverSettings.AudioMuteEnum.Low
                     Case 1
-                        txcvrsettings.AudioMute = TransceiverSettings.AudioMuteEnum.On
+                        txcvrsettings.AudioMute = TransceiverSettings.AudioMuteEnum.Medium
                     Case 2
-                        txcvrsettings.AudioMute = TransceiverSettings.AudioMuteEnum.Passive
+                        txcvrsettings.AudioMute = TransceiverSettings.AudioMuteEnum.High
                 End Select
 
                 txcvrsettings.SelcallMuteLockState = DllDeclarations.FuncGetTxcvrSettingsMember("SelMuteLock")
 
                 Select Case DllDeclarations.FuncGetTxcvrSettingsMember("MuteState")
                     Case 0
-                        txcvrsettings.MuteState = TransceiverSettings.MuteStateEnum.All
+                        txcvrsettings.MuteState = TransceiverSettings.MuteStateEnum.MuteOff
                     Case 1
-                        txcvrsettings.MuteState = TransceiverSettings.MuteStateEnum.SSL
+                        txcvrsettings.MuteState = TransceiverSettings.MuteStateEnum.SSLMuteOn
                     Case 2
-                        txcvrsettings.MuteState = TransceiverSettings.MuteStateEnum.Voice
+                        txcvrsettings.MuteState = TransceiverSettings.MuteStateEnum.AudioMuteOn
                     Case 3
-                        txcvrsettings.MuteState = TransceiverSettings.MuteStateEnum.Selcall
+                        txcvrsettings.MuteState = TransceiverSettings.MuteStateEnum.SelcallMuteOn
                 End Select
 
                 txcvrsettings.IsAntenna2Enabled = DllDeclarations.FuncGetTxcvrSettingsMember("Antenna2") <> 0
@@ -710,7 +710,7 @@ Namespace Gui.WorkerThread
                     Dim newAddressTable As New AddressTable(extractAddressTable(ALECount))
                     If Not newAddressTable.Address.Equals(String.Empty) AndAlso _
                         Not newAddressTable.AddressAlias.Equals(String.Empty) AndAlso _
-                        (newAddressTable.Type.Equals(AddressTable.e_Type.ADDRESSTABLE_TYPE_SCANGROUP_ADDRESS) Or newAddressTable.Type.Equals(AddressTable.e_Type.ADDRESSTABLE_TYPE_ALE_ADDRESS)) Then
+                        (newAddressTable.Type.Equals(AddressTable.e_Type.Other) Or newAddressTable.Type.Equals(AddressTable.e_Type.Self)) Then
 
                         ' Addresses whose preset map slot was not stored are skipped entirely.
                         If Not PresetMapHashTable(newAddressTable.PresetMap.ToString) Is Nothing Then
@@ -737,7 +737,7 @@ Namespace Gui.WorkerThread
 
                             ' Only ALE addresses are kept for lookup. Scan group addresses are
                             ' saved but can never be picked as a sounding address below.
-                            If newAddressTable.Type = AddressTable.e_Type.ADDRESSTABLE_TYPE_ALE_ADDRESS Then
+                            If newAddressTable.Type = AddressTable.e_Type.Self Then
                                 ALEListHashtable.Add(ALECount.ToString, newAddress)
                             End If
                         End If
