@@ -120,9 +120,9 @@ Public Class DatabaseTests
         Dim notDatabase As String = IO.Path.GetTempFileName()
         IO.File.WriteAllText(notDatabase, "this is not a database file, just some plain text to fill a page")
         For Each path As String In New String() {missing, notDatabase}
-            ' As OpenDatabaseWorker opens a list: the version read fails quietly, the load throws.
-            Dim transceivers As New TransceiverInfoCollection(DatabaseConfig.Database.ConstructConnectionString(path))
-            Dim ex As Exception = Record.Exception(Sub() transceivers.GetAllTransceivers())
+            ' As OpenDatabaseWorker opens a list, which hands the exception to its Failed.
+            Dim conn As String = DatabaseConfig.Database.ConstructConnectionString(path)
+            Dim ex As Exception = Record.Exception(Sub() Call New TransceiverInfoCollection(conn).GetAllTransceivers())
             Assert.NotNull(ex)
             Assert.Equal("System.Data.OleDb.OleDbException", ex.GetType().FullName)
         Next
