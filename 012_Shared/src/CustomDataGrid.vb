@@ -11,6 +11,30 @@ Namespace CustomDataGrid
 
         Private m_RowClicked As Integer = -1
 
+        Public Sub New()
+            AddHandler Me.TableStyles.CollectionChanged, AddressOf TableStyles_CollectionChanged
+        End Sub
+
+        ''' <summary>
+        ''' A table style added with its own columns shows only those. Mono's grid adds a column
+        ''' for every other property of the list once the style's MappingName matches it; those
+        ''' late additions are taken out again.
+        ''' </summary>
+        Private Sub TableStyles_CollectionChanged(ByVal sender As Object, ByVal e As System.ComponentModel.CollectionChangeEventArgs)
+            Dim style As DataGridTableStyle = TryCast(e.Element, DataGridTableStyle)
+            If e.Action = System.ComponentModel.CollectionChangeAction.Add AndAlso style IsNot Nothing _
+                AndAlso style.GridColumnStyles.Count > 0 Then
+                AddHandler style.GridColumnStyles.CollectionChanged, AddressOf GridColumnStyles_CollectionChanged
+            End If
+        End Sub
+
+        Private Sub GridColumnStyles_CollectionChanged(ByVal sender As Object, ByVal e As System.ComponentModel.CollectionChangeEventArgs)
+            Dim column As DataGridColumnStyle = TryCast(e.Element, DataGridColumnStyle)
+            If e.Action = System.ComponentModel.CollectionChangeAction.Add AndAlso column IsNot Nothing Then
+                CType(sender, GridColumnStylesCollection).Remove(column)
+            End If
+        End Sub
+
         ''' <summary>
         ''' The row under the last mouse press, or -1 when it was on no data row.
         ''' </summary>
