@@ -1,0 +1,129 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Text
+Imports System.Threading
+Imports Xunit
+
+' SerialTransceiverTransport against the stand-in transceiver (stubs/Device), started here under
+' mono on a free loopback port that COM9 is pointed at (COMPORT_COM9).
+Public Class CommsTests
+    Implements IDisposable
+
+    Private Const XON As Char = Chr(17)
+    Private Const XOFF As Char = Chr(19)
+    Private m_Device As Process
+    Private m_StateFile As String = Path.GetTempFileName()
+    Private m_Transport As Comms.SerialTransceiverTransport
+
+    Private Shared Function PointCom9AtFreePort() As Integer
+        Dim Listener As New TcpListener(IPAddress.Loopback, 0)
+        Listener.Start()
+        Dim Port As Integer = CType(Listener.LocalEndpoint, IPEndPoint).Port
+        Listener.Stop()
+        Environment.SetEnvironmentVariable("COMPORT_COM9", "127.0.0.1:" & Port)
+        Return Port
+    End Function
+
+    Private Function StartDevice(ByVal Options As String) As Comms.SerialTransceiverTransport
+        PointCom9AtFreePort()
+        File.Delete(m_StateFile)
+        Dim Exe As String = Path.Combine(Path.GetDirectoryName(GetType(CommsTests).Assembly.Location), "Device.exe")
+        Dim Info As New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" COM9 {2}", Exe, m_StateFile, Options))
+        Info.UseShellExecute = False
+        Info.RedirectStandardOutput = True
+        Dim Listening As New ManualResetEvent(False)
+        m_Device = New Process With {.StartInfo = Info}
+        AddHandler m_Device.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing AndAlso e.Data.Contains("Listening") Then Listening.Set()
+        m_Device.Start()
+        m_Device.BeginOutputReadLine()
+        Assert.True(Listening.WaitOne(20000), "the stand-in transceiver did not start")
+        m_Transport = New Comms.SerialTransceiverTransport(9)
+        Return m_Transport
+    End Function
+
+    Private Shared Function Image(ByVal Seed As Integer) As String
+        Dim Random As New Random(Seed)
+        Dim Text As New StringBuilder
+        While Text.Length < SharedConstants.Constants.SizeofEntireE2()
+            Text.Append(Random.Next(256).ToString("X2"))
+        End While
+        Return Text.ToString()
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If m_Transport IsNot Nothing Then m_Transport.Destroy()
+        If m_Device IsNot Nothing AndAlso Not m_Device.HasExited Then m_Device.Kill()
+        File.Delete(m_StateFile)
+        Environment.SetEnvironmentVariable("COMPORT_COM9", Nothing)
+    End Sub
+
+    <Fact>
+    Public Sub WrittenImageIsReadBack()
+        Dim Transport = StartDevice("")
+        Dim Written As String = Image(1)
+        Transport.WriteEntireE2(Written & Comms.FileIO.CalculateCheckSum(Written))
+        Assert.Equal(Written, Transport.ReadEntireE2())
+    End Sub
+
+    <Fact>
+    Public Sub EraseLeavesTheErasedImage()
+        Dim Transport = StartDevice("")
+        Dim Written As String = Image(2)
+        Transport.WriteEntireE2(Written & Comms.FileIO.CalculateCheckSum(Written))
+        Transport.EraseEntireE2()
+        Assert.Equal(New String("F"c, SharedConstants.Constants.SizeofEntireE2()), Transport.ReadEntireE2())
+    End Sub
+
+    <Theory>
+    <InlineData("-ale", True)>
+    <InlineData("", False)>
+    Public Sub IsALEEnabledReadsTheDevicesFlag(ByVal Options As String, ByVal Expected As Boolean)
+        Assert.Equal(Expected, StartDevice(Options).IsALEEnabled())
+    End Sub
+
+    <Fact>
+    Public Sub SentALEPackIsReceivedBack()
+        Dim Transport = StartDevice("-ale")
+        Dim Pack As String = "ALE pack " & Image(3).Substring(0, 3000)
+        Transport.SendALECommands(Pack)
+        Assert.Equal(Pack, Transport.ReceiveALECommands())
+    End Sub
+
+    ' A peer that answers SAR with an ALE pack whose checksum is wrong.
+    <Fact>
+    Public Sub CorruptedChecksumRaisesChecksumException()
+        Dim Listener As New TcpListener(IPAddress.Loopback, PointCom9AtFreePort())
+        Listener.Start()
+        Dim Peer As New Thread(
+            Sub()
+                Using Client As TcpClient = Listener.AcceptTcpClient(), Stream As NetworkStream = Client.GetStream()
+                    Dim Reply As Action(Of Integer, String) =
+                        Sub(Until As Integer, Text As String)
+                            Do
+                            Loop Until Stream.ReadByte() = Until
+                            Dim Bytes As Byte() = Encoding.ASCII.GetBytes(Text)
+                            Stream.Write(Bytes, 0, Bytes.Length)
+                        End Sub
+                    Reply(13, XOFF & "OK" & vbCrLf & XON)
+                    Reply(17, XOFF & "ALE pack" & XON & Comms.FileIO.CalculateCheckSum("ALE pacK"))
+                    Stream.ReadByte()
+                End Using
+            End Sub)
+        Peer.Start()
+        m_Transport = New Comms.SerialTransceiverTransport(9)
+        Try
+            Assert.Throws(Of Comms.ChecksumException)(Function() m_Transport.ReceiveALECommands())
+        Finally
+            Listener.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NoDeviceRaisesTimeoutException()
+        PointCom9AtFreePort()
+        m_Transport = New Comms.SerialTransceiverTransport(9)
+        Assert.Throws(Of Comms.TimeoutException)(Sub() m_Transport.EraseEntireE2())
+    End Sub
+
+End Class
