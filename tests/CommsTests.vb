@@ -95,13 +95,15 @@ Public Class CommsTests
     Public Sub CorruptedChecksumRaisesChecksumException()
         Dim Listener As New TcpListener(IPAddress.Loopback, PointCom9AtFreePort())
         Listener.Start()
-        Dim Peer As New Thread(
+        Tasks.Task.Run(
             Sub()
                 Using Client As TcpClient = Listener.AcceptTcpClient(), Stream As NetworkStream = Client.GetStream()
                     Dim Reply As Action(Of Integer, String) =
                         Sub(Until As Integer, Text As String)
+                            Dim b As Integer
                             Do
-                            Loop Until Stream.ReadByte() = Until
+                                b = Stream.ReadByte()
+                            Loop Until b = Until OrElse b < 0
                             Dim Bytes As Byte() = Encoding.ASCII.GetBytes(Text)
                             Stream.Write(Bytes, 0, Bytes.Length)
                         End Sub
@@ -110,7 +112,6 @@ Public Class CommsTests
                     Stream.ReadByte()
                 End Using
             End Sub)
-        Peer.Start()
         m_Transport = New Comms.SerialTransceiverTransport(9)
         Try
             Assert.Throws(Of Comms.ChecksumException)(Function() m_Transport.ReceiveALECommands())
