@@ -666,7 +666,7 @@ Partial Class NativeMainWin
         Me.ToolStrip1.Location = New System.Drawing.Point(0, 22)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Padding = New System.Windows.Forms.Padding(1, 2, 2, 0)
-        Me.ToolStrip1.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.ToolStrip1.RenderMode = System.Windows.Forms.ToolStripRenderMode.Professional
         Me.ToolStrip1.Size = New System.Drawing.Size(768, 51)
         Me.ToolStrip1.TabIndex = 8
         Me.ToolStrip1.Text = "ToolStrip1"
@@ -821,7 +821,7 @@ Partial Class NativeMainWin
         Me.MainMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MenuItemFile, Me.MenuItemClients, Me.MenuItemTransceiver, Me.MenuItemTools, Me.MenuItemHelp, Me.cboTransportMedium, Me.ToolStripLabel1, Me.ToolStripSeparator8})
         Me.MainMenu.Location = New System.Drawing.Point(0, 0)
         Me.MainMenu.Name = "MainMenu"
-        Me.MainMenu.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.MainMenu.RenderMode = System.Windows.Forms.ToolStripRenderMode.Professional
         Me.MainMenu.Size = New System.Drawing.Size(768, 24)
         Me.MainMenu.TabIndex = 9
         Me.MainMenu.Text = "ToolStrip2"
