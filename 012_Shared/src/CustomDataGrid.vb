@@ -54,6 +54,51 @@ Namespace CustomDataGrid
             End Get
         End Property
 
+        ''' <summary>
+        ''' Raised after the grid has painted itself. Mono's DataGrid paints without raising the
+        ''' Control's Paint event, which the forms' Paint handlers (row-dependent buttons, the
+        ''' selected rows) rely on; this event stands in for it.
+        ''' </summary>
+        Public Shadows Event Paint As PaintEventHandler
+
+        Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+            MyBase.OnPaint(e)
+            RaiseEvent Paint(Me, e)
+        End Sub
+
+        Private m_List As System.ComponentModel.IBindingList
+
+        ''' <summary>
+        ''' Mono's grid, when an empty bound list gets its first item, moves its current row onto
+        ''' that item before it has made a row for it, and fails (IndexOutOfRangeException, raised
+        ''' into the code that added the item): its CurrencyManager reports the new position before
+        ''' the grid hears of the item. The grid asks for its BindingContext before that manager is
+        ''' made for a new list, so it hears of the list's changes first, and on a first item it
+        ''' binds afresh, which makes the rows.
+        ''' </summary>
+        Public Overrides Property BindingContext() As BindingContext
+            Get
+                Dim list As System.ComponentModel.IBindingList = TryCast(Me.DataSource, System.ComponentModel.IBindingList)
+                If list IsNot Nothing AndAlso list IsNot m_List Then
+                    If m_List IsNot Nothing Then RemoveHandler m_List.ListChanged, AddressOf List_ListChanged
+                    m_List = list
+                    AddHandler m_List.ListChanged, AddressOf List_ListChanged
+                End If
+                Return MyBase.BindingContext
+            End Get
+            Set(ByVal value As BindingContext)
+                MyBase.BindingContext = value
+            End Set
+        End Property
+
+        Private Sub List_ListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs)
+            If e.ListChangedType <> System.ComponentModel.ListChangedType.ItemAdded OrElse m_List.Count <> 1 _
+                OrElse Me.DataSource IsNot m_List OrElse MyBase.BindingContext Is Nothing Then Exit Sub
+            Dim member As String = Me.DataMember
+            Me.SetDataBinding(Nothing, String.Empty)
+            Me.SetDataBinding(m_List, member)
+        End Sub
+
         Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
             Dim hit As HitTestInfo = Me.HitTest(e.X, e.Y)
             Dim count As Integer = RowCount
