@@ -339,7 +339,7 @@ Partial Public Class NativeMainWin
     End Sub
 
     Private Sub PrintPreviewClientList()
-        Dim oClient As New PrintClient(CType(DatabaseConfig.Database.ConstructConnectionString(m_ActiveDatabase), String))
+        Dim oClient As New PrintClient(m_ActiveDatabase)
         Dim printPreviewDialogClient As New PrintPreviewDialog
         ' Page and printer settings come from the shared ApplicationSettings instance, so every
         ' print and preview uses the page setup choices.
@@ -350,7 +350,7 @@ Partial Public Class NativeMainWin
         printPreviewDialogClient.ShowDialog()
     End Sub
     Private Sub PrinterPageSetup()
-        Dim oClient As New PrintClient(CType(DatabaseConfig.Database.ConstructConnectionString(m_ActiveDatabase), String))
+        Dim oClient As New PrintClient(m_ActiveDatabase)
         Dim pageSetupDialogClient As New System.Windows.Forms.PageSetupDialog
         pageSetupDialogClient.PageSettings = ApplicationSettings.GetInstance.PageSettings
         pageSetupDialogClient.PrinterSettings = ApplicationSettings.GetInstance.PrinterSettings
@@ -360,8 +360,9 @@ Partial Public Class NativeMainWin
         pageSetupDialogClient.AllowPrinter = True
         pageSetupDialogClient.AllowMargins = True
         If pageSetupDialogClient.ShowDialog = Windows.Forms.DialogResult.OK Then
-            If RegionInfo.CurrentRegion.IsMetric Then
-                ' Each margin is scaled by 2.54 on the way out, so a value of 100 becomes 254.
+            If RegionInfo.CurrentRegion.IsMetric AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then
+                ' Windows' dialog hands metric margins back 2.54 times too small, so each is scaled by
+                ' 2.54 on the way out. Mono's dialog converts millimetres itself and needs no scaling.
                 pageSetupDialogClient.PageSettings.Margins = Printing.PrinterUnitConvert.Convert(pageSetupDialogClient.PageSettings.Margins, Printing.PrinterUnit.ThousandthsOfAnInch, Printing.PrinterUnit.HundredthsOfAMillimeter)
             End If
         End If
@@ -382,7 +383,7 @@ Partial Public Class NativeMainWin
     End Sub
 
     Private Sub PrintClientList()
-        Dim oClient As New PrintClient(CType(DatabaseConfig.Database.ConstructConnectionString(m_ActiveDatabase), String))
+        Dim oClient As New PrintClient(m_ActiveDatabase)
         Dim PrintDialog1 As New PrintDialog
         oClient.PrintDocument.DefaultPageSettings = ApplicationSettings.GetInstance.PageSettings
         oClient.PrintDocument.PrinterSettings = ApplicationSettings.GetInstance.PrinterSettings
