@@ -101,6 +101,9 @@ Partial Public Class ALEConfig
         m_TransceiverID = TransceiverID
         m_ConnectionString = ConnectionString
         InitializeComponent()
+        ' .NET suspends every control's layout while it autoscales the form; Mono suspends only the
+        ' form, so the pages' anchors would move their controls before they are scaled.
+        For Each page As TabPage In TabControl1.TabPages : page.SuspendLayout() : Next
     End Sub
 
     ''' <summary>
