@@ -454,7 +454,7 @@ Partial Public Class TransceiverConfiguration
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub TrkBrScanRate_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TrkBrScanRate_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrkBrScanRate.ValueChanged
 
         'Return if the data is loading
         If m_DataLoading = True Then
@@ -518,7 +518,7 @@ Partial Public Class TransceiverConfiguration
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub TrkBrScanDwell_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TrkBrScanDwell_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrkBrScanDwell.ValueChanged
 
         'Return if the data is loading
         If m_DataLoading = True Then
@@ -554,7 +554,7 @@ Partial Public Class TransceiverConfiguration
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub TrkBrScanResume_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TrkBrScanResume_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrkBrScanResume.ValueChanged
 
         'Return if the data is loading
         If m_DataLoading = True Then
@@ -1021,7 +1021,7 @@ Partial Public Class TransceiverConfiguration
         Dim transceiverSettings As TransceiverSettings.TransceiverSettingsInfo = m_Transceiver.TransceiverSettings(0)
 
         ' This mapping relies on the combo's item order. Inserting or reordering items shifts
-        ' every mapping after that point. An index of -1 or above 4 changes nothing.
+        ' every mapping after that point. An index of -1 changes nothing.
         Select Case cboAntennaType.SelectedIndex
             Case 0
                 transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.BaseStation
@@ -1033,6 +1033,12 @@ Partial Public Class TransceiverConfiguration
                 transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.LinearAmpFitted
             Case 4
                 transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum._2019_Mobile_Antenna
+            Case 5
+                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.LoopAntenna
+            Case 6
+                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum.LinearWithATU
+            Case 7
+                transceiverSettings.AntennaType = BLL.TransceiverSettings.AntennaTypeEnum._2017_Mobile_Antenna
         End Select
 
     End Sub

@@ -353,11 +353,11 @@ Partial Public Class TransceiverConfiguration
     DeleteExclusionZone()
   End Sub
 
-  Private Sub btnAddChannelLabel_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub btnAddChannelLabel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddChannelLabel.Click
     PopulateChannelLabelGUI(AddChannelLabel())
   End Sub
 
-  Private Sub btnEditChannelLabel_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub btnEditChannelLabel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEditChannelLabel.Click
 
     If m_Transceiver.ChannelLabels.Count < Comms.DllDeclarations.GetMaxChannelLabels() Then
       PopulateChannelLabelGUI(EditChannelLabel())
@@ -369,7 +369,7 @@ Partial Public Class TransceiverConfiguration
 
   End Sub
 
-  Private Sub btnDeleteChannelLabel_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub btnDeleteChannelLabel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDeleteChannelLabel.Click
 
     Dim selectedLabels As Windows.Forms.ListBox.SelectedObjectCollection = lstChannelLabel.SelectedItems
     Dim madeADeletion As Boolean = False
@@ -421,7 +421,7 @@ Partial Public Class TransceiverConfiguration
 
   End Sub
 
-  Private Sub btnEditScanTableLabel_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub btnEditScanTableLabel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEditScanTableLabel.Click
     PopulateScanTableLabelGUI(EditScanTableLabel())
   End Sub
 
@@ -572,7 +572,7 @@ Partial Public Class TransceiverConfiguration
 
   End Sub
 
-  Private Sub chkSyllabicMuteEnabled_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub chkSyllabicMuteEnabled_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkSyllabicMuteEnabled.CheckedChanged
 
     If m_DataLoading Then Exit Sub
 
@@ -595,7 +595,7 @@ Partial Public Class TransceiverConfiguration
 
   End Sub
 
-  Private Sub chkSelcallEnabled_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub chkSelcallEnabled_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkSelcallEnabled.CheckedChanged
 
     If m_DataLoading Then Exit Sub
 
@@ -664,7 +664,7 @@ Partial Public Class TransceiverConfiguration
     End If
   End Sub
 
-  Private Sub chkPreProgrammedOverwrite_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub chkPreProgrammedOverwrite_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkPreProgrammedOverwrite.CheckedChanged
     If chkPreProgrammedOverwrite.Checked Then
       m_Transceiver.TransceiverSettings(0).IsPreProgrammedEnabled = True
     Else
@@ -692,7 +692,7 @@ Partial Public Class TransceiverConfiguration
     m_Transceiver.TransceiverSettings(0).MicFunction = BLL.TransceiverSettings.MicFunctionEnum.Volume
   End Sub
 
-  Private Sub chkScanning_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub chkScanning_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkScanning.CheckedChanged
     If chkScanning.Checked Then
       m_Transceiver.TransceiverSettings(0).IsScanningEnabled = True
     Else

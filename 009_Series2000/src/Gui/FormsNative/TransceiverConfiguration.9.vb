@@ -54,37 +54,37 @@ Namespace Gui.FormsNative
             Me.m_Transceiver.TransceiverSettings(0).AudioMute = TransceiverSettings.AudioMuteEnum.Medium
         End Sub
 
-        Private Sub radSyllabicMuteHigh_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Private Sub radSyllabicMuteHigh_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radSyllabicMuteHigh.CheckedChanged
             'Here is where the Data Change goes
             Me.m_Transceiver.TransceiverSettings(0).AudioMute = TransceiverSettings.AudioMuteEnum.High
         End Sub
 
-        Private Sub radMuteStateNone_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Private Sub radMuteStateNone_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radMuteStateNone.CheckedChanged
             'Here is where the Data Change goes
             Me.m_Transceiver.TransceiverSettings(0).MuteState = TransceiverSettings.MuteStateEnum.MuteOff
         End Sub
 
-        Private Sub radMuteStateSSLMute_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Private Sub radMuteStateSSLMute_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radMuteStateSSLMute.CheckedChanged
             'Here is where the Data Change goes
             Me.m_Transceiver.TransceiverSettings(0).MuteState = TransceiverSettings.MuteStateEnum.SSLMuteOn
         End Sub
 
-        Private Sub radMuteStateSyllabicMute_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Private Sub radMuteStateSyllabicMute_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radMuteStateSyllabicMute.CheckedChanged
             'Here is where the Data Change goes
             Me.m_Transceiver.TransceiverSettings(0).MuteState = TransceiverSettings.MuteStateEnum.AudioMuteOn
         End Sub
 
-        Private Sub radMuteStateSelcallMute_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Private Sub radMuteStateSelcallMute_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radMuteStateSelcallMute.CheckedChanged
             'Here is where the Data Change goes
             Me.m_Transceiver.TransceiverSettings(0).MuteState = TransceiverSettings.MuteStateEnum.SelcallMuteOn
         End Sub
 
-        Private Sub radLineAudioUnmuted_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Private Sub radLineAudioUnmuted_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radLineAudioUnmuted.CheckedChanged
             'Here is where the Data Change goes
             Me.m_Transceiver.TransceiverSettings(0).IsLineAudioFollowsMute = False
         End Sub
 
-        Private Sub radLineAudioFollowsMute_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Private Sub radLineAudioFollowsMute_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radLineAudioFollowsMute.CheckedChanged
             'Here is where the Data Change goes
             Me.m_Transceiver.TransceiverSettings(0).IsLineAudioFollowsMute = True
         End Sub
