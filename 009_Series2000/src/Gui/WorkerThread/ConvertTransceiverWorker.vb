@@ -218,8 +218,9 @@ Namespace Gui.WorkerThread
                 MasterChan.Label = "International ID1"
                 MasterChan.SelcallType = BLL.SelfId.SelcallEnum.International
                 ' TargetTransceiver and m_TargetTransceiver are the same object when called from
-                ' Start, so mixing them here has no effect.
-                m_TargetTransceiver.SelfIDs.Add(MasterChan)
+                ' Start, so mixing them here has no effect. The entry is saved first, so the
+                ' pack points at its stored ID.
+                m_TargetTransceiver.SelfIDs.Update()
                 m_TargetTransceiver.SelfIDINT4 = MasterChan.ID
             End If
 
@@ -235,7 +236,7 @@ Namespace Gui.WorkerThread
                 MasterChan.SelcallID = CStr(intINT6)
                 MasterChan.Label = "International ID2"
                 MasterChan.SelcallType = BLL.SelfId.SelcallEnum.International
-                m_TargetTransceiver.SelfIDs.Add(MasterChan)
+                m_TargetTransceiver.SelfIDs.Update()
                 m_TargetTransceiver.SelfIDINT6 = MasterChan.ID
             End If
 
