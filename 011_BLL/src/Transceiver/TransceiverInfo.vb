@@ -325,8 +325,8 @@ Namespace BLL.Transceiver
                 TargetTransceiver.GetTransceiverSettings()
                 TargetTransceiver.GetMenuLockSettings()
                 TargetTransceiver.GetExclusionZoneEnries()
-                ' Cleared and saved again. The copied self ID rows are not selected on the target,
-                ' so its four selections stay N/A after the copy.
+                ' Cleared and saved again. Once the self ID rows are copied below, the target
+                ' selects the copies of the rows the source selects.
                 TargetTransceiver.SelfIDINT4 = SELF_ID_NA
                 TargetTransceiver.SelfIDINT6 = SELF_ID_NA
                 TargetTransceiver.SelfIDOEM4 = SELF_ID_NA
@@ -349,6 +349,10 @@ Namespace BLL.Transceiver
                     ' Each self ID is saved as soon as it is created, not once after the loop.
                     TargetTransceiver.SelfIDs.Update()
                 Next
+                If OldSelfIDToNewSelfIDTable.ContainsKey(SelfIDINT4) Then TargetTransceiver.SelfIDINT4 = OldSelfIDToNewSelfIDTable(SelfIDINT4).ID
+                If OldSelfIDToNewSelfIDTable.ContainsKey(SelfIDINT6) Then TargetTransceiver.SelfIDINT6 = OldSelfIDToNewSelfIDTable(SelfIDINT6).ID
+                If OldSelfIDToNewSelfIDTable.ContainsKey(SelfIDOEM4) Then TargetTransceiver.SelfIDOEM4 = OldSelfIDToNewSelfIDTable(SelfIDOEM4).ID
+                If OldSelfIDToNewSelfIDTable.ContainsKey(SelfIDOEM6) Then TargetTransceiver.SelfIDOEM6 = OldSelfIDToNewSelfIDTable(SelfIDOEM6).ID
 
                 TargetTransceiver.Parent.Update()
 
@@ -360,8 +364,9 @@ Namespace BLL.Transceiver
                     newIDBookEntry.TransceiverID = TargetTransceiver.TransceiverID
                     newIDBookEntry.Label = Me.IdBookEntries.Item(j).Label
                     newIDBookEntry.SelcallID = Me.IdBookEntries.Item(j).SelcallID
-                    ' The SelfID value is taken from the source entry unchanged.
-                    newIDBookEntry.SelfID = Me.IdBookEntries.Item(j).SelfID
+                    ' The entry links to the copy of the source entry's self ID, or to none.
+                    newIDBookEntry.SelfID = SELF_ID_NA
+                    If OldSelfIDToNewSelfIDTable.ContainsKey(Me.IdBookEntries.Item(j).SelfID) Then newIDBookEntry.SelfID = OldSelfIDToNewSelfIDTable(Me.IdBookEntries.Item(j).SelfID).ID
                     newIDBookEntry.Fixed = Me.IdBookEntries.Item(j).Fixed
                     newIDBookEntry.PredialledSelcall = Me.IdBookEntries.Item(j).PredialledSelcall
                 Next j
