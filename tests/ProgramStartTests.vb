@@ -1,0 +1,226 @@
+Imports Xunit
+Imports System.Windows.Forms
+Imports Series2000
+Imports Series2000.Gui.FormsNative
+Imports BLL.Transceiver
+
+' The program's start and its File menu (New / Open / Close / Exit) on the main window under Xvfb,
+' and OpenDatabaseWorker's upgrade of a version-4 client list.
+Public Class ProgramStartTests
+
+    ' A client list as CreateDatabaseWorker makes it, with one pack added through BLL.
+    Private Shared Function NewList(ByVal path As String, ByVal packName As String) As String
+        Dim schema As New DatabaseCreation.ClientDatabaseSchema
+        schema.CreateNewDatabase(path)
+        Dim transceivers As New TransceiverInfoCollection(DatabaseConfig.Database.ConstructConnectionString(path))
+        transceivers.Version = 5.0
+        transceivers.UpdateProperties()
+        AddPack(transceivers, packName)
+        Return path
+    End Function
+
+    Private Shared Function AddPack(ByVal transceivers As TransceiverInfoCollection, ByVal packName As String) As TransceiverInfo
+        transceivers.GetAllTransceivers()
+        Dim t As TransceiverInfo = transceivers.Create()
+        t.ClientName = packName
+        t.DateCreated = DateTime.Now
+        t.DateModified = DateTime.Now
+        transceivers.Update()
+        Return t
+    End Function
+
+    Private Shared Function NewDir() As String
+        Return IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "start-" & Guid.NewGuid().ToString("N"))).FullName
+    End Function
+
+    ' The main window as Initialise.Main makes it: AppPath (where MainWin.ini is kept) first, then
+    ' the form, shown; its Load opens the list named on the command line or saved last.
+    Private Shared Function ShowMainWin(ByVal appPath As String, ByVal lastList As String) As NativeMainWin
+        ApplicationSettings.GetInstance.TransceiverDatabasePath = lastList
+        GetType(NativeMainWin).Assembly.GetType("Series2000.globals").GetField("AppPath").SetValue(Nothing, appPath)
+        Dim form As New NativeMainWin
+        form.Show()
+        Return form
+    End Function
+
+    Private Shared Function Grid(ByVal form As Form) As DataGrid
+        Return CType(form.Controls.Find("DataGridTransceiver", True)(0), DataGrid)
+    End Function
+
+    Private Shared Function FileMenu(ByVal form As Form, ByVal name As String) As ToolStripItem
+        Dim menu As ToolStrip = CType(form.Controls.Find("MainMenu", True)(0), ToolStrip)
+        Return CType(menu.Items("MenuItemFile"), ToolStripDropDownItem).DropDownItems(name)
+    End Function
+
+    ' Mono's file dialog is a form: once the dialog titled title shows, the file name is typed and
+    ' its Save/Open button pressed.
+    Private Shared Sub AnswerFileDialog(ByVal title As String, ByVal path As String)
+        Dim poll As New Timer With {.Interval = 100}
+        AddHandler poll.Tick, Sub()
+                                  For Each f As Form In Application.OpenForms
+                                      If f.Text = title AndAlso f.Visible Then
+                                          poll.Stop()
+                                          f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                                          f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                                          Return
+                                      End If
+                                  Next
+                              End Sub
+        poll.Start()
+    End Sub
+
+    ' `mono Series2000.exe list` (run as a user with a home of its own): the list on the command line
+    ' is opened through OpenDatabaseWorker, and stored as the last list once it shows.
+    <Fact>
+    Public Sub ProgramOpensTheListNamedOnItsCommandLine()
+        Dim home As String = NewDir()
+        Dim list As String = NewList(IO.Path.Combine(home, "clients.brt"), "Base Camp")
+        Dim start As New ProcessStartInfo("mono", """" & GetType(NativeMainWin).Assembly.Location & """ """ & list & """") With {.UseShellExecute = False}
+        start.EnvironmentVariables("HOME") = home
+        Dim program As Process = Process.Start(start)
+        Dim stored As Boolean = False
+        Try
+            For n As Integer = 1 To 600
+                Threading.Thread.Sleep(100)
+                stored = IO.Directory.GetFiles(home, "values.xml", IO.SearchOption.AllDirectories).Any(Function(f) IO.File.ReadAllText(f).Contains(list))
+                If stored OrElse program.HasExited Then Exit For
+            Next
+            Assert.False(program.HasExited)
+            Assert.True(stored)
+        Finally
+            If Not program.HasExited Then program.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FileNewMakesTheListThroughItsProgressForm()
+        Dim dir As String = NewDir()
+        Dim path As String = IO.Path.Combine(dir, "new.brt")
+        Dim form As NativeMainWin = ShowMainWin(dir, String.Empty)
+        Assert.False(FileMenu(form, "MenuItemFileCloseClientList").Enabled)
+
+        AnswerFileDialog("New Client Database", path)
+        FileMenu(form, "MenuItemFileNewClientList").PerformClick()
+        Assert.Equal(5.0, New TransceiverInfoCollection(DatabaseConfig.Database.ConstructConnectionString(path)).Version)
+        Assert.EndsWith(" - new.brt", form.Text)
+        Assert.Equal(0, CType(Grid(form).DataSource, IList).Count)
+        Assert.True(FileMenu(form, "MenuItemFileCloseClientList").Enabled)
+        Assert.Equal(path, ApplicationSettings.GetInstance.TransceiverDatabasePath)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FileCloseEmptiesTheGridAndFileOpenShowsTheListAgain()
+        Dim dir As String = NewDir()
+        Dim path As String = NewList(IO.Path.Combine(dir, "clients.brt"), "Base Camp")
+        Dim form As NativeMainWin = ShowMainWin(dir, path)
+        Assert.Equal("Base Camp", Grid(form)(0, 0))
+
+        FileMenu(form, "MenuItemFileCloseClientList").PerformClick()
+        Assert.Null(Grid(form).DataSource)
+        Assert.False(FileMenu(form, "MenuItemFileCloseClientList").Enabled)
+        Assert.Equal(String.Empty, ApplicationSettings.GetInstance.TransceiverDatabasePath)
+
+        AnswerFileDialog("Open Client Database", path)
+        FileMenu(form, "MenuItemFileOpenClientList").PerformClick()
+        Assert.Equal("Base Camp", Grid(form)(0, 0))
+        Assert.EndsWith(" - clients.brt", form.Text)
+        Assert.Equal(path, ApplicationSettings.GetInstance.TransceiverDatabasePath)
+        form.Close()
+    End Sub
+
+    ' Exit keeps the grid's column widths in MainWin.ini; the next start reads them back and
+    ' reopens the last list.
+    <Fact>
+    Public Sub FileExitWritesMainWinIniAndTheNextStartReopensTheList()
+        Dim dir As String = NewDir()
+        Dim path As String = NewList(IO.Path.Combine(dir, "clients.brt"), "Base Camp")
+        Dim form As NativeMainWin = ShowMainWin(dir, path)
+        Grid(form).TableStyles(0).GridColumnStyles("ClientName").Width = 222
+        FileMenu(form, "MenuItemFileExit").PerformClick()
+        ' Exit ends the message loop too (Application.Exit); taking that request here lets the next
+        ' dialogs on this thread run.
+        Application.DoEvents()
+        Assert.True(form.IsDisposed)
+        Assert.Contains("ClientName = 222", IO.File.ReadAllText(IO.Path.Combine(dir, "MainWin.ini")))
+
+        Dim restarted As NativeMainWin = ShowMainWin(dir, ApplicationSettings.GetInstance.TransceiverDatabasePath)
+        Assert.Equal("Base Camp", Grid(restarted)(0, 0))
+        Assert.Equal(222, Grid(restarted).TableStyles(0).GridColumnStyles("ClientName").Width)
+        restarted.Close()
+    End Sub
+
+    ' Runs a worker on this thread, as Background.Controller runs it on its own.
+    Private Class Progress
+        Implements Background.IController
+        Public Cancelled As Boolean = True, Fault As Exception
+        Public ReadOnly Property Running As Boolean Implements Background.IController.Running
+            Get
+                Return True
+            End Get
+        End Property
+        Public ReadOnly Property Percent As Integer Implements Background.IController.Percent
+        Public Sub SetPercent(ByVal p As Integer) Implements Background.IController.SetPercent
+        End Sub
+        Public Sub Display(ByVal text As String) Implements Background.IController.Display
+        End Sub
+        Public Sub Completed(ByVal c As Boolean) Implements Background.IController.Completed
+            Cancelled = c
+        End Sub
+        Public Sub Failed(ByVal e As Exception) Implements Background.IController.Failed
+            Fault = e
+        End Sub
+    End Class
+
+    ' A version-4 list keeps its selcall IDs (BCD) in Transceiver columns; opening it (No to the
+    ' backup) moves them into SelfId rows the pack points at, drops the columns and stamps 5.0.
+    <Fact>
+    Public Sub OpeningAVersion4ListMovesItsSelcallIdsIntoSelfIds()
+        Dim path As String = NewList(IO.Path.Combine(NewDir(), "old.brt"), "Old Pack")
+        Dim conn As String = DatabaseConfig.Database.ConstructConnectionString(path)
+        ' The stand-in's own OleDbConnection, through the base classes.
+        Dim db As Common.DbConnection = CType(Activator.CreateInstance(GetType(TransceiverInfoCollection).Assembly.GetType("System.Data.OleDb.OleDbConnection"), conn), Common.DbConnection)
+        db.Open()
+        For Each sql As String In New String() {"ALTER TABLE Transceiver ADD COLUMN Selcall_ID1 LONG", "ALTER TABLE Transceiver ADD COLUMN Selcall_ID2 LONG", _
+                "ALTER TABLE Transceiver ADD COLUMN Selcall_SixDigit_ID LONG", "UPDATE Transceiver SET Selcall_ID1 = ?, Selcall_ID2 = ?, Selcall_SixDigit_ID = ?", "UPDATE Properties SET Version = ?"}
+            Dim cmd As Common.DbCommand = db.CreateCommand()
+            cmd.CommandText = sql
+            For Each value As Object In If(sql.StartsWith("UPDATE T"), New Object() {&H1234, &HA000, &H123456}, If(sql.StartsWith("UPDATE P"), New Object() {4.0}, New Object() {}))
+                Dim p As Common.DbParameter = cmd.CreateParameter()
+                p.Value = value
+                cmd.Parameters.Add(p)
+            Next
+            cmd.ExecuteNonQuery()
+        Next
+        db.Close()
+
+        Dim worker As New Series2000.Gui.WorkerThread.OpenDatabaseWorker(Nothing, path)
+        Dim progress As New Progress
+        worker.Initialize(progress)
+        Dim poll As New Timer With {.Interval = 100}
+        AddHandler poll.Tick, Sub()
+                                  For Each f As Form In Application.OpenForms
+                                      If f.Text = "Incompatible Database" Then poll.Stop() : f.Controls.OfType(Of Button)().First(Function(b) b.Text = "No").PerformClick() : Return
+                                  Next
+                              End Sub
+        poll.Start()
+        worker.Start()
+        Assert.Null(progress.Fault)
+        Assert.False(progress.Cancelled)
+
+        Dim reopened As New TransceiverInfoCollection(conn)
+        Assert.Equal(5.0, reopened.Version)
+        reopened.GetAllTransceivers()
+        Dim t As TransceiverInfo = reopened(0)
+        Assert.Throws(Of ArgumentException)(Function() reopened.GetAllData(t)("Selcall_ID1"))
+        t.GetSelfIdEntries()
+        Assert.Equal(4, t.SelfIDs.Count)
+        Assert.Equal("International ID1", t.SelfIDs.GetItem(t.SelfIDINT4).Label)
+        Assert.Equal(BLL.SelfId.SelfIdInfo.DecodeSelcallID(&HF1234), t.SelfIDs.GetItem(t.SelfIDINT4).SelcallID)
+        ' &HA000 is no BCD number: the OEM ID becomes 0000.
+        Assert.Equal(BLL.SelfId.SelfIdInfo.DecodeSelcallID(&HF0000), t.SelfIDs.GetItem(t.SelfIDOEM4).SelcallID)
+        Assert.Equal(BLL.SelfId.SelfIdInfo.DecodeSelcallID(&HF123456), t.SelfIDs.GetItem(t.SelfIDINT6).SelcallID)
+        Assert.Equal(1, t.SelfIDs.GetItem(t.SelfIDOEM6).SelcallType)
+    End Sub
+
+End Class
