@@ -8,12 +8,13 @@
 '   SAR                 OK; after the PC's XOFF XON, XOFF ALE pack XON checksum
 '   SAW                 OK; XOFF XON when ready; takes XOFF ALE pack XON checksum
 '   SThhmmddMMyy        sets the clock
-'   SERASEE2            erases the image (0xFF in every byte)
+'   SERASEE2            erases the image (0xFF in every byte) and defaults the ALE pack
 '   Y<code>             the unlock line
 '   *                   firmware: CR; header (flag, page count, their complements) CR; CR once
 '                       the flash is erased; CR after each 256-byte page
 '   SD<len>             OK; XOFF XON when ready; takes the len DSP bytes
-' The image and the ALE pack are kept in the file named on the command line (created erased).
+' The image and the ALE pack are kept in the file named on the command line (created erased, with
+' the default ALE pack).
 ' Each command is logged to stdout.
 '   mono Device.exe <state file> [COMn] [-ale]
 Imports System.IO
@@ -21,6 +22,8 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports System.Text
 Imports System.Threading
+Imports ALEFillObjects
+Imports Series2000.ALEFillControl.Methods
 
 Module Device
 
@@ -38,7 +41,7 @@ Module Device
 
     Private m_StateFile As String
     Private m_Image As String
-    Private m_AlePack As String = String.Empty
+    Private m_AlePack As String = DefaultAlePack()
     Private m_AleEnabled As Boolean = False
     Private m_Clock As DateTime = DateTime.Now
 
@@ -85,6 +88,24 @@ Module Device
 
     Private Function ErasedImage() As String
         Return New String("F"c, SharedConstants.Constants.SizeofEntireE2())
+    End Function
+
+    ' The ALE pack a transceiver holds before any is sent, in the program's layout: the fixed records
+    ' the receive path reads (every network slot, system, call and sounding settings, at their
+    ' defaults), the preset map the call settings name and the self address the sounding settings
+    ' name (as the program's own default ALE data has them). The scanning call length is the
+    ' program's default, 0 (automatic): the fill object's default, 100, is outside its range 0 to 99.
+    Private Function DefaultAlePack() As String
+        SetMemoryMap(String.Empty)
+        For i As Integer = 0 To SharedConstants.Constants.ConstNETWORKLIST_NUMBER() - 1
+            putNetworkTable(i, New NetworkTable With {.Index = CByte(i)}.extractData())
+        Next
+        putPresetMap(0, New PresetMap With {.PresetMapAlias = "DEFAULT"}.extractData())
+        putAddressTable(0, New AddressTable With {.AddressAlias = "BASESTATION", .Address = "ABC", .Type = AddressTable.e_Type.Self}.extractData())
+        putSystemSettings(New SystemSettings With {.ScanningCallLength = 0}.extractData())
+        putCallSettings(New CallSettings().extractData())
+        putSoundingSettings(New SoundingSettings().extractData())
+        Return GetMemoryMap()
     End Function
 
     ' Two lines: E2=<image text> and ALE=<ALE pack, two hex digits a byte>.
@@ -238,8 +259,9 @@ Module Device
                 Log("ST: clock set to {0:yyyy-MM-dd HH:mm}", m_Clock)
             Case Line = "SERASEE2"
                 m_Image = ErasedImage()
+                m_AlePack = DefaultAlePack()
                 SaveState()
-                Log("SERASEE2: image erased")
+                Log("SERASEE2: image erased, ALE pack defaulted")
             Case Line.StartsWith("Y")
                 Log("Unlock: code {0}", Line.Substring(1))
             Case Line.StartsWith("SD")

@@ -607,14 +607,15 @@ Namespace Gui.WorkerThread
                 TxcvrMenuLockSettings.Parent.Update()
 
                 ' Without ALE on the radio, the ALE tables are still filled with default entries
-                ' for this transceiver.
+                ' for this transceiver; the additional defaults preset its first channel, so an
+                ' erased transceiver (no channels) gets only the first ones.
                 If ALEEnabled Then
                     ReceiveALE(Transceiver, ChannelHash)
                 Else
                     m_Controller.Display("Creating ALE data")
                     Dim AleBLL As New ALE.Library.ALE(Transceiver.Parent.ConnectionString)
                     AleBLL.CreateNewALEEntry(Transceiver.TransceiverID)
-                    AleBLL.AdditionalDefaults()
+                    If Transceiver.Channels.Count > 0 Then AleBLL.AdditionalDefaults()
                 End If
 
                 m_Controller.Completed(False)
