@@ -7,7 +7,9 @@ Imports BLL.Transceiver
 
 ' File › Print / Print Preview / Page Setup (PrintClient) and Pack › Print / Print Preview
 ' (PrintTransceiver) from the main window under Xvfb. Print goes to the default CUPS printer
-' (cups-pdf), whose PDF is read back with pdftotext.
+' (cups-pdf), whose PDF is read back with pdftotext. Mono's libgdiplus draws printed text 100/72
+' too large and too far from the page's corner, so only text within the upper-left 72% of a page
+' reaches the PDF: the printed lists here stay within it (the preview draws every line).
 Public Class PrintingTests
 
     ' A client list whose packs each hold eight scan table labels, a label, channels, settings and
