@@ -353,8 +353,9 @@ Partial Public Class FormChannelPreset
         cboChannelPresetNumber.DisplayMember = "ChannelNumber"
         cboChannelPresetNumber.ValueMember = "ID"
         ' DataSource is assigned before this binding so that SelectedValue can resolve against the
-        ' list's ID member.
-        cboChannelPresetNumber.DataBindings.Add("SelectedValue", m_ChannelPreset, "ChannelID")
+        ' list's ID member. A pick is written back as it is made (as .NET writes back only a changed
+        ' value), so an empty combo never fails validation and the dialog can close.
+        cboChannelPresetNumber.DataBindings.Add("SelectedValue", m_ChannelPreset, "ChannelID", True, DataSourceUpdateMode.OnPropertyChanged)
 
         'Sounding address
         If m_SoundingAddresses_Differ Then
@@ -366,7 +367,7 @@ Partial Public Class FormChannelPreset
         cboSoundingAddress.DataSource = AddressList
         cboSoundingAddress.DisplayMember = "AddressAlias"
         cboSoundingAddress.ValueMember = "ID"
-        cboSoundingAddress.DataBindings.Add("SelectedValue", m_ChannelPreset, "SoundingAddressID")
+        cboSoundingAddress.DataBindings.Add("SelectedValue", m_ChannelPreset, "SoundingAddressID", True, DataSourceUpdateMode.OnPropertyChanged)
 
     End Sub
 
