@@ -246,7 +246,7 @@ Public Class FormNetwork
                 ' otherwise add member in the slot from the original set of beneficiaries
                 ' where the GUI does not specify any member
                 '
-                If Not CurrentAssignments(i) Is Nothing Then arrNetworkAddress(i) = CType(ReferenceNetwork.AssignmentsHash(i + 1), ALE.Library.NetworkAddress)
+                If Not CurrentAssignments(i + 1) Is Nothing Then arrNetworkAddress(i) = CType(ReferenceNetwork.AssignmentsHash(i + 1), ALE.Library.NetworkAddress)
 
             End If
 
