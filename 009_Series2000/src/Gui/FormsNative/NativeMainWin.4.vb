@@ -532,6 +532,18 @@ Partial Public Class NativeMainWin
     End Sub
 
     ''' <summary>
+    ''' F1 raises HelpRequested. Windows makes the help request from the F1 key itself; Mono's
+    ''' forms do not, so the key is taken here.
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        If keyData = Keys.F1 Then
+            OnHelpRequested(New HelpEventArgs(Control.MousePosition))
+            Return True
+        End If
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
+    ''' <summary>
     ''' Firmware update and unlock are enabled only while the active device is infrared.
     ''' </summary>
     Private Sub ComDevice_DeviceChanged(ByVal Sender As Object, ByVal ActiveComDevice As Comms.ComDeviceType)
