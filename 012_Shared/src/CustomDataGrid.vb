@@ -99,6 +99,20 @@ Namespace CustomDataGrid
             Me.SetDataBinding(m_List, member)
         End Sub
 
+        ''' <summary>
+        ''' The main window disables the grid while it adds to the bound list with the list's events
+        ''' off and the binding suspended (Pack › Receive). On .NET, ResumeBinding makes the grid
+        ''' read the list again; Mono's only clears a flag, so the grid binds afresh when enabled.
+        ''' </summary>
+        Protected Overrides Sub OnEnabledChanged(ByVal e As EventArgs)
+            If Me.Enabled AndAlso m_List IsNot Nothing AndAlso Me.DataSource Is m_List Then
+                Dim member As String = Me.DataMember
+                Me.SetDataBinding(Nothing, String.Empty)
+                Me.SetDataBinding(m_List, member)
+            End If
+            MyBase.OnEnabledChanged(e)
+        End Sub
+
         Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
             Dim hit As HitTestInfo = Me.HitTest(e.X, e.Y)
             Dim count As Integer = RowCount
