@@ -7,6 +7,14 @@ Imports BLL.Transceiver
 ' The program's start and its File menu (New / Open / Close / Exit) on the main window under Xvfb,
 ' and OpenDatabaseWorker's upgrade of a version-4 client list.
 Public Class ProgramStartTests
+    Implements IDisposable
+
+    ' The last list saved in the registry is the user's: each test puts it back.
+    Private ReadOnly m_LastList As String = ApplicationSettings.GetInstance.TransceiverDatabasePath
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ApplicationSettings.GetInstance.TransceiverDatabasePath = m_LastList
+    End Sub
 
     ' A client list as CreateDatabaseWorker makes it, with one pack added through BLL.
     Private Shared Function NewList(ByVal path As String, ByVal packName As String) As String
