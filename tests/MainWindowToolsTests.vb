@@ -31,7 +31,7 @@ Public Class MainWindowToolsTests
         For Each name As String In packs
             Dim t As TransceiverInfo = transceivers.Create()
             t.ClientName = name
-            t.SerialNumber = "SN " & name
+            t.SerialNumber = CStr(1000 + transceivers.Count)
             transceivers.Update()
             t.GetTransceiverSettings()
             t.TransceiverSettings.Create().TransceiverID = t.TransceiverID
