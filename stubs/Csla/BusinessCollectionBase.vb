@@ -1,12 +1,15 @@
 ' Stand-in for CSLA 1.x, written from its callers in 003_ALEGui and 005_ALELibrary.
 ' Base of a collection of business objects (or, for the read-only lists, of plain values added
 ' through InnerList). A child removed through List is marked deleted and kept in deletedList
-' until the collection's save writes the delete.
+' until the collection's save writes the delete. Bound grids learn of each added, removed or
+' replaced child through IBindingList.ListChanged; they may not add, edit, remove or sort rows.
+
+Imports System.ComponentModel
 
 <Serializable()> _
 Public MustInherit Class BusinessCollectionBase
     Inherits CollectionBase
-    Implements IUndoable
+    Implements IUndoable, IBindingList
 
     ''' <summary>
     ''' The children removed since the last save.
@@ -93,6 +96,70 @@ Public MustInherit Class BusinessCollectionBase
             deletedList.Add(value)
         End If
         MyBase.OnRemoveComplete(index, value)
+        RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.ItemDeleted, index))
+    End Sub
+
+#End Region
+
+#Region " Change notification for bound controls "
+
+    <NonSerialized()> Public Event ListChanged As ListChangedEventHandler Implements IBindingList.ListChanged
+
+    Protected Overrides Sub OnInsertComplete(ByVal index As Integer, ByVal value As Object)
+        RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.ItemAdded, index))
+    End Sub
+
+    Protected Overrides Sub OnSetComplete(ByVal index As Integer, ByVal oldValue As Object, ByVal newValue As Object)
+        RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.ItemChanged, index))
+    End Sub
+
+    Protected Overrides Sub OnClearComplete()
+        RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.Reset, -1))
+    End Sub
+
+    Private ReadOnly Property AllowChange() As Boolean Implements IBindingList.AllowNew, IBindingList.AllowEdit, IBindingList.AllowRemove, IBindingList.SupportsSearching, IBindingList.SupportsSorting, IBindingList.IsSorted
+        Get
+            Return False
+        End Get
+    End Property
+
+    Private ReadOnly Property SupportsChangeNotification() As Boolean Implements IBindingList.SupportsChangeNotification
+        Get
+            Return True
+        End Get
+    End Property
+
+    Private ReadOnly Property SortProperty() As PropertyDescriptor Implements IBindingList.SortProperty
+        Get
+            Return Nothing
+        End Get
+    End Property
+
+    Private ReadOnly Property SortDirection() As ListSortDirection Implements IBindingList.SortDirection
+        Get
+            Return ListSortDirection.Ascending
+        End Get
+    End Property
+
+    Private Function AddNew() As Object Implements IBindingList.AddNew
+        Throw New NotSupportedException(Me.GetType.Name & " adds its children itself")
+    End Function
+
+    Private Function Find(ByVal [property] As PropertyDescriptor, ByVal key As Object) As Integer Implements IBindingList.Find
+        Throw New NotSupportedException(Me.GetType.Name & " can not be searched")
+    End Function
+
+    Private Sub ApplySort(ByVal [property] As PropertyDescriptor, ByVal direction As ListSortDirection) Implements IBindingList.ApplySort
+        Throw New NotSupportedException(Me.GetType.Name & " can not be sorted")
+    End Sub
+
+    Private Sub AddIndex(ByVal [property] As PropertyDescriptor) Implements IBindingList.AddIndex
+    End Sub
+
+    Private Sub RemoveIndex(ByVal [property] As PropertyDescriptor) Implements IBindingList.RemoveIndex
+    End Sub
+
+    Private Sub RemoveSort() Implements IBindingList.RemoveSort
     End Sub
 
 #End Region
