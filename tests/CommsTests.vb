@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Text
-Imports System.Threading
 Imports Xunit
 
 ' SerialTransceiverTransport against the stand-in transceiver (stubs/Device), started here under
@@ -16,28 +15,9 @@ Public Class CommsTests
     Private m_StateFile As String = Path.GetTempFileName()
     Private m_Transport As Comms.SerialTransceiverTransport
 
-    Private Shared Function PointCom9AtFreePort() As Integer
-        Dim Listener As New TcpListener(IPAddress.Loopback, 0)
-        Listener.Start()
-        Dim Port As Integer = CType(Listener.LocalEndpoint, IPEndPoint).Port
-        Listener.Stop()
-        Environment.SetEnvironmentVariable("COMPORT_COM9", "127.0.0.1:" & Port)
-        Return Port
-    End Function
-
     Private Function StartDevice(ByVal Options As String) As Comms.SerialTransceiverTransport
-        PointCom9AtFreePort()
         File.Delete(m_StateFile)
-        Dim Exe As String = Path.Combine(Path.GetDirectoryName(GetType(CommsTests).Assembly.Location), "Device.exe")
-        Dim Info As New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" COM9 {2}", Exe, m_StateFile, Options))
-        Info.UseShellExecute = False
-        Info.RedirectStandardOutput = True
-        Dim Listening As New ManualResetEvent(False)
-        m_Device = New Process With {.StartInfo = Info}
-        AddHandler m_Device.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing AndAlso e.Data.Contains("Listening") Then Listening.Set()
-        m_Device.Start()
-        m_Device.BeginOutputReadLine()
-        Assert.True(Listening.WaitOne(20000), "the stand-in transceiver did not start")
+        m_Device = DeviceHelper.StartDevice(9, m_StateFile, Options)
         m_Transport = New Comms.SerialTransceiverTransport(9)
         Return m_Transport
     End Function
@@ -93,9 +73,9 @@ Public Class CommsTests
     ' A peer that answers SAR with an ALE pack whose checksum is wrong.
     <Fact>
     Public Sub CorruptedChecksumRaisesChecksumException()
-        Dim Listener As New TcpListener(IPAddress.Loopback, PointCom9AtFreePort())
+        Dim Listener As New TcpListener(IPAddress.Loopback, PointComAtFreePort(9))
         Listener.Start()
-        Tasks.Task.Run(
+        Threading.Tasks.Task.Run(
             Sub()
                 Using Client As TcpClient = Listener.AcceptTcpClient(), Stream As NetworkStream = Client.GetStream()
                     Dim Reply As Action(Of Integer, String) =
@@ -122,7 +102,7 @@ Public Class CommsTests
 
     <Fact>
     Public Sub NoDeviceRaisesTimeoutException()
-        PointCom9AtFreePort()
+        PointComAtFreePort(9)
         m_Transport = New Comms.SerialTransceiverTransport(9)
         Assert.Throws(Of Comms.TimeoutException)(Sub() m_Transport.EraseEntireE2())
     End Sub

@@ -1,7 +1,4 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Threading
 Imports Xunit
 Imports BLL.Transceiver
 Imports ALEFillObjects
@@ -16,49 +13,9 @@ Public Class SendReceiveTests
     Private m_Device As Process
     Private m_StateFile As String = Path.GetTempFileName()
 
-    ' The progress form's part: waits for the worker's outcome.
-    Private Class Client
-        Implements Background.IClient
-        Public ReadOnly Done As New ManualResetEvent(False)
-        Public Failure As Exception
-        Public Sub Start(ByVal Controller As Background.Controller) Implements Background.IClient.Start
-        End Sub
-        Public Sub Display(ByVal Text As String) Implements Background.IClient.Display
-        End Sub
-        Public Sub Failed(ByVal e As Exception) Implements Background.IClient.Failed
-            Failure = e
-            Done.Set()
-        End Sub
-        Public Sub Completed(ByVal Cancelled As Boolean) Implements Background.IClient.Completed
-            If Cancelled Then Failure = New Exception("cancelled")
-            Done.Set()
-        End Sub
-    End Class
-
-    Private Shared Sub Run(ByVal Worker As Background.IWorker)
-        Dim Client As New Client
-        Dim Controller As New Background.Controller(Client)
-        Controller.Start(Worker)
-        Assert.True(Client.Done.WaitOne(120000), "the worker did not finish")
-        If Client.Failure IsNot Nothing Then Throw New Exception("the worker failed", Client.Failure)
-    End Sub
-
     Private Function StartDevice() As Comms.ComDevice
-        Dim Listener As New TcpListener(IPAddress.Loopback, 0)
-        Listener.Start()
-        Environment.SetEnvironmentVariable("COMPORT_COM8", "127.0.0.1:" & CType(Listener.LocalEndpoint, IPEndPoint).Port)
-        Listener.Stop()
         File.Delete(m_StateFile)
-        Dim Exe As String = Path.Combine(Path.GetDirectoryName(GetType(SendReceiveTests).Assembly.Location), "Device.exe")
-        Dim Info As New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" COM8 -ale", Exe, m_StateFile))
-        Info.UseShellExecute = False
-        Info.RedirectStandardOutput = True
-        Dim Listening As New ManualResetEvent(False)
-        m_Device = New Process With {.StartInfo = Info}
-        AddHandler m_Device.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing AndAlso e.Data.Contains("Listening") Then Listening.Set()
-        m_Device.Start()
-        m_Device.BeginOutputReadLine()
-        Assert.True(Listening.WaitOne(20000), "the stand-in transceiver did not start")
+        m_Device = DeviceHelper.StartDevice(8, m_StateFile, "-ale")
         Dim Device As Comms.ComDevice = Comms.ComDevice.GetInstance()
         Device.DeviceType = Comms.ComDeviceType.Serial
         Device.ComPort = 8
@@ -167,8 +124,8 @@ Public Class SendReceiveTests
         Transceivers.GetAllTransceivers()
         Dim Sent As TransceiverInfo = NewPack(Transceivers)
 
-        Run(New Series2000.Gui.WorkerThread.SendTransceiverPackWorker(Sent, Device, Transceivers.ConnectionString))
-        Run(New Series2000.Gui.WorkerThread.ReceiveTransceiverPackWorker(Transceivers, Device))
+        Assert.Null(RunWorker(New Series2000.Gui.WorkerThread.SendTransceiverPackWorker(Sent, Device, Transceivers.ConnectionString)))
+        Assert.Null(RunWorker(New Series2000.Gui.WorkerThread.ReceiveTransceiverPackWorker(Transceivers, Device)))
 
         Dim Got As TransceiverInfo = Transceivers.LastTransceiverCreated
         Assert.NotEqual(Sent.TransceiverID, Got.TransceiverID)

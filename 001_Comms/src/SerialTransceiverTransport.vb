@@ -38,6 +38,10 @@ Public Class SerialTransceiverTransport
     Private Sub InitialiseTimer()
         Timer100.Interval = 100  'in ms
         TimerValue = 0  'reset the timer
+        ' The timer ticks where its thread's messages are pumped (DoEvents in the waits). Under
+        ' Mono a timer started on a thread that has no message queue yet never ticks there, so
+        ' the queue is made first.
+        Windows.Forms.Application.DoEvents()
         Timer100.Start()
     End Sub
 
