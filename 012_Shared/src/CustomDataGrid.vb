@@ -113,6 +113,23 @@ Namespace CustomDataGrid
             MyBase.OnEnabledChanged(e)
         End Sub
 
+        ''' <summary>
+        ''' Mono's grid takes a plain Enter for itself (next row, or the cell's editor, which then
+        ''' hands its keys to ProcessKeyPreview) before any KeyPress is raised; the forms open the
+        ''' current row on Enter from KeyPress, so Enter is handed to KeyPress here.
+        ''' </summary>
+        Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+            If keyData <> Keys.Enter Then Return MyBase.ProcessDialogKey(keyData)
+            Me.OnKeyPress(New KeyPressEventArgs(ChrW(13)))
+            Return True
+        End Function
+
+        Protected Overrides Function ProcessKeyPreview(ByRef m As Message) As Boolean
+            If m.Msg <> &H100 OrElse (CInt(m.WParam) Or Control.ModifierKeys) <> Keys.Enter Then Return MyBase.ProcessKeyPreview(m)
+            Me.OnKeyPress(New KeyPressEventArgs(ChrW(13)))
+            Return True
+        End Function
+
         Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
             Dim hit As HitTestInfo = Me.HitTest(e.X, e.Y)
             Dim count As Integer = RowCount
