@@ -67,6 +67,8 @@ Namespace CustomDataGrid
         End Sub
 
         Private m_List As System.ComponentModel.IBindingList
+        ' The list's count when the grid last heard of it (it has that many rows).
+        Private m_Rows As Integer
 
         ''' <summary>
         ''' Mono's grid, when an empty bound list gets its first item, moves its current row onto
@@ -82,6 +84,7 @@ Namespace CustomDataGrid
                 If list IsNot Nothing AndAlso list IsNot m_List Then
                     If m_List IsNot Nothing Then RemoveHandler m_List.ListChanged, AddressOf List_ListChanged
                     m_List = list
+                    m_Rows = list.Count
                     AddHandler m_List.ListChanged, AddressOf List_ListChanged
                 End If
                 Return MyBase.BindingContext
@@ -92,6 +95,7 @@ Namespace CustomDataGrid
         End Property
 
         Private Sub List_ListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs)
+            m_Rows = m_List.Count
             If e.ListChangedType <> System.ComponentModel.ListChangedType.ItemAdded OrElse m_List.Count <> 1 _
                 OrElse Me.DataSource IsNot m_List OrElse MyBase.BindingContext Is Nothing Then Exit Sub
             Dim member As String = Me.DataMember
@@ -102,13 +106,19 @@ Namespace CustomDataGrid
         ''' <summary>
         ''' The main window disables the grid while it adds to the bound list with the list's events
         ''' off and the binding suspended (Pack › Receive). On .NET, ResumeBinding makes the grid
-        ''' read the list again; Mono's only clears a flag, so the grid binds afresh when enabled.
+        ''' read the list again; Mono's only clears a flag, so the grid binds afresh when enabled
+        ''' with fewer or more rows than the list has; its current and selected rows are kept.
         ''' </summary>
         Protected Overrides Sub OnEnabledChanged(ByVal e As EventArgs)
-            If Me.Enabled AndAlso m_List IsNot Nothing AndAlso Me.DataSource Is m_List Then
+            If Me.Enabled AndAlso m_List IsNot Nothing AndAlso Me.DataSource Is m_List AndAlso m_List.Count <> m_Rows Then
                 Dim member As String = Me.DataMember
+                Dim current As Integer = Me.CurrentRowIndex
+                Dim selected As List(Of Integer) = Enumerable.Range(0, Math.Min(m_Rows, m_List.Count)).Where(Function(i) Me.IsSelected(i)).ToList()
+                m_Rows = m_List.Count
                 Me.SetDataBinding(Nothing, String.Empty)
                 Me.SetDataBinding(m_List, member)
+                If current >= 0 AndAlso current < m_List.Count AndAlso Me.IsHandleCreated Then Me.CurrentRowIndex = current
+                selected.ForEach(Sub(i) Me.Select(i))
             End If
             MyBase.OnEnabledChanged(e)
         End Sub
