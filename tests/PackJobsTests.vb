@@ -1,0 +1,351 @@
+Imports Xunit
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Series2000
+Imports Series2000.Gui.FormsNative
+Imports BLL.Transceiver
+
+' Edit › Add / Delete / Clone Pack, Pack › Properties and Edit › Copy / Paste on the main window
+' under Xvfb, each dialog answered as a user answers it; results read back from the list file.
+Public Class PackJobsTests
+
+    ' A folder standing for the program's: default.brt where the build puts it beside the program.
+    Private Shared Function NewAppDir() As String
+        Dim db As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "packs-" & Guid.NewGuid().ToString("N"), "resource", "db")).FullName
+        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(NativeMainWin).Assembly.Location), "resource", "db", "default.brt"), IO.Path.Combine(db, "default.brt"))
+        Return IO.Directory.GetParent(IO.Directory.GetParent(db).FullName).FullName
+    End Function
+
+    ' A client list as CreateDatabaseWorker makes it, with the named packs added through BLL.
+    Private Shared Function NewList(ByVal app As String, ByVal ParamArray names() As String) As String
+        Dim path As String = IO.Path.Combine(app, "clients.brt")
+        Call New DatabaseCreation.ClientDatabaseSchema().CreateNewDatabase(path)
+        Dim list As TransceiverInfoCollection = Packs(path)
+        list.Version = 5.0
+        list.UpdateProperties()
+        For Each name As String In names
+            Dim t As TransceiverInfo = list.Create()
+            t.ClientName = name
+            t.DateCreated = DateTime.Now
+            t.DateModified = DateTime.Now
+            list.Update()
+        Next
+        Return path
+    End Function
+
+    Private Shared Function Packs(ByVal path As String) As TransceiverInfoCollection
+        Dim list As New TransceiverInfoCollection(DatabaseConfig.Database.ConstructConnectionString(path))
+        list.GetAllTransceivers()
+        Return list
+    End Function
+
+    Private Shared Function Pack(ByVal path As String, ByVal name As String) As TransceiverInfo
+        Return Packs(path).Cast(Of TransceiverInfo)().Single(Function(t) t.ClientName = name)
+    End Function
+
+    ' As Initialise.Main starts it: AppPath, then the main window, which opens the last list.
+    Private Shared Function ShowMainWin(ByVal app As String, ByVal list As String) As NativeMainWin
+        ApplicationSettings.GetInstance.TransceiverDatabasePath = list
+        GetType(NativeMainWin).Assembly.GetType("Series2000.globals").GetField("AppPath").SetValue(Nothing, app)
+        Dim form As New NativeMainWin
+        form.Show()
+        Return form
+    End Function
+
+    Private Shared Function Item(ByVal form As Form, ByVal name As String) As ToolStripItem
+        Return CType(GetType(NativeMainWin).GetField("_" & name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), ToolStripItem)
+    End Function
+
+    ' Selects the pack's row alone as a click does; the grid's Paint then enables the row's items.
+    Private Shared Sub Pick(ByVal form As Form, ByVal name As String)
+        Dim grid As DataGrid = CType(form.Controls.Find("DataGridTransceiver", True)(0), DataGrid)
+        Dim list As IList = CType(grid.DataSource, IList)
+        For i As Integer = 0 To list.Count - 1
+            grid.UnSelect(i)
+        Next
+        Dim row As Integer = list.Cast(Of TransceiverInfo)().ToList().FindIndex(Function(t) t.ClientName = name)
+        grid.Focus()
+        grid.CurrentRowIndex = row
+        grid.Select(row)
+        grid.Refresh()
+    End Sub
+
+    ' Once a form of that type shows, action runs on it, once.
+    Private Shared Sub WhenShown(ByVal typeName As String, ByVal action As Action(Of Form))
+        Dim poll As New Timer With {.Interval = 100}
+        AddHandler poll.Tick, Sub()
+                                  For Each f As Form In Application.OpenForms
+                                      If f.GetType().Name = typeName AndAlso f.Visible Then
+                                          poll.Stop()
+                                          action(f)
+                                          Return
+                                      End If
+                                  Next
+                              End Sub
+        poll.Start()
+    End Sub
+
+    ' The next message box is answered; its text is returned through the list.
+    Private Shared Function AnswerMessage(ByVal answer As DialogResult) As List(Of String)
+        Dim texts As New List(Of String)
+        WhenShown("MessageBoxForm", Sub(f)
+                                        texts.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                        f.GetType().GetMethod(answer.ToString() & "Click", BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.IgnoreCase).Invoke(f, New Object() {f, EventArgs.Empty})
+                                    End Sub)
+        Return texts
+    End Function
+
+    Private Shared Sub Type(ByVal f As Form, ByVal name As String, ByVal text As String)
+        f.Controls.Find(name, True)(0).Text = text
+    End Sub
+
+    Private Shared Sub Press(ByVal f As Form, ByVal name As String)
+        CType(f.Controls.Find(name, True)(0), Button).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub AddPackCopiesTheTemplateAndWritesTheFormOverIt()
+        Dim app As String = NewAppDir()
+        Dim list As String = NewList(app, "Alpha")
+        Dim form As NativeMainWin = ShowMainWin(app, list)
+        WhenShown("AddTransceiver", Sub(f)
+                                        Type(f, "txtClientName", "Charlie")
+                                        Type(f, "txtPowerOnPin", "1357")
+                                        Type(f, "txtInt1", "1234")
+                                        Type(f, "txtOEM2", "654321")
+                                        Press(f, "btnOK")
+                                    End Sub)
+        Item(form, "MenuItemClientsAdd").PerformClick()
+        Assert.Equal(2, CType(CType(form.Controls.Find("DataGridTransceiver", True)(0), DataGrid).DataSource, IList).Count)
+        form.Close()
+
+        Dim t As TransceiverInfo = Pack(list, "Charlie")
+        Assert.Equal(1357, t.PowerOnPin)
+        Assert.Equal(AddTransceiver.DEFAULT_SERVICE_ENTRY_PIN, t.ServiceEntryPin)
+        Assert.Equal("1234", t.SelfIDINT4AsString)
+        Assert.Equal("N/A", t.SelfIDINT6AsString)
+        Assert.Equal("654321", t.SelfIDOEM6AsString)
+        ' The template's rows, ALE included, came with it.
+        Dim template As TransceiverInfo = Pack(IO.Path.Combine(app, "resource", "db", "default.brt"), "Default")
+        For Each p As TransceiverInfo In New TransceiverInfo() {t, template}
+            p.GetScanTableLabelEntries()
+            p.GetChannelEntries()
+            p.GetMenuLockSettings()
+        Next
+        Assert.Equal(template.ScanTableLabels.Count, t.ScanTableLabels.Count)
+        Assert.Equal(template.Channels.Count, t.Channels.Count)
+        Assert.Equal(1, t.MenuLockSettings.Count)
+        Assert.Equal(2, ALE.Library.AddressList.GetAddressList(t.TransceiverID, t.Parent.ConnectionString).Count)
+    End Sub
+
+    ' The form's checks stop OK with their message; nothing is added.
+    <Theory>
+    <InlineData("txtInt1", "12", "Error: International ID 1 must be a 4 digit ID.")>
+    <InlineData("txtKillPassword", "12a", "Error: Kill Password must be a whole number")>
+    Public Sub AddPackRefusesWhatItsChecksRefuse(ByVal field As String, ByVal text As String, ByVal message As String)
+        Dim app As String = NewAppDir()
+        Dim list As String = NewList(app, "Alpha")
+        Dim form As NativeMainWin = ShowMainWin(app, list)
+        Dim texts As List(Of String) = Nothing
+        WhenShown("AddTransceiver", Sub(f)
+                                        Type(f, "txtClientName", "Charlie")
+                                        Type(f, field, text)
+                                        texts = AnswerMessage(DialogResult.OK)
+                                        Press(f, "btnOK")
+                                        Press(f, "btnCancel")
+                                    End Sub)
+        Item(form, "MenuItemClientsAdd").PerformClick()
+        form.Close()
+        Assert.Equal(New String() {message}, texts.ToArray())
+        Assert.Equal(1, Packs(list).Count)
+    End Sub
+
+    <Fact>
+    Public Sub PropertiesSavesThePackAndShowsItInTheGrid()
+        Dim app As String = NewAppDir()
+        Dim list As String = NewList(app, "Alpha")
+        Dim form As NativeMainWin = ShowMainWin(app, list)
+        Pick(form, "Alpha")
+        WhenShown("EditTransceiver", Sub(f)
+                                         Type(f, "txtClientName", "Bravo")
+                                         Type(f, "txtPowerOnPin", "4321")
+                                         Type(f, "cboInt1", "5555")
+                                         Type(f, "txtOEMPrivacyKey", "AB12")
+                                         Press(f, "btnOK")
+                                     End Sub)
+        Item(form, "MenuItemClientsEdit").PerformClick()
+        Dim grid As DataGrid = CType(form.Controls.Find("DataGridTransceiver", True)(0), DataGrid)
+        Assert.Equal("Bravo", grid(0, 0))
+        Assert.Equal("5555", grid(0, 2))
+        form.Close()
+
+        Dim t As TransceiverInfo = Pack(list, "Bravo")
+        Assert.Equal(4321, t.PowerOnPin)
+        Assert.Equal("5555", t.SelfIDINT4AsString)
+        Assert.Equal("AB12AB12", t.OEMPrivacyKey)
+    End Sub
+
+    ' The named pack given the template's rows (ALE included) through CopyTransceiverWorker, a
+    ' selected self ID of the selcall and, with a depot, an ID book entry linked to it.
+    Private Shared Function FilledPack(ByVal app As String, ByVal list As String, ByVal name As String, ByVal selcall As String, ByVal depot As Boolean) As TransceiverInfo
+        Dim t As TransceiverInfo = Pack(list, name)
+        Assert.Null(RunWorker(New Series2000.Gui.WorkerThread.CopyTransceiverWorker(Pack(IO.Path.Combine(app, "resource", "db", "default.brt"), "Default"), t)))
+        Dim self As BLL.SelfId.SelfIdInfo = t.SelfIDs.Create()
+        self.TransceiverID = t.TransceiverID
+        self.SelcallID = selcall
+        self.Label = "International ID1"
+        self.SelcallType = 0
+        t.SelfIDs.Update()
+        t.ClientName = name
+        t.SelfIDINT4 = self.ID
+        t.Parent.Update()
+        If depot Then
+            t.GetIdBookEntries()
+            Dim entry As BLL.IdBookEntry.IdBookEntryInfo = t.IdBookEntries.Create()
+            entry.TransceiverID = t.TransceiverID
+            entry.Label = "Depot"
+            entry.SelcallID = "4321"
+            entry.SelfID = self.ID
+            t.IdBookEntries.Update()
+        End If
+        Return t
+    End Function
+
+    <Fact>
+    Public Sub DeletePackRemovesThePackAndAllItsRows()
+        Dim app As String = NewAppDir()
+        Dim list As String = NewList(app, "Alpha", "Bravo")
+        Dim id As Integer = FilledPack(app, list, "Alpha", "1234", True).TransceiverID
+        Dim conn As String = DatabaseConfig.Database.ConstructConnectionString(list)
+        Dim form As NativeMainWin = ShowMainWin(app, list)
+        Pick(form, "Alpha")
+        Dim texts As List(Of String) = AnswerMessage(DialogResult.Yes)
+        Item(form, "MenuItemClientsDelete").PerformClick()
+        form.Close()
+
+        Assert.Equal("Are you sure you wish to delete the selected transceiver packs?", texts.Single())
+        Assert.Equal(New String() {"Bravo"}, Packs(list).Cast(Of TransceiverInfo)().Select(Function(t) t.ClientName).ToArray())
+        Assert.Equal(0, New DAL.DIdBookEntry(conn).SelectIdBookEntries(id).Tables(0).Rows.Count)
+        Assert.Equal(0, New DAL.DChannelLabel(conn).SelectChannelLabelEntries(id).Tables(0).Rows.Count)
+        Assert.Equal(0, CType(New DAL.DChannel(conn).SelectChannelEntries(id), DataSet).Tables(0).Rows.Count)
+        Assert.Equal(0, ALE.Library.AddressList.GetAddressList(id, conn).Count)
+    End Sub
+
+    ' The clone holds everything the source holds, its self IDs selected and linked as the
+    ' source's are, and its own ALE rows.
+    <Fact>
+    Public Sub ClonePackMakesAFullCopyWithItsALEData()
+        Dim app As String = NewAppDir()
+        Dim list As String = NewList(app, "Alpha")
+        Dim source As TransceiverInfo = FilledPack(app, list, "Alpha", "1234", True)
+        Dim form As NativeMainWin = ShowMainWin(app, list)
+        Pick(form, "Alpha")
+        Item(form, "MenuItemClientsCopy").PerformClick()
+        form.Close()
+
+        Dim clone As TransceiverInfo = Packs(list).Cast(Of TransceiverInfo)().Single(Function(t) t.TransceiverID <> source.TransceiverID)
+        Assert.Equal("Alpha", clone.ClientName)
+        Assert.Equal("1234", clone.SelfIDINT4AsString)
+        Assert.NotEqual(source.SelfIDINT4, clone.SelfIDINT4)
+        clone.GetIdBookEntries()
+        Assert.Equal(clone.SelfIDINT4, clone.IdBookEntries(0).SelfID)
+        clone.GetScanTableLabelEntries()
+        Assert.Equal(8, clone.ScanTableLabels.Count)
+        Dim conn As String = clone.Parent.ConnectionString
+        Dim presets As ALE.Library.ChannelPresetList = ALE.Library.ChannelPresetList.GetChannelPresetList(clone.TransceiverID, conn)
+        Assert.Equal(1, presets.Count)
+        clone.GetChannelEntries()
+        Assert.Equal(clone.Channels(0).ID, presets(0).ChannelID)
+        Assert.Equal(2, ALE.Library.AddressList.GetAddressList(clone.TransceiverID, conn).Count)
+    End Sub
+
+    Private Shared Sub CopyAndPaste(ByVal form As Form, ByVal copyItem As String, ByVal target As String)
+        Pick(form, "Alpha")
+        Item(form, copyItem).PerformClick()
+        Pick(form, target)
+        Item(form, "MenuItemEditPaste").PerformClick()
+    End Sub
+
+    ' Phone numbers, label and ID pairs and label texts already held are not pasted again; an
+    ' address book entry's self ID is the target's of the same label; scan table labels overwrite
+    ' by position.
+    <Fact>
+    Public Sub PasteMergesEachCopiedListByItsDuplicateRule()
+        Dim app As String = NewAppDir()
+        Dim list As String = NewList(app, "Alpha", "Bravo")
+        Dim source As TransceiverInfo = FilledPack(app, list, "Alpha", "1234", True)
+        source.GetPhoneBookEntries()
+        For Each number As String In New String() {"5551234", "5559999"}
+            Dim p As BLL.PhoneBookEntry.PhoneBookEntryInfo = source.PhoneBookEntries.Create()
+            p.TransceiverID = source.TransceiverID
+            p.Label = "Depot"
+            p.PhoneNumber = number
+        Next
+        source.PhoneBookEntries.Update()
+        source.GetChannelLabelEntries()
+        Dim relay As BLL.ChannelLabel.ChannelLabelInfo = source.ChannelLabels.Create()
+        relay.TransceiverID = source.TransceiverID
+        relay.ChannelLabel = "Relay"
+        source.ChannelLabels.Update()
+        source.GetScanTableLabelEntries()
+        source.ScanTableLabels(0).ScanTableLabel = "Marine"
+        source.ScanTableLabels.Update()
+        Dim target As TransceiverInfo = FilledPack(app, list, "Bravo", "7777", False)
+        target.GetPhoneBookEntries()
+        Dim held As BLL.PhoneBookEntry.PhoneBookEntryInfo = target.PhoneBookEntries.Create()
+        held.TransceiverID = target.TransceiverID
+        held.Label = "Other"
+        held.PhoneNumber = "5551234"
+        target.PhoneBookEntries.Update()
+
+        Dim form As NativeMainWin = ShowMainWin(app, list)
+        CopyAndPaste(form, "MenuItemEditCopyPhoneBook", "Bravo")
+        Assert.Equal("Paste (Phone Book)", Item(form, "MenuItemEditPaste").Text)
+        CopyAndPaste(form, "MenuItemEditCopyAddressBook", "Bravo")
+        CopyAndPaste(form, "MenuItemEditCopyChannelLabels", "Bravo")
+        CopyAndPaste(form, "MenuItemEditCopyScanTableLabels", "Bravo")
+        form.Close()
+
+        target = Pack(list, "Bravo")
+        target.GetPhoneBookEntries()
+        Assert.Equal(New String() {"Depot:5559999", "Other:5551234"}, target.PhoneBookEntries.Cast(Of BLL.PhoneBookEntry.PhoneBookEntryInfo)().Select(Function(p) p.Label & ":" & p.PhoneNumber).OrderBy(Function(p) p).ToArray())
+        target.GetIdBookEntries()
+        Assert.Equal(1, target.IdBookEntries.Count)
+        Assert.Equal(target.SelfIDINT4, target.IdBookEntries(0).SelfID)
+        target.GetChannelLabelEntries()
+        Assert.Equal(New String() {"Channel 1", "Relay"}, target.ChannelLabels.Cast(Of BLL.ChannelLabel.ChannelLabelInfo)().Select(Function(l) l.ChannelLabel).ToArray())
+        target.GetScanTableLabelEntries()
+        Assert.Equal("Marine", target.ScanTableLabels(0).ScanTableLabel)
+    End Sub
+
+    ' A full table stops the paste with its warning; what fitted is kept.
+    <Fact>
+    Public Sub PhoneBookPasteStopsAtTheTableLimit()
+        Dim app As String = NewAppDir()
+        Dim list As String = NewList(app, "Alpha", "Bravo")
+        Dim packsNow As TransceiverInfoCollection = Packs(list)
+        Dim max As Integer = Comms.DllDeclarations.GetMaxPhoneBookEntries()
+        For Each t As TransceiverInfo In packsNow
+            t.GetPhoneBookEntries()
+            Dim count As Integer = If(t.ClientName = "Alpha", 3, max - 1)
+            For n As Integer = 1 To count
+                Dim p As BLL.PhoneBookEntry.PhoneBookEntryInfo = t.PhoneBookEntries.Create()
+                p.TransceiverID = t.TransceiverID
+                p.Label = t.ClientName & n
+                p.PhoneNumber = t.ClientName & n
+            Next
+            t.PhoneBookEntries.Update()
+        Next
+        Dim form As NativeMainWin = ShowMainWin(app, list)
+        Dim texts As List(Of String) = AnswerMessage(DialogResult.OK)
+        CopyAndPaste(form, "MenuItemEditCopyPhoneBook", "Bravo")
+        form.Close()
+
+        Assert.Equal("Phone Book is full. Some values have not been pasted.", texts.Single())
+        Dim target As TransceiverInfo = Pack(list, "Bravo")
+        target.GetPhoneBookEntries()
+        Assert.Equal(max, target.PhoneBookEntries.Count)
+        Assert.Equal(New String() {"Alpha1"}, target.PhoneBookEntries.Cast(Of BLL.PhoneBookEntry.PhoneBookEntryInfo)().Select(Function(p) p.PhoneNumber).Where(Function(p) p.StartsWith("Alpha")).ToArray())
+    End Sub
+
+End Class
