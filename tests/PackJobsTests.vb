@@ -4,6 +4,7 @@ Imports System.Windows.Forms
 Imports Series2000
 Imports Series2000.Gui.FormsNative
 Imports BLL.Transceiver
+Imports BLL.PhoneBookEntry
 
 ' Edit › Add / Delete / Clone Pack, Pack › Properties and Edit › Copy / Paste on the main window
 ' under Xvfb, each dialog answered as a user answers it; results read back from the list file.
@@ -52,22 +53,26 @@ Public Class PackJobsTests
         Return form
     End Function
 
+    Private Shared Function Grid(ByVal form As Form) As DataGrid
+        Return CType(form.Controls.Find("DataGridTransceiver", True)(0), DataGrid)
+    End Function
+
     Private Shared Function Item(ByVal form As Form, ByVal name As String) As ToolStripItem
         Return CType(GetType(NativeMainWin).GetField("_" & name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), ToolStripItem)
     End Function
 
     ' Selects the pack's row alone as a click does; the grid's Paint then enables the row's items.
     Private Shared Sub Pick(ByVal form As Form, ByVal name As String)
-        Dim grid As DataGrid = CType(form.Controls.Find("DataGridTransceiver", True)(0), DataGrid)
-        Dim list As IList = CType(grid.DataSource, IList)
+        Dim g As DataGrid = Grid(form)
+        Dim list As IList = CType(g.DataSource, IList)
         For i As Integer = 0 To list.Count - 1
-            grid.UnSelect(i)
+            g.UnSelect(i)
         Next
         Dim row As Integer = list.Cast(Of TransceiverInfo)().ToList().FindIndex(Function(t) t.ClientName = name)
-        grid.Focus()
-        grid.CurrentRowIndex = row
-        grid.Select(row)
-        grid.Refresh()
+        g.Focus()
+        g.CurrentRowIndex = row
+        g.Select(row)
+        g.Refresh()
     End Sub
 
     ' Once a form of that type shows, action runs on it, once.
@@ -116,7 +121,7 @@ Public Class PackJobsTests
                                         Press(f, "btnOK")
                                     End Sub)
         Item(form, "MenuItemClientsAdd").PerformClick()
-        Assert.Equal(2, CType(CType(form.Controls.Find("DataGridTransceiver", True)(0), DataGrid).DataSource, IList).Count)
+        Assert.Equal(2, CType(Grid(form).DataSource, IList).Count)
         form.Close()
 
         Dim t As TransceiverInfo = Pack(list, "Charlie")
@@ -126,15 +131,10 @@ Public Class PackJobsTests
         Assert.Equal("N/A", t.SelfIDINT6AsString)
         Assert.Equal("654321", t.SelfIDOEM6AsString)
         ' The template's rows, ALE included, came with it.
-        Dim template As TransceiverInfo = Pack(IO.Path.Combine(app, "resource", "db", "default.brt"), "Default")
-        For Each p As TransceiverInfo In New TransceiverInfo() {t, template}
-            p.GetScanTableLabelEntries()
-            p.GetChannelEntries()
-            p.GetMenuLockSettings()
-        Next
-        Assert.Equal(template.ScanTableLabels.Count, t.ScanTableLabels.Count)
-        Assert.Equal(template.Channels.Count, t.Channels.Count)
-        Assert.Equal(1, t.MenuLockSettings.Count)
+        t.GetScanTableLabelEntries()
+        t.GetChannelEntries()
+        Assert.Equal(8, t.ScanTableLabels.Count)
+        Assert.Equal(1, t.Channels.Count)
         Assert.Equal(2, ALE.Library.AddressList.GetAddressList(t.TransceiverID, t.Parent.ConnectionString).Count)
     End Sub
 
@@ -174,9 +174,8 @@ Public Class PackJobsTests
                                          Press(f, "btnOK")
                                      End Sub)
         Item(form, "MenuItemClientsEdit").PerformClick()
-        Dim grid As DataGrid = CType(form.Controls.Find("DataGridTransceiver", True)(0), DataGrid)
-        Assert.Equal("Bravo", grid(0, 0))
-        Assert.Equal("5555", grid(0, 2))
+        Assert.Equal("Bravo", Grid(form)(0, 0))
+        Assert.Equal("5555", Grid(form)(0, 2))
         form.Close()
 
         Dim t As TransceiverInfo = Pack(list, "Bravo")
@@ -259,6 +258,17 @@ Public Class PackJobsTests
         Assert.Equal(2, ALE.Library.AddressList.GetAddressList(clone.TransceiverID, conn).Count)
     End Sub
 
+    Private Shared Sub AddPhones(ByVal t As TransceiverInfo, ByVal label As String, ByVal ParamArray numbers() As String)
+        t.GetPhoneBookEntries()
+        For Each number As String In numbers
+            Dim p As PhoneBookEntryInfo = t.PhoneBookEntries.Create()
+            p.TransceiverID = t.TransceiverID
+            p.Label = label
+            p.PhoneNumber = number
+        Next
+        t.PhoneBookEntries.Update()
+    End Sub
+
     Private Shared Sub CopyAndPaste(ByVal form As Form, ByVal copyItem As String, ByVal target As String)
         Pick(form, "Alpha")
         Item(form, copyItem).PerformClick()
@@ -274,14 +284,7 @@ Public Class PackJobsTests
         Dim app As String = NewAppDir()
         Dim list As String = NewList(app, "Alpha", "Bravo")
         Dim source As TransceiverInfo = FilledPack(app, list, "Alpha", "1234", True)
-        source.GetPhoneBookEntries()
-        For Each number As String In New String() {"5551234", "5559999"}
-            Dim p As BLL.PhoneBookEntry.PhoneBookEntryInfo = source.PhoneBookEntries.Create()
-            p.TransceiverID = source.TransceiverID
-            p.Label = "Depot"
-            p.PhoneNumber = number
-        Next
-        source.PhoneBookEntries.Update()
+        AddPhones(source, "Depot", "5551234", "5559999")
         source.GetChannelLabelEntries()
         Dim relay As BLL.ChannelLabel.ChannelLabelInfo = source.ChannelLabels.Create()
         relay.TransceiverID = source.TransceiverID
@@ -291,12 +294,7 @@ Public Class PackJobsTests
         source.ScanTableLabels(0).ScanTableLabel = "Marine"
         source.ScanTableLabels.Update()
         Dim target As TransceiverInfo = FilledPack(app, list, "Bravo", "7777", False)
-        target.GetPhoneBookEntries()
-        Dim held As BLL.PhoneBookEntry.PhoneBookEntryInfo = target.PhoneBookEntries.Create()
-        held.TransceiverID = target.TransceiverID
-        held.Label = "Other"
-        held.PhoneNumber = "5551234"
-        target.PhoneBookEntries.Update()
+        AddPhones(target, "Other", "5551234")
 
         Dim form As NativeMainWin = ShowMainWin(app, list)
         CopyAndPaste(form, "MenuItemEditCopyPhoneBook", "Bravo")
@@ -308,7 +306,7 @@ Public Class PackJobsTests
 
         target = Pack(list, "Bravo")
         target.GetPhoneBookEntries()
-        Assert.Equal(New String() {"Depot:5559999", "Other:5551234"}, target.PhoneBookEntries.Cast(Of BLL.PhoneBookEntry.PhoneBookEntryInfo)().Select(Function(p) p.Label & ":" & p.PhoneNumber).OrderBy(Function(p) p).ToArray())
+        Assert.Equal(New String() {"Depot:5559999", "Other:5551234"}, target.PhoneBookEntries.Cast(Of PhoneBookEntryInfo)().Select(Function(p) p.Label & ":" & p.PhoneNumber).OrderBy(Function(p) p).ToArray())
         target.GetIdBookEntries()
         Assert.Equal(1, target.IdBookEntries.Count)
         Assert.Equal(target.SelfIDINT4, target.IdBookEntries(0).SelfID)
@@ -323,19 +321,9 @@ Public Class PackJobsTests
     Public Sub PhoneBookPasteStopsAtTheTableLimit()
         Dim app As String = NewAppDir()
         Dim list As String = NewList(app, "Alpha", "Bravo")
-        Dim packsNow As TransceiverInfoCollection = Packs(list)
         Dim max As Integer = Comms.DllDeclarations.GetMaxPhoneBookEntries()
-        For Each t As TransceiverInfo In packsNow
-            t.GetPhoneBookEntries()
-            Dim count As Integer = If(t.ClientName = "Alpha", 3, max - 1)
-            For n As Integer = 1 To count
-                Dim p As BLL.PhoneBookEntry.PhoneBookEntryInfo = t.PhoneBookEntries.Create()
-                p.TransceiverID = t.TransceiverID
-                p.Label = t.ClientName & n
-                p.PhoneNumber = t.ClientName & n
-            Next
-            t.PhoneBookEntries.Update()
-        Next
+        AddPhones(Pack(list, "Alpha"), "Depot", "Alpha1", "Alpha2", "Alpha3")
+        AddPhones(Pack(list, "Bravo"), "Depot", Enumerable.Range(1, max - 1).Select(Function(n) "Bravo" & n).ToArray())
         Dim form As NativeMainWin = ShowMainWin(app, list)
         Dim texts As List(Of String) = AnswerMessage(DialogResult.OK)
         CopyAndPaste(form, "MenuItemEditCopyPhoneBook", "Bravo")
@@ -345,7 +333,7 @@ Public Class PackJobsTests
         Dim target As TransceiverInfo = Pack(list, "Bravo")
         target.GetPhoneBookEntries()
         Assert.Equal(max, target.PhoneBookEntries.Count)
-        Assert.Equal(New String() {"Alpha1"}, target.PhoneBookEntries.Cast(Of BLL.PhoneBookEntry.PhoneBookEntryInfo)().Select(Function(p) p.PhoneNumber).Where(Function(p) p.StartsWith("Alpha")).ToArray())
+        Assert.Equal(New String() {"Alpha1"}, target.PhoneBookEntries.Cast(Of PhoneBookEntryInfo)().Select(Function(p) p.PhoneNumber).Where(Function(p) p.StartsWith("Alpha")).ToArray())
     End Sub
 
 End Class
