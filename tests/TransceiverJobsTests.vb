@@ -100,7 +100,7 @@ Public Class TransceiverJobsTests
         Assert.Null(RunWorker(New SendFirmwareWorker(Firmware)))
         File.Delete(Firmware)
         Assert.Contains("Firmware: 4 pages received", DeviceLog.ToString())
-        Assert.Contains("SD: DSP received", DeviceLog.ToString())
+        Assert.Contains("SD: taking 300 DSP bytes", DeviceLog.ToString())
     End Sub
 
     <Fact>

@@ -965,7 +965,7 @@ Public Class SerialTransceiverTransport
 
             'Read the DSP binary file
             instream.Seek(dspStartAddress, System.IO.SeekOrigin.Begin)
-            Dim byteArraySize = instream.Length - dspStartAddress + 1
+            Dim byteArraySize = instream.Length - dspStartAddress - 1
             Dim bReadBuffer(byteArraySize) As Byte
             instream.Read(bReadBuffer, 0, bReadBuffer.Length)
             instream.Close()
