@@ -533,13 +533,23 @@ Partial Public Class NativeMainWin
 
     ''' <summary>
     ''' F1 raises HelpRequested. Windows makes the help request from the F1 key itself; Mono's
-    ''' forms do not, so the key is taken here.
+    ''' forms do not, so the key is taken here. So are the shortcut keys of the menu bar's drop-downs:
+    ''' Windows runs them from the form's keys, Mono knows no item of a strip filled before its
+    ''' ShortcutKeys were set, nor whose form a context strip given to a menu button belongs to.
     ''' </summary>
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
         If keyData = Keys.F1 Then
             OnHelpRequested(New HelpEventArgs(Control.MousePosition))
             Return True
         End If
+        For Each menu As ToolStripDropDownItem In MainMenu.Items.OfType(Of ToolStripDropDownItem)()
+            For Each item As ToolStripMenuItem In menu.DropDownItems.OfType(Of ToolStripMenuItem)()
+                If item.ShortcutKeys = keyData AndAlso item.Enabled Then
+                    item.PerformClick()
+                    Return True
+                End If
+            Next
+        Next
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
