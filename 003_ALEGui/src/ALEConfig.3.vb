@@ -11,7 +11,11 @@ Partial Public Class ALEConfig
 #Region " Methods "
 
     Private Sub ALEConfig_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        For Each page As TabPage In TabControl1.TabPages : page.ResumeLayout() : Next
+        ' The pages' layout, suspended in New while the form was scaled, resumes here.
+        For Each page As TabPage In TabControl1.TabPages
+            page.ResumeLayout()
+        Next
+
         ' This must run before anything reads the current principal, so the business library
         ' checks the Windows user. The pack-loading form is created below, after this line.
         AppDomain.CurrentDomain.SetPrincipalPolicy(System.Security.Principal.PrincipalPolicy.WindowsPrincipal)

@@ -103,7 +103,9 @@ Partial Public Class ALEConfig
         InitializeComponent()
         ' .NET suspends every control's layout while it autoscales the form; Mono suspends only the
         ' form, so the pages' anchors would move their controls before they are scaled.
-        For Each page As TabPage In TabControl1.TabPages : page.SuspendLayout() : Next
+        For Each page As TabPage In TabControl1.TabPages
+            page.SuspendLayout()
+        Next
     End Sub
 
     ''' <summary>
