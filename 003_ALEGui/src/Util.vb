@@ -34,8 +34,6 @@ Friend Module Util
                 strMode = "AM"
             Case ModeEnum.CW
                 strMode = "CW"
-            ' Shows only the first sideband of the pair, so LSB_USB reads "LSB" and USB_LSB
-            ' reads "USB".
             Case ModeEnum.LSB
                 strMode = "LSB"
             Case ModeEnum.USB

@@ -928,7 +928,7 @@ Namespace Gui.Printer
         End Function
 
         ''' <summary>
-        ''' Any LockEnum value other than Disabled prints "Enabled".
+        ''' Any LockEnum value other than Locked prints "Enabled".
         ''' </summary>
         Private Function LockEnumToEnabledDisabled(ByVal value As BLL.Enumerations.LockEnum) As String
             If value = BLL.Enumerations.LockEnum.Locked Then
