@@ -113,12 +113,14 @@ Namespace CustomDataGrid
             If Me.Enabled AndAlso m_List IsNot Nothing AndAlso Me.DataSource Is m_List AndAlso m_List.Count <> m_Rows Then
                 Dim member As String = Me.DataMember
                 Dim current As Integer = Me.CurrentRowIndex
-                Dim selected As List(Of Integer) = Enumerable.Range(0, Math.Min(m_Rows, m_List.Count)).Where(Function(i) Me.IsSelected(i)).ToList()
+                Dim selected As List(Of Integer) = SelectedRows(Math.Min(m_Rows, m_List.Count))
                 m_Rows = m_List.Count
                 Me.SetDataBinding(Nothing, String.Empty)
                 Me.SetDataBinding(m_List, member)
                 If current >= 0 AndAlso current < m_List.Count AndAlso Me.IsHandleCreated Then Me.CurrentRowIndex = current
-                selected.ForEach(Sub(i) Me.Select(i))
+                For Each i As Integer In selected
+                    Me.Select(i)
+                Next
             End If
             MyBase.OnEnabledChanged(e)
         End Sub
@@ -140,6 +142,17 @@ Namespace CustomDataGrid
             Return True
         End Function
 
+        ''' <summary>
+        ''' The selected rows among the first Count rows.
+        ''' </summary>
+        Private Function SelectedRows(ByVal Count As Integer) As List(Of Integer)
+            Dim selected As New List(Of Integer)
+            For i As Integer = 0 To Count - 1
+                If Me.IsSelected(i) Then selected.Add(i)
+            Next
+            Return selected
+        End Function
+
         Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
             Dim hit As HitTestInfo = Me.HitTest(e.X, e.Y)
             Dim count As Integer = RowCount
@@ -154,10 +167,7 @@ Namespace CustomDataGrid
 
             ' Remember the selection and the anchor row before the base grid moves the current cell.
             Dim anchor As Integer = Me.CurrentRowIndex
-            Dim selected As New List(Of Integer)
-            For i As Integer = 0 To count - 1
-                If Me.IsSelected(i) Then selected.Add(i)
-            Next
+            Dim selected As List(Of Integer) = SelectedRows(count)
 
             m_RowClicked = hit.Row
             MyBase.OnMouseDown(e)
