@@ -92,17 +92,17 @@ Namespace SharedConstants
             Return 8
         End Function
 
-        ''' <summary>ALE addresses (chosen).</summary>
+        ''' <summary>ALE addresses: SoundingSettings.SoundingAddress takes slots 0 to 99.</summary>
         Public Function ConstALELIST_NUMBER() As Integer
             Return 100
         End Function
 
-        ''' <summary>ALE networks (chosen).</summary>
+        ''' <summary>ALE networks: NetworkTable indexes 0 to 19, as AddressTable.NetworkMap.</summary>
         Public Function ConstNETWORKLIST_NUMBER() As Integer
             Return 20
         End Function
 
-        ''' <summary>ALE channel presets (chosen).</summary>
+        ''' <summary>ALE channel presets: ChannelPreset indexes 0 to 99, as PresetMap's matrix.</summary>
         Public Function ConstPRESET_NUMBER() As Integer
             Return 100
         End Function
