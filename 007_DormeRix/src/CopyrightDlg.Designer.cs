@@ -1,7 +1,5 @@
 namespace DormeRix
 {
-	// Designer part of CopyrightDlg: the first commit declares the fields but has no
-	// InitializeComponent; this lays them out in the plainest working form.
 	public partial class CopyrightDlg
 	{
 		#region Windows Form Designer generated code
