@@ -736,7 +736,7 @@ Namespace Gui.WorkerThread
 
                             newAddress.Save()
 
-                            ' Only ALE addresses are kept for lookup. Scan group addresses are
+                            ' Only self addresses are kept for lookup. Other addresses are
                             ' saved but can never be picked as a sounding address below.
                             If newAddressTable.Type = AddressTable.e_Type.Self Then
                                 ALEListHashtable.Add(ALECount.ToString, newAddress)
