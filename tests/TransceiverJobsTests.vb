@@ -3,8 +3,10 @@ Imports Xunit
 Imports BLL.Transceiver
 Imports Series2000.Gui.WorkerThread
 
-' The jobs of the Pack and Tools menus that talk to the transceiver, through their workers as the
-' progress forms start them, against the stand-in transceiver (stubs/Device) on COM7.
+' The jobs of the Pack and Tools menus that talk to the transceiver (Send, Receive, Default
+' Transceiver, Unlock, Update Firmware) and the errors they handle, through their workers as the
+' progress forms start them (SerialTransceiverTransport, VCDLL), against the stand-in transceiver
+' (stubs/Device) on COM7.
 Public Class TransceiverJobsTests
     Implements IDisposable
 
@@ -28,9 +30,9 @@ Public Class TransceiverJobsTests
 
     ' A copy of the client list the program ships (one pack with a channel and its ALE data).
     Private Shared Function ClientList() As TransceiverInfoCollection
-        Dim ListPath As String = Path.Combine(Path.GetTempPath(), "jobs-" & Guid.NewGuid().ToString("N") & ".brt")
-        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(TransceiverJobsTests).Assembly.Location), "resource/db/default.brt"), ListPath)
-        Dim Transceivers As New TransceiverInfoCollection(DatabaseConfig.Database.ConstructConnectionString(ListPath))
+        Dim ListPath As String = Path.Combine(NewDir(), "clients.brt")
+        File.Copy(DefaultList, ListPath)
+        Dim Transceivers As New TransceiverInfoCollection(Conn(ListPath))
         Transceivers.GetAllTransceivers()
         Return Transceivers
     End Function
@@ -48,22 +50,96 @@ Public Class TransceiverJobsTests
         Return Got.Channels.Count & ":" & String.Join(",", AleData.AddressList.Cast(Of ALE.Library.AddressList.AddressInfo)().Select(Function(a) a.AddressAlias))
     End Function
 
+    ' Send, then Receive: the pack comes back with its channels (the second on antenna 2 with its
+    ' own Rx, in scan table 3), labels, books, self ID, exclusion zone, settings, lock and ALE data.
     <Fact>
-    Public Sub SendWritesThePackIntoTheTransceiver()
+    Public Sub SentPackIsReceivedBack()
         Dim Device As Comms.ComDevice = Start("-ale")
-        Dim Erased As String = State("E2"), DefaultAle As String = State("ALE")
-        Dim Transceivers As TransceiverInfoCollection = ClientList()
-        Assert.Null(RunWorker(New SendTransceiverPackWorker(Transceivers(0), Device, Transceivers.ConnectionString)))
-        Assert.NotEqual(Erased, State("E2"))
-        Assert.NotEqual(DefaultAle, State("ALE"))
+        Dim Transceivers As TransceiverInfoCollection = NewList(Path.Combine(NewDir(), "clients.brt"), "Base Camp")
+        Dim Sent As TransceiverInfo = Transceivers(0)
+        Sent.ServiceEntryPin = 4321
+        AddRows(Sent, "ALPHA", "BRAVO")
+        AddChannels(Sent, 7, 12)
+        Dim Second As BLL.Channel.ChannelInfo = Sent.Channels(1)
+        Second.RXFrequency = 4291000 : Second.IsAntenna2 = True : Second.ChannelLabelNumber = Sent.ChannelLabels(1).ID
+        Sent.Channels.Update()
+        Sent.GetScanTableEntries()
+        With Sent.ScanTables.Create() : .TransceiverID = Sent.TransceiverID : .ScanTableNumber = 3 : .ChannelID = Second.ID : End With
+        Sent.ScanTables.Update()
+        Sent.ScanTableLabels(2).ScanTableLabel = "HARBOUR"
+        Sent.ScanTableLabels.Update()
+        Sent.GetPhoneBookEntries()
+        With Sent.PhoneBookEntries.Create() : .TransceiverID = Sent.TransceiverID : .Label = "OFFICE" : .PhoneNumber = "0299991234" : End With
+        Sent.PhoneBookEntries.Update()
+        Sent.GetExclusionZoneEnries()
+        With Sent.ExclusionZoneEntries.Create() : .TransceiverID = Sent.TransceiverID : .Low = 5000000 : .High = 5100000 : End With
+        Sent.ExclusionZoneEntries.Update()
+        Dim Self As BLL.SelfId.SelfIdInfo = Sent.SelfIDs.Create()
+        Self.TransceiverID = Sent.TransceiverID : Self.Label = "BASE" : Self.SelcallID = "1234"
+        Sent.SelfIDs.Update()
+        Sent.SelfIDINT4 = Self.ID
+        Transceivers.Update()
+        Sent.GetIdBookEntries()
+        With Sent.IdBookEntries.Create() : .TransceiverID = Sent.TransceiverID : .Label = "DEPOT" : .SelcallID = "5678" : .SelfID = Self.ID : .Fixed = True : End With
+        Sent.IdBookEntries.Update()
+        Sent.TransceiverSettings(0).ScanTable = 3
+        Sent.TransceiverSettings(0).MuteState = BLL.TransceiverSettings.MuteStateEnum.AudioMuteOn
+        Sent.TransceiverSettings.Update()
+        Sent.MenuLockSettings(0).ProtectedMenu_ScanTables_Table3LockState = BLL.Enumerations.LockEnum.Unlocked
+        Sent.MenuLockSettings.Update()
+        AddAle(Sent)
+        Dim Messages As ALE.Library.PresetMessages = ALE.Library.PresetMessages.GetPresetMessages(Sent.TransceiverID, Transceivers.ConnectionString)
+        Messages.Add().Message = "HELLO"
+        Messages.Save()
+
+        Assert.Null(RunWorker(New SendTransceiverPackWorker(Sent, Device, Transceivers.ConnectionString)))
+        Assert.Null(RunWorker(New ReceiveTransceiverPackWorker(Transceivers, Device)))
+
+        Dim Got As TransceiverInfo = Transceivers.LastTransceiverCreated
+        Assert.NotEqual(Sent.TransceiverID, Got.TransceiverID)
+        Assert.Equal(4321, Got.ServiceEntryPin)
+        Got.GetChannelEntries()
+        Got.GetChannelLabelEntries()
+        Got.GetScanTableEntries()
+        Assert.Equal(2, Got.Channels.Count)
+        Assert.Equal(12L, Got.Channels(1).ChannelNumber)
+        Assert.Equal(4291000L, Got.Channels(1).RXFrequency)
+        Assert.True(Got.Channels(1).IsAntenna2)
+        Assert.Equal("BRAVO", Got.ChannelLabels.GetChannelLabel(Got.Channels(1).ChannelLabelNumber).ChannelLabel)
+        Assert.True(Got.Channels(1).InScanTable(3))
+        Assert.False(Got.Channels(0).InScanTable(3))
+        Got.GetScanTableLabelEntries()
+        Got.GetPhoneBookEntries()
+        Got.GetExclusionZoneEnries()
+        Assert.Equal("HARBOUR", Got.ScanTableLabels(2).ScanTableLabel)
+        Assert.Equal("0299991234", Got.PhoneBookEntries(0).PhoneNumber)
+        Assert.Equal(5100000, Got.ExclusionZoneEntries(0).High)
+        Got.GetSelfIdEntries()
+        Got.GetIdBookEntries()
+        Assert.Equal("1234", Got.SelfIDs(0).SelcallID)
+        Assert.Equal(Got.SelfIDs(0).ID, Got.SelfIDINT4)
+        Assert.Equal("DEPOT", Got.IdBookEntries(0).Label)
+        Assert.Equal(Got.SelfIDs(0).ID, Got.IdBookEntries(0).SelfID)
+        Assert.True(Got.IdBookEntries(0).Fixed)
+        Got.GetTransceiverSettings()
+        Got.GetMenuLockSettings()
+        Assert.Equal(3, Got.TransceiverSettings(0).ScanTable)
+        Assert.Equal(BLL.TransceiverSettings.MuteStateEnum.AudioMuteOn, Got.TransceiverSettings(0).MuteState)
+        Assert.Equal(BLL.Enumerations.LockEnum.Unlocked, Got.MenuLockSettings(0).ProtectedMenu_ScanTables_Table3LockState)
+
+        Dim AleData As New ALE.Library.ALE(Transceivers.ConnectionString)
+        AleData.GetALEEntry(Got.TransceiverID)
+        Assert.Equal("HELLO", AleData.PresetMessages(0).Message)
+        Assert.Equal(2, AleData.AddressList.Count)
+        Assert.Equal(1, AleData.ChannelPresetList.Count)
+        Assert.Equal(Got.Channels(0).ID, AleData.ChannelPresetList(0).ChannelID)
     End Sub
 
-    ' A transceiver never written holds an erased image; with the ALE option, its default ALE pack.
-    <Theory>
-    <InlineData("")>
-    <InlineData("-ale")>
-    Public Sub ReceiveCreatesAPackFromAFreshTransceiver(ByVal Options As String)
-        Dim Device As Comms.ComDevice = Start(Options)
+    ' A transceiver without ALE, never written, holds an erased image: the pack gets the ALE rows
+    ' the program makes itself.
+    <Fact>
+    Public Sub ReceiveCreatesAPackFromAFreshTransceiverWithoutAle()
+        Dim Device As Comms.ComDevice = Start("")
         Dim Transceivers As TransceiverInfoCollection = ClientList()
         Assert.Null(RunWorker(New ReceiveTransceiverPackWorker(Transceivers, Device)))
         Assert.Equal(2, Transceivers.Count)
