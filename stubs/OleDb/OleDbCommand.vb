@@ -25,18 +25,9 @@ Namespace Global.System.Data.OleDb
         Public Sub New()
         End Sub
 
-        Public Sub New(ByVal cmdText As String)
-            Me.CommandText = cmdText
-        End Sub
-
         Public Sub New(ByVal cmdText As String, ByVal connection As OleDbConnection)
             Me.CommandText = cmdText
             m_Connection = connection
-        End Sub
-
-        Public Sub New(ByVal cmdText As String, ByVal connection As OleDbConnection, ByVal transaction As OleDbTransaction)
-            Me.New(cmdText, connection)
-            m_Transaction = transaction
         End Sub
 
 #Region "Properties"
@@ -54,7 +45,6 @@ Namespace Global.System.Data.OleDb
                 Return m_Timeout
             End Get
             Set(ByVal value As Integer)
-                If value < 0 Then Throw New ArgumentException("Invalid CommandTimeout value " & value.ToString(CultureInfo.InvariantCulture) & "; the value must be >= 0.")
                 m_Timeout = value
             End Set
         End Property
@@ -135,12 +125,8 @@ Namespace Global.System.Data.OleDb
         End Property
 #End Region
 
-        Public Shadows Function CreateParameter() As OleDbParameter
-            Return New OleDbParameter()
-        End Function
-
         Protected Overrides Function CreateDbParameter() As DbParameter
-            Return CreateParameter()
+            Return New OleDbParameter()
         End Function
 
         ''' <summary>Each statement runs to its end before the call returns: there is nothing to cancel.</summary>
@@ -149,12 +135,12 @@ Namespace Global.System.Data.OleDb
 
         ''' <summary>Checks the SQL now (the translation is kept for the runs that follow).</summary>
         Public Overrides Sub Prepare()
-            Statement()
+            JetSql.Translate(m_CommandText)
         End Sub
 
 #Region "Execution"
         Public Overrides Function ExecuteNonQuery() As Integer
-            Dim stmt As JetStatement = Ready("ExecuteNonQuery")
+            Dim stmt As JetStatement = JetSql.Translate(m_CommandText)
             Try
                 If stmt.Ddl IsNot Nothing Then
                     JetSql.ExecuteDdl(m_Connection.Inner, stmt.Ddl)
@@ -182,12 +168,8 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Public Shadows Function ExecuteReader(ByVal behavior As CommandBehavior) As OleDbDataReader
-            Dim stmt As JetStatement = Ready("ExecuteReader")
+            Dim stmt As JetStatement = JetSql.Translate(m_CommandText)
             Try
-                If stmt.Ddl IsNot Nothing Then
-                    JetSql.ExecuteDdl(m_Connection.Inner, stmt.Ddl)
-                    Return New OleDbDataReader(m_Connection, Nothing, Nothing, behavior)
-                End If
                 Dim cmd As SqliteCommand = CreateInner(stmt)
                 Dim inner As SqliteDataReader
                 Try
@@ -205,18 +187,6 @@ Namespace Global.System.Data.OleDb
 
         Protected Overrides Function ExecuteDbDataReader(ByVal behavior As CommandBehavior) As DbDataReader
             Return ExecuteReader(behavior)
-        End Function
-
-        Private Function Statement() As JetStatement
-            Dim text As String = m_CommandText
-            If m_CommandType = CommandType.TableDirect Then text = "SELECT * FROM [" & text & "]"
-            Return JetSql.Translate(text)
-        End Function
-
-        Private Function Ready(ByVal method As String) As JetStatement
-            If m_Connection Is Nothing Then Throw New InvalidOperationException(method & ": Connection property has not been initialized.")
-            If m_Connection.State <> ConnectionState.Open Then Throw New InvalidOperationException(method & " requires an open and available Connection. The connection's current state is closed.")
-            Return Statement()
         End Function
 
         ''' <summary>The SQLite command for the statement, its parameters bound by position.</summary>

@@ -23,15 +23,6 @@ Namespace Global.System.Data.OleDb
             DataAdapter = adapter
         End Sub
 
-        Public Shadows Property DataAdapter() As OleDbDataAdapter
-            Get
-                Return DirectCast(MyBase.DataAdapter, OleDbDataAdapter)
-            End Get
-            Set(ByVal value As OleDbDataAdapter)
-                MyBase.DataAdapter = value
-            End Set
-        End Property
-
         Protected Overrides Sub ApplyParameterInfo(ByVal parameter As DbParameter, ByVal datarow As DataRow, ByVal statementType As StatementType, ByVal whereClause As Boolean)
             DirectCast(parameter, OleDbParameter).OleDbType = CType(Convert.ToInt32(datarow("ProviderType"), CultureInfo.InvariantCulture), OleDbType)
         End Sub
@@ -49,7 +40,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Protected Overrides Sub SetRowUpdatingHandler(ByVal adapter As DbDataAdapter)
-            If adapter Is MyBase.DataAdapter Then
+            If adapter Is DataAdapter Then
                 RemoveHandler DirectCast(adapter, OleDbDataAdapter).RowUpdating, AddressOf OnRowUpdating
             Else
                 AddHandler DirectCast(adapter, OleDbDataAdapter).RowUpdating, AddressOf OnRowUpdating

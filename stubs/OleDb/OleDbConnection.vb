@@ -22,13 +22,8 @@ Namespace Global.System.Data.OleDb
         Private m_Transaction As OleDbTransaction
         Private m_LastIdentity As Integer
 
-        Public Sub New()
-            MyBase.New()
-        End Sub
-
         Public Sub New(ByVal connectionString As String)
-            MyBase.New()
-            Me.ConnectionString = connectionString
+            m_ConnectionString = connectionString
         End Sub
 
 #Region "Properties"
@@ -37,8 +32,7 @@ Namespace Global.System.Data.OleDb
                 Return m_ConnectionString
             End Get
             Set(ByVal value As String)
-                If m_State <> ConnectionState.Closed Then Throw New InvalidOperationException("Not allowed to change the 'ConnectionString' property. The connection's current state is open.")
-                m_ConnectionString = If(value, String.Empty)
+                m_ConnectionString = value
             End Set
         End Property
 
@@ -57,7 +51,6 @@ Namespace Global.System.Data.OleDb
 
         Public Overrides ReadOnly Property ServerVersion() As String
             Get
-                If m_State <> ConnectionState.Open Then Throw New InvalidOperationException("Invalid operation. The connection is closed.")
                 Return m_Inner.ServerVersion
             End Get
         End Property
@@ -90,8 +83,6 @@ Namespace Global.System.Data.OleDb
 
 #Region "Open and close"
         Public Overrides Sub Open()
-            If m_State <> ConnectionState.Closed Then Throw New InvalidOperationException("The connection was not closed. The connection's current state is open.")
-            If String.IsNullOrEmpty(m_ConnectionString) Then Throw New InvalidOperationException("The ConnectionString property has not been initialized.")
             Dim path As String = FilePath()
             If path.Length = 0 OrElse Not File.Exists(path) Then Throw New OleDbException("Could not find file '" & DataSource & "'.")
             If New FileInfo(path).Length = 0 Then Throw New OleDbException("Unrecognized database format '" & DataSource & "'.")
@@ -140,25 +131,15 @@ Namespace Global.System.Data.OleDb
 #End Region
 
 #Region "Commands and transactions"
-        Public Shadows Function CreateCommand() As OleDbCommand
+        Protected Overrides Function CreateDbCommand() As DbCommand
             Return New OleDbCommand(String.Empty, Me)
         End Function
 
-        Protected Overrides Function CreateDbCommand() As DbCommand
-            Return CreateCommand()
-        End Function
-
-        Public Shadows Function BeginTransaction() As OleDbTransaction
-            Return BeginTransaction(IsolationLevel.ReadCommitted)
-        End Function
-
         Public Shadows Function BeginTransaction(ByVal isolationLevel As IsolationLevel) As OleDbTransaction
-            If m_State <> ConnectionState.Open Then Throw New InvalidOperationException("BeginTransaction requires an open and available Connection. The connection's current state is closed.")
-            If m_Transaction IsNot Nothing Then Throw New InvalidOperationException("OleDbConnection does not support parallel transactions.")
             ' SQLite knows deferred (read committed) and immediate (serializable) transactions.
             Dim level As IsolationLevel = If(isolationLevel = IsolationLevel.Serializable, IsolationLevel.Serializable, IsolationLevel.ReadCommitted)
             Try
-                m_Transaction = New OleDbTransaction(Me, m_Inner.BeginTransaction(level), If(isolationLevel = IsolationLevel.Unspecified, IsolationLevel.ReadCommitted, isolationLevel))
+                m_Transaction = New OleDbTransaction(Me, m_Inner.BeginTransaction(level), isolationLevel)
             Catch ex As SqliteException
                 Throw OleDbException.Wrap(ex)
             End Try
@@ -195,103 +176,37 @@ Namespace Global.System.Data.OleDb
 #Region "Schema"
         ''' <summary>
         ''' Tables (restrictions: catalog, schema, table name, table type) and Columns (catalog,
-        ''' schema, table name, column name) of the open database. Names compare without case, as
-        ''' in Jet.
+        ''' schema, table name, column name) of the open database, one row each with its TABLE_NAME
+        ''' (and COLUMN_NAME). Names compare without case, as in Jet.
         ''' </summary>
         Public Function GetOleDbSchemaTable(ByVal schema As Guid, ByVal restrictions As Object()) As DataTable
-            If m_State <> ConnectionState.Open Then Throw New InvalidOperationException("GetOleDbSchemaTable requires an open and available Connection. The connection's current state is closed.")
-            Dim tableName As String = Restriction(restrictions, 2)
+            Dim tableName As Object = restrictions(2)
+            Dim dt As New DataTable
+            dt.Columns.Add("TABLE_NAME", GetType(String))
+            Dim sql As String = "SELECT name FROM sqlite_master WHERE type = 'table' AND (@t IS NULL OR name = @t COLLATE NOCASE)"
+            If schema = OleDbSchemaGuid.Columns Then
+                dt.Columns.Add("COLUMN_NAME", GetType(String))
+                sql = "SELECT m.name, c.name FROM sqlite_master m, pragma_table_info(m.name) c WHERE m.type = 'table' AND (@t IS NULL OR m.name = @t COLLATE NOCASE)" & _
+                    " AND c.name <> '" & JetSql.EmptyTableColumn & "' AND (@c IS NULL OR c.name = @c COLLATE NOCASE)"
+            End If
             Try
-                If schema = OleDbSchemaGuid.Tables Then
-                    Dim tableType As String = Restriction(restrictions, 3)
-                    Dim dt As New DataTable("Tables")
-                    dt.Locale = CultureInfo.InvariantCulture
-                    dt.Columns.Add("TABLE_CATALOG", GetType(String))
-                    dt.Columns.Add("TABLE_SCHEMA", GetType(String))
-                    dt.Columns.Add("TABLE_NAME", GetType(String))
-                    dt.Columns.Add("TABLE_TYPE", GetType(String))
-                    dt.Columns.Add("TABLE_GUID", GetType(Guid))
-                    dt.Columns.Add("DESCRIPTION", GetType(String))
-                    dt.Columns.Add("TABLE_PROPID", GetType(Long))
-                    dt.Columns.Add("DATE_CREATED", GetType(DateTime))
-                    dt.Columns.Add("DATE_MODIFIED", GetType(DateTime))
-                    For Each entry As KeyValuePair(Of String, String) In ListTables()
-                        If tableName IsNot Nothing AndAlso Not String.Equals(entry.Key, tableName, StringComparison.OrdinalIgnoreCase) Then Continue For
-                        If tableType IsNot Nothing AndAlso Not String.Equals(entry.Value, tableType, StringComparison.OrdinalIgnoreCase) Then Continue For
-                        Dim row As DataRow = dt.NewRow()
-                        row("TABLE_NAME") = entry.Key
-                        row("TABLE_TYPE") = entry.Value
-                        dt.Rows.Add(row)
-                    Next
-                    Return dt
-                ElseIf schema = OleDbSchemaGuid.Columns Then
-                    Dim columnName As String = Restriction(restrictions, 3)
-                    Dim dt As New DataTable("Columns")
-                    dt.Locale = CultureInfo.InvariantCulture
-                    dt.Columns.Add("TABLE_CATALOG", GetType(String))
-                    dt.Columns.Add("TABLE_SCHEMA", GetType(String))
-                    dt.Columns.Add("TABLE_NAME", GetType(String))
-                    dt.Columns.Add("COLUMN_NAME", GetType(String))
-                    dt.Columns.Add("ORDINAL_POSITION", GetType(Long))
-                    dt.Columns.Add("COLUMN_HASDEFAULT", GetType(Boolean))
-                    dt.Columns.Add("COLUMN_DEFAULT", GetType(String))
-                    dt.Columns.Add("IS_NULLABLE", GetType(Boolean))
-                    dt.Columns.Add("DATA_TYPE", GetType(Integer))
-                    dt.Columns.Add("CHARACTER_MAXIMUM_LENGTH", GetType(Long))
-                    dt.Columns.Add("DESCRIPTION", GetType(String))
-                    For Each entry As KeyValuePair(Of String, String) In ListTables()
-                        If tableName IsNot Nothing AndAlso Not String.Equals(entry.Key, tableName, StringComparison.OrdinalIgnoreCase) Then Continue For
-                        Using cmd As New SqliteCommand("PRAGMA table_info(" & JetSql.Quote(entry.Key) & ")", m_Inner)
-                            Using r As SqliteDataReader = cmd.ExecuteReader()
-                                While r.Read()
-                                    Dim name As String = Convert.ToString(r.GetValue(1), CultureInfo.InvariantCulture)
-                                    If name = JetSql.EmptyTableColumn Then Continue While
-                                    If columnName IsNot Nothing AndAlso Not String.Equals(name, columnName, StringComparison.OrdinalIgnoreCase) Then Continue While
-                                    Dim declared As String = Convert.ToString(r.GetValue(2), CultureInfo.InvariantCulture)
-                                    Dim clr As Type = If(JetSql.ClrType(declared), GetType(String))
-                                    Dim row As DataRow = dt.NewRow()
-                                    row("TABLE_NAME") = entry.Key
-                                    row("COLUMN_NAME") = name
-                                    row("ORDINAL_POSITION") = Convert.ToInt64(r.GetValue(0), CultureInfo.InvariantCulture) + 1
-                                    row("COLUMN_HASDEFAULT") = Not r.IsDBNull(4)
-                                    If Not r.IsDBNull(4) Then row("COLUMN_DEFAULT") = Convert.ToString(r.GetValue(4), CultureInfo.InvariantCulture)
-                                    row("IS_NULLABLE") = Convert.ToInt32(r.GetValue(3), CultureInfo.InvariantCulture) = 0 OrElse clr Is GetType(Boolean)
-                                    row("DATA_TYPE") = CInt(JetSql.OleDbTypeOf(clr))
-                                    If clr Is GetType(String) Then
-                                        Dim open As Integer = declared.IndexOf("("c)
-                                        row("CHARACTER_MAXIMUM_LENGTH") = If(open > 0, Long.Parse(declared.Substring(open + 1, declared.IndexOf(")"c) - open - 1), CultureInfo.InvariantCulture), 0L)
-                                    End If
-                                    dt.Rows.Add(row)
-                                End While
-                            End Using
-                        End Using
-                    Next
-                    Return dt
-                End If
+                Using cmd As New SqliteCommand(sql, m_Inner)
+                    cmd.Parameters.Add(New SqliteParameter("@t", If(tableName, DBNull.Value)))
+                    cmd.Parameters.Add(New SqliteParameter("@c", If(restrictions(3), DBNull.Value)))
+                    Using r As SqliteDataReader = cmd.ExecuteReader()
+                        While r.Read()
+                            Dim row As DataRow = dt.NewRow()
+                            For i As Integer = 0 To dt.Columns.Count - 1
+                                row(i) = r.GetString(i)
+                            Next
+                            dt.Rows.Add(row)
+                        End While
+                    End Using
+                End Using
             Catch ex As SqliteException
                 Throw OleDbException.Wrap(ex)
             End Try
-            Throw New ArgumentException("The Microsoft Jet stand-in answers only the Tables and Columns schemas.", "schema")
-        End Function
-
-        ''' <summary>Name and Jet type (TABLE or VIEW) of every table of the database.</summary>
-        Private Function ListTables() As List(Of KeyValuePair(Of String, String))
-            Dim list As New List(Of KeyValuePair(Of String, String))
-            Using cmd As New SqliteCommand("SELECT name, type FROM sqlite_master WHERE type IN ('table', 'view') AND name NOT LIKE 'sqlite\_%' ESCAPE '\' ORDER BY name", m_Inner)
-                Using r As SqliteDataReader = cmd.ExecuteReader()
-                    While r.Read()
-                        list.Add(New KeyValuePair(Of String, String)(r.GetString(0), r.GetString(1).ToUpperInvariant()))
-                    End While
-                End Using
-            End Using
-            Return list
-        End Function
-
-        Private Shared Function Restriction(ByVal restrictions As Object(), ByVal index As Integer) As String
-            If restrictions Is Nothing OrElse restrictions.Length <= index Then Return Nothing
-            Dim value As Object = restrictions(index)
-            If value Is Nothing OrElse TypeOf value Is DBNull Then Return Nothing
-            Return Convert.ToString(value, CultureInfo.InvariantCulture)
+            Return dt
         End Function
 #End Region
 

@@ -33,15 +33,6 @@ Namespace Global.System.Data.OleDb
         Public Sub New(ByVal dataRow As DataRow, ByVal command As IDbCommand, ByVal statementType As StatementType, ByVal tableMapping As DataTableMapping)
             MyBase.New(dataRow, command, statementType, tableMapping)
         End Sub
-
-        Public Shadows Property Command() As OleDbCommand
-            Get
-                Return DirectCast(MyBase.Command, OleDbCommand)
-            End Get
-            Set(ByVal value As OleDbCommand)
-                MyBase.Command = value
-            End Set
-        End Property
     End Class
 
     Public NotInheritable Class OleDbDataAdapter
@@ -61,10 +52,6 @@ Namespace Global.System.Data.OleDb
 
         Public Sub New(ByVal selectCommandText As String, ByVal selectConnection As OleDbConnection)
             Me.New(New OleDbCommand(selectCommandText, selectConnection))
-        End Sub
-
-        Public Sub New(ByVal selectCommandText As String, ByVal selectConnectionString As String)
-            Me.New(New OleDbCommand(selectCommandText, New OleDbConnection(selectConnectionString)))
         End Sub
 
         Public Shadows Property SelectCommand() As OleDbCommand

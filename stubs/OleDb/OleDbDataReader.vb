@@ -30,48 +30,37 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Private Sub LoadTypes()
-            If m_Inner Is Nothing Then
-                m_Types = New Type() {}
-                Return
-            End If
             ReDim m_Types(m_Inner.FieldCount - 1)
             For i As Integer = 0 To m_Types.Length - 1
                 m_Types(i) = JetSql.ClrType(m_Inner.GetDataTypeName(i))
             Next
         End Sub
 
-        Private Function Guard(ByVal ex As SqliteException) As Exception
-            Return OleDbException.Wrap(ex)
-        End Function
-
 #Region "Reading"
         Public Overrides Function Read() As Boolean
-            If m_Closed Then Throw New InvalidOperationException("Invalid attempt to call Read when reader is closed.")
-            If m_Inner Is Nothing Then Return False
             Try
                 Return m_Inner.Read()
             Catch ex As SqliteException
-                Throw Guard(ex)
+                Throw OleDbException.Wrap(ex)
             End Try
         End Function
 
         Public Overrides Function NextResult() As Boolean
-            If m_Inner Is Nothing Then Return False
             Try
                 Dim more As Boolean = m_Inner.NextResult()
                 If more Then LoadTypes()
                 Return more
             Catch ex As SqliteException
-                Throw Guard(ex)
+                Throw OleDbException.Wrap(ex)
             End Try
         End Function
 
         Public Overrides Sub Close()
             If m_Closed Then Return
             m_Closed = True
-            If m_Inner IsNot Nothing Then m_Inner.Close()
-            If m_Command IsNot Nothing Then m_Command.Dispose()
-            If (m_Behavior And CommandBehavior.CloseConnection) <> 0 AndAlso m_Connection IsNot Nothing Then m_Connection.Close()
+            m_Inner.Close()
+            m_Command.Dispose()
+            If (m_Behavior And CommandBehavior.CloseConnection) <> 0 Then m_Connection.Close()
         End Sub
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -93,14 +82,12 @@ Namespace Global.System.Data.OleDb
 
         Public Overrides ReadOnly Property RecordsAffected() As Integer
             Get
-                If m_Inner Is Nothing Then Return 0
                 Return m_Inner.RecordsAffected
             End Get
         End Property
 
         Public Overrides ReadOnly Property HasRows() As Boolean
             Get
-                If m_Inner Is Nothing Then Return False
                 Return m_Inner.HasRows
             End Get
         End Property
@@ -168,7 +155,7 @@ Namespace Global.System.Data.OleDb
                 End If
                 Return Convert.ChangeType(v, target, CultureInfo.InvariantCulture)
             Catch ex As SqliteException
-                Throw Guard(ex)
+                Throw OleDbException.Wrap(ex)
             End Try
         End Function
 
@@ -269,12 +256,11 @@ Namespace Global.System.Data.OleDb
         ''' (a Null stores False).
         ''' </summary>
         Public Overrides Function GetSchemaTable() As DataTable
-            If m_Inner Is Nothing Then Return Nothing
             Dim schema As DataTable
             Try
                 schema = m_Inner.GetSchemaTable().Copy()
             Catch ex As SqliteException
-                Throw Guard(ex)
+                Throw OleDbException.Wrap(ex)
             End Try
             For Each col As DataColumn In schema.Columns
                 col.ReadOnly = False

@@ -38,14 +38,10 @@ Namespace Global.System.Data.OleDb
             Me.OleDbType = dataType
         End Sub
 
-        Public Sub New(ByVal name As String, ByVal dataType As OleDbType, ByVal size As Integer)
+        Public Sub New(ByVal name As String, ByVal dataType As OleDbType, ByVal size As Integer, ByVal srcColumn As String)
             Me.New(name, dataType)
             m_Size = size
-        End Sub
-
-        Public Sub New(ByVal name As String, ByVal dataType As OleDbType, ByVal size As Integer, ByVal srcColumn As String)
-            Me.New(name, dataType, size)
-            m_SourceColumn = If(srcColumn, String.Empty)
+            m_SourceColumn = srcColumn
         End Sub
 
 #Region "Properties"
@@ -54,7 +50,7 @@ Namespace Global.System.Data.OleDb
                 Return m_Name
             End Get
             Set(ByVal value As String)
-                m_Name = If(value, String.Empty)
+                m_Name = value
             End Set
         End Property
 
@@ -154,7 +150,7 @@ Namespace Global.System.Data.OleDb
                 Return m_SourceColumn
             End Get
             Set(ByVal value As String)
-                m_SourceColumn = If(value, String.Empty)
+                m_SourceColumn = value
             End Set
         End Property
 
@@ -262,26 +258,13 @@ Namespace Global.System.Data.OleDb
         Friend Sub New()
         End Sub
 
-        Default Public Shadows Property Item(ByVal index As Integer) As OleDbParameter
+        Default Public Shadows ReadOnly Property Item(ByVal index As Integer) As OleDbParameter
             Get
                 Return m_Items(index)
             End Get
-            Set(ByVal value As OleDbParameter)
-                m_Items(index) = value
-            End Set
-        End Property
-
-        Default Public Shadows Property Item(ByVal parameterName As String) As OleDbParameter
-            Get
-                Return m_Items(IndexOrFail(parameterName))
-            End Get
-            Set(ByVal value As OleDbParameter)
-                m_Items(IndexOrFail(parameterName)) = value
-            End Set
         End Property
 
         Public Overloads Function Add(ByVal value As OleDbParameter) As OleDbParameter
-            If value Is Nothing Then Throw New ArgumentNullException("value")
             m_Items.Add(value)
             Return value
         End Function
@@ -292,10 +275,6 @@ Namespace Global.System.Data.OleDb
 
         Public Overloads Function Add(ByVal parameterName As String, ByVal oleDbType As OleDbType) As OleDbParameter
             Return Add(New OleDbParameter(parameterName, oleDbType))
-        End Function
-
-        Public Overloads Function Add(ByVal parameterName As String, ByVal oleDbType As OleDbType, ByVal size As Integer) As OleDbParameter
-            Return Add(New OleDbParameter(parameterName, oleDbType, size))
         End Function
 
         Public Overloads Function Add(ByVal parameterName As String, ByVal oleDbType As OleDbType, ByVal size As Integer, ByVal sourceColumn As String) As OleDbParameter
@@ -348,7 +327,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Protected Overloads Overrides Function GetParameter(ByVal parameterName As String) As DbParameter
-            Return m_Items(IndexOrFail(parameterName))
+            Return m_Items(IndexOf(parameterName))
         End Function
 
         Public Overloads Overrides Function IndexOf(ByVal value As Object) As Integer
@@ -396,7 +375,7 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Public Overloads Overrides Sub RemoveAt(ByVal parameterName As String)
-            m_Items.RemoveAt(IndexOrFail(parameterName))
+            m_Items.RemoveAt(IndexOf(parameterName))
         End Sub
 
         Protected Overloads Overrides Sub SetParameter(ByVal index As Integer, ByVal value As DbParameter)
@@ -404,7 +383,7 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Protected Overloads Overrides Sub SetParameter(ByVal parameterName As String, ByVal value As DbParameter)
-            m_Items(IndexOrFail(parameterName)) = DirectCast(value, OleDbParameter)
+            m_Items(IndexOf(parameterName)) = DirectCast(value, OleDbParameter)
         End Sub
 
         Public Overrides ReadOnly Property SyncRoot() As Object
@@ -412,12 +391,6 @@ Namespace Global.System.Data.OleDb
                 Return DirectCast(m_Items, ICollection).SyncRoot
             End Get
         End Property
-
-        Private Function IndexOrFail(ByVal parameterName As String) As Integer
-            Dim i As Integer = IndexOf(parameterName)
-            If i < 0 Then Throw New IndexOutOfRangeException("An OleDbParameter with ParameterName '" & parameterName & "' is not contained by this OleDbParameterCollection.")
-            Return i
-        End Function
 
     End Class
 

@@ -21,12 +21,6 @@ Namespace Global.System.Data.OleDb
             m_IsolationLevel = isolationLevel
         End Sub
 
-        Public Shadows ReadOnly Property Connection() As OleDbConnection
-            Get
-                Return m_Connection
-            End Get
-        End Property
-
         Protected Overrides ReadOnly Property DbConnection() As DbConnection
             Get
                 Return m_Connection
@@ -46,7 +40,6 @@ Namespace Global.System.Data.OleDb
         End Property
 
         Public Overrides Sub Commit()
-            If m_Inner Is Nothing Then Throw New InvalidOperationException("This OleDbTransaction has completed; it is no longer usable.")
             Try
                 m_Inner.Commit()
             Catch ex As SqliteException
@@ -56,7 +49,6 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Public Overrides Sub Rollback()
-            If m_Inner Is Nothing Then Throw New InvalidOperationException("This OleDbTransaction has completed; it is no longer usable.")
             Try
                 m_Inner.Rollback()
             Catch ex As SqliteException
@@ -67,7 +59,7 @@ Namespace Global.System.Data.OleDb
 
         Private Sub Finish()
             m_Inner = Nothing
-            If m_Connection IsNot Nothing Then m_Connection.EndTransaction(Me)
+            m_Connection.EndTransaction(Me)
         End Sub
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
