@@ -18,27 +18,14 @@ Public Class AleConfigJobsTests
     ' A list with one pack holding channels 7 and 12 and the ALE rows ReceiveTransceiverPackWorker
     ' makes for it; every message box is answered OK and its text kept.
     Public Sub New()
-        m_Path = IO.Path.Combine(IO.Path.GetTempPath(), "alejobs-" & Guid.NewGuid().ToString("N") & ".mdb")
-        Call New DatabaseCreation.ClientDatabaseSchema().CreateNewDatabase(m_Path)
-        m_Conn = DatabaseConfig.Database.ConstructConnectionString(m_Path)
-        Dim packs As New BLL.Transceiver.TransceiverInfoCollection(m_Conn)
-        packs.GetAllTransceivers()
-        Dim t As BLL.Transceiver.TransceiverInfo = packs.Create()
-        t.ClientName = "Base Camp"
-        t.DateCreated = DateTime.Now
+        m_Path = IO.Path.Combine(NewDir(), "alejobs.mdb")
+        Dim t As BLL.Transceiver.TransceiverInfo = NewList(m_Path, "Base Camp")(0)
         t.DateModified = DateTime.Now.AddDays(-1)
-        packs.Update()
-        t.GetChannelEntries()
-        For Each number As Integer In New Integer() {7, 12}
-            Dim c As BLL.Channel.ChannelInfo = t.Channels.Create()
-            c.TransceiverID = t.TransceiverID
-            c.ChannelNumber = number
-        Next
-        t.Channels.Update()
+        t.Parent.Update()
+        AddChannels(t, 7, 12)
+        AddAle(t)
+        m_Conn = t.Parent.ConnectionString
         m_ID = t.TransceiverID
-        Dim creator As New AL.ALE(m_Conn)
-        creator.CreateNewALEEntry(m_ID)
-        creator.AdditionalDefaults()
         AddHandler m_Answer.Tick, Sub()
             Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)
             If box Is Nothing Then Return
@@ -105,10 +92,6 @@ Public Class AleConfigJobsTests
         poll.Start()
     End Sub
 
-    Private Shared Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
-        Return CType(f.Controls.Find(name, True)(0), T)
-    End Function
-
     Private Shared Sub Tab(ByVal form As Form, ByVal name As String)
         Find(Of TabControl)(form, "TabControl1").SelectedTab = Find(Of TabPage)(form, name)
         form.Refresh()
@@ -121,25 +104,8 @@ Public Class AleConfigJobsTests
         f.ActiveControl = Find(Of Button)(f, "btnOK")
     End Sub
 
-    Private Shared Sub Press(ByVal f As Control, ByVal name As String)
-        Find(Of Button)(f, name).PerformClick()
-    End Sub
-
     Private Shared Sub Choose(ByVal f As Control, ByVal name As String, ByVal index As Integer)
         Find(Of ListControl)(f, name).SelectedIndex = index
-    End Sub
-
-    ' Selects the rows whose first column shows the given texts, as Ctrl+clicks do, and paints.
-    Private Shared Sub Pick(ByVal form As Control, ByVal grid As String, ByVal ParamArray texts() As String)
-        Dim g As DataGrid = Find(Of DataGrid)(form, grid)
-        Dim rows As New List(Of Integer)
-        For i As Integer = 0 To CType(g.DataSource, IList).Count - 1
-            g.UnSelect(i)
-            If texts.Contains(CStr(g(i, 0))) Then rows.Add(i)
-        Next
-        g.CurrentRowIndex = rows(0)
-        rows.ForEach(Sub(r) g.Select(r))
-        g.Refresh()
     End Sub
 
     Private Function Addresses() As List(Of AL.AddressList.AddressInfo)
@@ -149,6 +115,21 @@ Public Class AleConfigJobsTests
     Private Function Address(ByVal alias_ As String) As AL.AddressList.AddressInfo
         Return Addresses().Single(Function(a) a.AddressAlias = alias_)
     End Function
+
+    ' Opening the window runs OpenALEPackWorker through the Background controller and fills the
+    ' tabs from the pack; the settings combos show the stored members at their list positions.
+    <Fact>
+    Public Sub LoadFillsTheTabsFromThePack()
+        Dim settings As AL.SystemSettings = AL.SystemSettings.GetSystemSettings(m_ID, m_Conn)
+        Run(Sub(form As Form)
+            Assert.Equal(Addresses().Count, CType(Find(Of DataGrid)(form, "dgAddress").DataSource, ICollection).Count)
+            Assert.Equal(1, Find(Of ListBox)(form, "lstPresetMap").Items.Count)
+            Assert.Equal("DEFAULT", Find(Of ComboBox)(form, "cboScanTable").Text)
+            Assert.Equal(CInt(settings.LQADecayRate), Find(Of ComboBox)(form, "cboLQADecayRate").SelectedIndex)
+            Assert.Equal(CInt(settings.SINADVsBER) - 1, Find(Of ComboBox)(form, "cboSinadVsBER").SelectedIndex)
+            Assert.Equal(CInt(settings.GlobalAutoResponse) - 1, Find(Of ComboBox)(form, "cboGlobalAutoResponse").SelectedIndex)
+        End Sub)
+    End Sub
 
     Private Shared Sub FillAddress(ByVal f As Form, ByVal alias_ As String, ByVal text As String)
         Find(Of TextBox)(f, "txtAddressTableAlias").Text = alias_
@@ -371,10 +352,7 @@ Public Class AleConfigJobsTests
     ' Modified in the main window's list.
     <Fact>
     Public Sub EditAleFromThePackMenuStampsDateModified()
-        Series2000.ApplicationSettings.GetInstance.TransceiverDatabasePath = m_Path
-        GetType(Series2000.Gui.FormsNative.NativeMainWin).Assembly.GetType("Series2000.globals").GetField("AppPath").SetValue(Nothing, IO.Path.GetDirectoryName(m_Path))
-        Dim main As New Series2000.Gui.FormsNative.NativeMainWin
-        main.Show()
+        Dim main As Series2000.Gui.FormsNative.NativeMainWin = ShowMainWin(IO.Path.GetDirectoryName(m_Path), m_Path)
         Pick(main, "DataGridTransceiver", "Base Camp")
         WhenShown("ALEConfig", Sub(f)
             Tab(f, "TabAddress")
@@ -382,7 +360,7 @@ Public Class AleConfigJobsTests
             Press(f, "btnDeleteAddress")
             Press(f, "btnOK")
         End Sub)
-        CType(main.GetType().GetField("_MenuItemALEConfig", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main), ToolStripItem).PerformClick()
+        Item(main, "MenuItemALEConfig").PerformClick()
         main.Close()
         Dim packs As New BLL.Transceiver.TransceiverInfoCollection(m_Conn)
         packs.GetAllTransceivers()

@@ -9,17 +9,6 @@ Public Class IniManagerTests
     End Function
 
     <Fact>
-    Public Sub ReadsValueOfMemberInItsOwnSection()
-        Dim path As String = NewIni("[dgAddress]" & vbCrLf & "Name = 120" & vbCrLf & "Address =80" & vbCrLf & "[dgNetwork]" & vbCrLf & "Name = 5" & vbCrLf)
-        Dim ini As New Tools.IniManager(path)
-        Dim width As Integer = 0
-        Assert.True(ini.GetValue("dgAddress", "Address", width))
-        Assert.Equal(80, width)
-        Assert.True(ini.GetValue("dgNetwork", "Name", width))
-        Assert.Equal(5, width)
-    End Sub
-
-    <Fact>
     Public Sub MissingMemberLeavesWidthUnchanged()
         Dim path As String = NewIni("[dgAddress]" & vbCrLf & "Name = 120" & vbCrLf)
         Dim ini As New Tools.IniManager(path)

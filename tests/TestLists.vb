@@ -101,7 +101,15 @@ Public Module TestLists
 
     ' The main menu's item of that name, in whichever menu holds it.
     Public Function Item(ByVal form As Form, ByVal name As String) As ToolStripItem
-        Return Find(Of ToolStrip)(form, "MainMenu").Items.Find(name, True).First()
+        Return Within(Find(Of ToolStrip)(form, "MainMenu").Items, name)
+    End Function
+
+    Private Function Within(ByVal items As ToolStripItemCollection, ByVal name As String) As ToolStripItem
+        For Each i As ToolStripItem In items
+            Dim found As ToolStripItem = If(i.Name = name, i, If(TypeOf i Is ToolStripDropDownItem, Within(CType(i, ToolStripDropDownItem).DropDownItems, name), Nothing))
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
     End Function
 
     ' Selects the rows whose first column shows the given texts, as clicks do, and paints (the
