@@ -72,4 +72,28 @@ Public Module DeviceHelper
         Return Client.Failure
     End Function
 
+    ' Runs the worker on this thread, as a progress form's controller runs it on its own (a dialog it
+    ' shows gets this thread's loop); gives what it failed with, or Nothing.
+    Public Function RunHere(ByVal Worker As Background.IWorker) As Exception
+        Dim Progress As New Progress
+        Worker.Initialize(Progress)
+        Worker.Start()
+        Return If(Progress.Failure, If(Progress.Done, Nothing, New OperationCanceledException()))
+    End Function
+
+    Private Class Progress
+        Implements Background.IController
+        Public Done As Boolean, Failure As Exception
+        Public ReadOnly Property Running As Boolean = True Implements Background.IController.Running
+        Public ReadOnly Property Percent As Integer Implements Background.IController.Percent
+        Public Sub SetPercent(ByVal p As Integer) Implements Background.IController.SetPercent : End Sub
+        Public Sub Display(ByVal Text As String) Implements Background.IController.Display : End Sub
+        Public Sub Completed(ByVal Cancelled As Boolean) Implements Background.IController.Completed
+            Done = Not Cancelled
+        End Sub
+        Public Sub Failed(ByVal e As Exception) Implements Background.IController.Failed
+            Failure = e
+        End Sub
+    End Class
+
 End Module

@@ -5,67 +5,22 @@ Imports BLL.Transceiver
 Imports System.Reflection
 Imports SharedConstants.Constants
 
-' 009's pack editor (Pack › Edit Transceiver): TransceiverConfiguration and its dialogs, opened on
+' 009's pack editor (Pack › Edit Transceiver, Ctrl+Shift+E): TransceiverConfiguration and its dialogs, opened on
 ' a pack loaded by OpenTransceiverPackWorker, under Xvfb. Each job is read back from the file.
 Public Class PackEditorTests
 
     ' A client list with one pack as Receive makes it: eight scan table labels, two channel
     ' labels, a settings row and a menu lock row.
     Private Shared Function NewPack() As String
-        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "pack-" & Guid.NewGuid().ToString("N") & ".brt")
-        Call New DatabaseCreation.ClientDatabaseSchema().CreateNewDatabase(path)
-        Dim conn As String = DatabaseConfig.Database.ConstructConnectionString(path)
-        Dim transceivers As New TransceiverInfoCollection(conn)
-        transceivers.GetAllTransceivers()
-        Dim t As TransceiverInfo = transceivers.Create()
-        t.ClientName = "Base Camp"
-        t.SelfIDINT4 = -1 : t.SelfIDINT6 = -1 : t.SelfIDOEM4 = -1 : t.SelfIDOEM6 = -1
-        t.DateCreated = DateTime.Now : t.DateModified = DateTime.Now
-        transceivers.Update()
-        t.GetScanTableLabelEntries()
-        For n As Integer = 1 To ConstSCANTABLE_NUMBER()
-            Dim label As BLL.ScanTableLabel.ScanTableLabelInfo = t.ScanTableLabels.Create()
-            label.TransceiverID = t.TransceiverID : label.ScanTableNumber = n : label.ScanTableLabel = "TABLE " & n
-        Next
-        t.ScanTableLabels.Update()
-        t.GetChannelLabelEntries()
-        For Each text As String In New String() {"Alpha", "Bravo"}
-            Dim label As BLL.ChannelLabel.ChannelLabelInfo = t.ChannelLabels.Create()
-            label.TransceiverID = t.TransceiverID : label.ChannelLabel = text
-        Next
-        t.ChannelLabels.Update()
-        t.GetTransceiverSettings()
-        t.TransceiverSettings.Create().TransceiverID = t.TransceiverID
-        t.TransceiverSettings.Update()
-        t.GetMenuLockSettings()
-        t.MenuLockSettings.Create().TransceiverID = t.TransceiverID
-        t.MenuLockSettings.Update()
-        Return conn
+        Dim t As TransceiverInfo = NewList(IO.Path.Combine(NewDir(), "pack.brt"), "Base Camp")(0)
+        AddRows(t, "Alpha", "Bravo")
+        Return t.Parent.ConnectionString
     End Function
-
-    ' What OpenTransceiverPackWorker reports to, here on the test's thread.
-    Private Class Progress
-        Implements Background.IController
-        Public Done As Boolean, Fault As Exception
-        Public ReadOnly Property Running As Boolean = True Implements Background.IController.Running
-        Public ReadOnly Property Percent As Integer Implements Background.IController.Percent
-        Public Sub SetPercent(p As Integer) Implements Background.IController.SetPercent : End Sub
-        Public Sub Display(text As String) Implements Background.IController.Display : End Sub
-        Public Sub Completed(cancelled As Boolean) Implements Background.IController.Completed
-            Done = Not cancelled
-        End Sub
-        Public Sub Failed(e As Exception) Implements Background.IController.Failed
-            Fault = e
-        End Sub
-    End Class
 
     ' Opens the editor on the pack as NativeMainWin's OpenEditTransceiverDialog does.
     Private Shared Function OpenEditor(ByVal conn As String, Optional ByVal tab As String = Nothing) As TransceiverConfiguration
         Dim worker As New Series2000.Gui.WorkerThread.OpenTransceiverPackWorker(Reload(conn))
-        Dim progress As New Progress
-        worker.Initialize(progress)
-        worker.Start()
-        Assert.True(progress.Done, progress.Fault?.ToString())
+        Assert.Null(RunHere(worker))
         ' NativeMainWin hands its own grid to DatagridUtil as the style every grid copies.
         If Series2000.DatagridUtil.DefaultDatagrid Is Nothing Then Series2000.DatagridUtil.DefaultDatagrid = New DataGrid
         Dim form As New TransceiverConfiguration(worker.Transceiver, worker.ScanTableListChannelsAvailable, worker.ScanTableListChannelsUnavailable)
@@ -112,10 +67,6 @@ Public Class PackEditorTests
                    f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
                    Return True
                End Function
-    End Function
-
-    Private Shared Function Find(Of T As Control)(ByVal form As Control, ByVal name As String) As T
-        Return CType(form.Controls.Find(name, True)(0), T)
     End Function
 
     Private Shared Sub Click(ByVal form As Control, ByVal name As String)
@@ -170,6 +121,39 @@ Public Class PackEditorTests
         t.GetScanTableEntries()
         Assert.Equal(0, t.Channels.Count)
         Assert.Equal(0, t.ScanTables.Count)
+    End Sub
+
+    ' The scan table operations the channel forms report (ChannelConfigurationAdd, the delete in
+    ' TransceiverConfiguration) and the lists of channels in and not in a scan table that follow them.
+    <Fact>
+    Public Sub ScanTableListsFollowChannelAddJoinAndDelete()
+        Dim t As TransceiverInfo = Reload(NewPack())
+        t.GetChannelEntries()
+        t.GetScanTableEntries()
+        Dim factory As New Series2000.ScanTableFactory(t.ScanTables)
+        Dim inTable As Series2000.ScanTableList = factory.GetChannelsInScanTable(1)
+        Dim notInTable As Series2000.ScanTableList = factory.GetChannelsNotInScanTable(1)
+
+        ' A new channel, as ChannelConfigurationAdd saves it: in no table yet.
+        AddChannels(t, 3)
+        Dim channel As BLL.Channel.ChannelInfo = t.Channels(0)
+        t.ScanTables.ScanTableModified(channel, 1, BLL.ScanTable.ScanTableOperation.AddedChannel)
+        Assert.Equal(0, inTable.Count)
+        Assert.Same(channel, notInTable(0))
+
+        ' It joins table 1.
+        With t.ScanTables.Create() : .ChannelID = channel.ID : .TransceiverID = t.TransceiverID : .ScanTableNumber = 1 : End With
+        t.ScanTables.Update()
+        t.ScanTables.ScanTableModified(channel, 1, BLL.ScanTable.ScanTableOperation.AddedToScanTable)
+        Assert.Same(channel, inTable(0))
+        Assert.Equal(0, notInTable.Count)
+
+        ' The channel is deleted: its entry goes first, then the channel itself.
+        t.ScanTables.GetScanTable(channel, 1).Delete()
+        t.ScanTables.Update()
+        t.ScanTables.ScanTableModified(channel, 1, BLL.ScanTable.ScanTableOperation.RemovedChannel)
+        Assert.Equal(0, inTable.Count)
+        Assert.Equal(0, notInTable.Count)
     End Sub
 
     ' Scan tables: a channel moved into table 3 and the scan rate are kept on OK; moved out, the
@@ -337,6 +321,28 @@ Public Class PackEditorTests
             Assert.Equal(BLL.TransceiverSettings.MuteStateEnum.SelcallMuteOn, t.TransceiverSettings(0).MuteState)
             Assert.Equal(BLL.Enumerations.LockEnum.Locked, t.MenuLockSettings(0).ProtectedMenu_ScanTables_Table8LockState)
         Next
+    End Sub
+
+    ' Ctrl+Shift+E on a pack in the main window's grid opens the editor on it: the key goes to the
+    ' focused grid's key processing, which hands it up to the form.
+    <Fact>
+    Public Sub CtrlShiftEOnAPackInTheMainWindowOpensTheEditor()
+        Dim list As String = IO.Path.Combine(NewDir(), "clients.brt")
+        IO.File.Copy(DefaultList, list)
+        Dim form As NativeMainWin = ShowMainWin(IO.Path.GetDirectoryName(list), list)
+        Pick(form, "DataGridTransceiver", "Default")
+        Dim shown As String = Nothing
+        Dim poll As Timer = WhenShown(Function(f) TypeOf f Is TransceiverConfiguration,
+            Sub(f)
+                shown = f.Text
+                Press(f, "btnCancel")
+            End Sub)
+        Dim keyDown As Message = Message.Create(Grid(form).Handle, &H100, New IntPtr(Keys.E), IntPtr.Zero)
+        Dim taken As Boolean = CBool(GetType(Control).GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Grid(form), New Object() {keyDown, Keys.Control Or Keys.Shift Or Keys.E}))
+        poll.Stop()
+        form.Close()
+        Assert.True(taken)
+        Assert.Equal("Transceiver Configuration - Default", shown)
     End Sub
 
     ' Keys on the tabs: Ctrl+A on Channels opens the channel dialog, Esc presses Cancel.
