@@ -9,94 +9,19 @@ Imports AL = ALE.Library
 ' communications password it sets) and Help jobs, run from the menus under Xvfb as a user runs them.
 Public Class MainWindowToolsTests
 
-    Private Shared Function NewDir() As String
-        Return IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "tools-" & Guid.NewGuid().ToString("N"))).FullName
-    End Function
-
-    Private Shared Function Conn(ByVal path As String) As String
-        Return DatabaseConfig.Database.ConstructConnectionString(path)
-    End Function
-
-    Private Shared ReadOnly ProgramDir As String = IO.Path.GetDirectoryName(GetType(NativeMainWin).Assembly.Location)
-
     ' A client list with the named packs, each holding what a pack has once received or added:
-    ' settings and menu lock rows, a channel and the ALE defaults.
+    ' settings and menu lock rows, a channel and the ALE defaults; serials are whole numbers, as
+    ' the pack properties form requires.
     Private Shared Function NewList(ByVal path As String, ByVal ParamArray packs As String()) As String
-        Dim schema As New DatabaseCreation.ClientDatabaseSchema
-        schema.CreateNewDatabase(path)
-        Dim transceivers As New TransceiverInfoCollection(Conn(path))
-        transceivers.Version = 5.0
-        transceivers.UpdateProperties()
-        transceivers.GetAllTransceivers()
-        For Each name As String In packs
-            Dim t As TransceiverInfo = transceivers.Create()
-            t.ClientName = name
-            t.SerialNumber = CStr(1000 + transceivers.Count)
-            transceivers.Update()
-            t.GetTransceiverSettings()
-            t.TransceiverSettings.Create().TransceiverID = t.TransceiverID
-            t.TransceiverSettings.Update()
-            t.GetMenuLockSettings()
-            t.MenuLockSettings.Create().TransceiverID = t.TransceiverID
-            t.MenuLockSettings.Update()
-            t.GetChannelEntries()
-            Dim channel As BLL.Channel.ChannelInfo = t.Channels.Create()
-            channel.TransceiverID = t.TransceiverID
-            channel.ChannelNumber = 7
-            channel.RXFrequency = 8291000
-            channel.TXFrequency = 8291000
-            t.Channels.Update()
-            Dim ale As New AL.ALE(Conn(path))
-            ale.CreateNewALEEntry(t.TransceiverID)
-            ale.AdditionalDefaults()
+        For Each t As TransceiverInfo In TestLists.NewList(path, packs)
+            t.SerialNumber = CStr(1000 + t.TransceiverID)
+            t.Parent.Update()
+            AddRows(t)
+            AddChannels(t, 7)
+            AddAle(t)
         Next
         Return path
     End Function
-
-    ' The main window as Initialise.Main makes it (AppPath first), shown on the given list.
-    Private Shared Function ShowMainWin(ByVal appPath As String, ByVal lastList As String) As NativeMainWin
-        ApplicationSettings.GetInstance.TransceiverDatabasePath = lastList
-        GetType(NativeMainWin).Assembly.GetType("Series2000.globals").GetField("AppPath").SetValue(Nothing, appPath)
-        Dim form As New NativeMainWin
-        form.Show()
-        Return form
-    End Function
-
-    Private Shared Function MenuItem(ByVal form As Form, ByVal top As String, ByVal name As String) As ToolStripItem
-        Dim menu As ToolStrip = CType(form.Controls.Find("MainMenu", True)(0), ToolStrip)
-        Return CType(menu.Items(top), ToolStripDropDownItem).DropDownItems(name)
-    End Function
-
-    Private Shared Function Find(ByVal form As Form, ByVal name As String) As Control
-        Return form.Controls.Find(name, True)(0)
-    End Function
-
-    ' Once a form that match picks shows, act runs on it once (from whichever dialog's message
-    ' loop is running then).
-    Private Shared Function OnForm(ByVal match As Func(Of Form, Boolean), ByVal act As Action(Of Form)) As Timer
-        Dim poll As New Timer With {.Interval = 100}
-        AddHandler poll.Tick,
-            Sub()
-                For Each f As Form In Application.OpenForms
-                    If f.Visible AndAlso match(f) Then
-                        poll.Stop()
-                        act(f)
-                        Return
-                    End If
-                Next
-            End Sub
-        poll.Start()
-        Return poll
-    End Function
-
-    ' Mono's file dialog is a form: the path is typed and its Save/Open button pressed.
-    Private Shared Sub AnswerFileDialog(ByVal title As String, ByVal path As String)
-        OnForm(Function(f) f.Text = title,
-            Sub(f)
-                f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-                f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-            End Sub)
-    End Sub
 
     ' File › Import: the other list opens through OpenDatabaseWorker, the pack picked in
     ' ImportTransceiver (selected rows are read on the grid's paint) is copied with its ALE data.
@@ -109,15 +34,14 @@ Public Class MainWindowToolsTests
         Dim picked As TransceiverInfo = Nothing
 
         AnswerFileDialog("Import Client Database", source)
-        OnForm(Function(f) TypeOf f Is ImportTransceiver,
+        WhenShown(Function(f) TypeOf f Is ImportTransceiver,
             Sub(f)
-                Dim grid As DataGrid = CType(Find(f, "DataGridTransceiver"), DataGrid)
-                grid.Select(1)
-                grid.Refresh()
-                picked = CType(CType(grid.DataSource, IList)(1), TransceiverInfo)
+                Grid(f).Select(1)
+                Grid(f).Refresh()
+                picked = CType(CType(Grid(f).DataSource, IList)(1), TransceiverInfo)
                 f.AcceptButton.PerformClick()
             End Sub)
-        MenuItem(form, "MenuItemFile", "MenuItemClientsImport").PerformClick()
+        Item(form, "MenuItemClientsImport").PerformClick()
         form.Close()
 
         Dim reopened As New TransceiverInfoCollection(Conn(target))
@@ -186,12 +110,12 @@ Public Class MainWindowToolsTests
 
         AnswerFileDialog("Convert Client Database", old)
         AnswerFileDialog("New Client Database", target)
-        OnForm(Function(f) f.Text = "Failed to Convert Client",
+        WhenShown(Function(f) f.Text = "Failed to Convert Client",
             Sub(f)
                 reported = True
                 f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Yes").PerformClick()
             End Sub)
-        MenuItem(form, "MenuItemTools", "MenuItemFileConvertClientList").PerformClick()
+        Item(form, "MenuItemFileConvertClientList").PerformClick()
         form.Close()
         Assert.True(reported)
 
@@ -237,15 +161,15 @@ Public Class MainWindowToolsTests
         Dim dir As String = NewDir()
         Dim copy As String = IO.Path.Combine(dir, "resource", "db", "default.brt")
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(copy))
-        IO.File.Copy(IO.Path.Combine(ProgramDir, "resource", "db", "default.brt"), copy)
+        IO.File.Copy(DefaultList, copy)
         Dim templates As New TransceiverInfoCollection(Conn(copy))
         templates.GetAllTransceivers()
         Assert.True(templates.Count > 0)
         Dim form As NativeMainWin = ShowMainWin(dir, String.Empty)
 
-        MenuItem(form, "MenuItemTools", "MenuItemFileEditDefaultTransceiverPacks").PerformClick()
+        Item(form, "MenuItemFileEditDefaultTransceiverPacks").PerformClick()
         Assert.EndsWith(" - default.brt", form.Text)
-        Dim shown As IList = CType(CType(Find(form, "DataGridTransceiver"), DataGrid).DataSource, IList)
+        Dim shown As IList = CType(Grid(form).DataSource, IList)
         Assert.Equal(templates.Count, shown.Count)
         Assert.Equal(templates(0).ClientName, CType(shown(0), TransceiverInfo).ClientName)
         form.Close()
@@ -261,37 +185,37 @@ Public Class MainWindowToolsTests
         Dim oldDigest As String = settings.CommunicationsPassword
         Dim form As NativeMainWin = ShowMainWin(NewDir(), String.Empty)
         Try
-            OnForm(Function(f) TypeOf f Is FormOptions,
+            WhenShown(Function(f) TypeOf f Is FormOptions,
                 Sub(f)
-                    CType(Find(f, "cboTransportMedium"), ComboBox).SelectedItem = "COMM 3"
-                    Find(f, "txtCommsPasswordNew").Text = "secret"
-                    Find(f, "txtCommsPasswordNewConfirm").Text = "secret"
-                    CType(Find(f, "btnOK"), Button).PerformClick()
+                    Find(Of ComboBox)(f, "cboTransportMedium").SelectedItem = "COMM 3"
+                    Find(Of Control)(f, "txtCommsPasswordNew").Text = "secret"
+                    Find(Of Control)(f, "txtCommsPasswordNewConfirm").Text = "secret"
+                    Press(f, "btnOK")
                 End Sub)
-            MenuItem(form, "MenuItemTools", "MenuItemFileOptions").PerformClick()
+            Item(form, "MenuItemFileOptions").PerformClick()
             settings.GetActiveCommunicationsDevice()
             Assert.Equal(3, device.ComPort)
             Assert.Equal(Comms.ComDeviceType.Serial, device.DeviceType)
             Assert.Equal(settings.GetEncryptedValue("secret"), settings.CommunicationsPassword)
 
             Dim refused As Boolean = False, erased As Boolean = False
-            OnForm(Function(f) TypeOf f Is CommunicationsPasswordPrompt,
+            WhenShown(Function(f) TypeOf f Is CommunicationsPasswordPrompt,
                 Sub(f)
-                    OnForm(Function(m) m.Text = "Incorrect Password",
+                    WhenShown(Function(m) m.Text = "Incorrect Password",
                         Sub(m)
                             refused = True
                             m.Controls.OfType(Of Button)().First().PerformClick()
                         End Sub)
-                    Find(f, "txtCommunicationsPassword").Text = "wrong"
-                    CType(Find(f, "btnOK"), Button).PerformClick()
-                    CType(Find(f, "btnCancel"), Button).PerformClick()
+                    Find(Of Control)(f, "txtCommunicationsPassword").Text = "wrong"
+                    Press(f, "btnOK")
+                    Press(f, "btnCancel")
                 End Sub)
-            Dim watch As Timer = OnForm(Function(f) f.GetType().Name = "EraseE2ProgressForm",
+            Dim watch As Timer = WhenShown(Function(f) f.GetType().Name = "EraseE2ProgressForm",
                 Sub(f)
                     erased = True
                     f.Close()
                 End Sub)
-            MenuItem(form, "MenuItemTools", "MenuItemTransceiverSendBlank").PerformClick()
+            Item(form, "MenuItemTransceiverSendBlank").PerformClick()
             Application.DoEvents()
             watch.Stop()
             Assert.True(refused)
@@ -300,8 +224,8 @@ Public Class MainWindowToolsTests
             ' The prompt's own rule: the stored password, surrounding spaces aside, is accepted.
             Using prompt As New CommunicationsPasswordPrompt
                 prompt.Show()
-                Find(prompt, "txtCommunicationsPassword").Text = " secret "
-                CType(Find(prompt, "btnOK"), Button).PerformClick()
+                Find(Of Control)(prompt, "txtCommunicationsPassword").Text = " secret "
+                Press(prompt, "btnOK")
                 Assert.True(prompt.IsCorrectPassword)
             End Using
         Finally
@@ -336,20 +260,20 @@ Public Class MainWindowToolsTests
                      End Function
         Dim form As NativeMainWin = ShowMainWin(ProgramDir, String.Empty)
         Try
-            MenuItem(form, "MenuItemHelp", "MenuItemHelpHelp").PerformClick()
+            Item(form, "MenuItemHelpHelp").PerformClick()
             Assert.Equal({page}, opened(1))
             GetType(NativeMainWin).GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, New Object() {New Message(), Keys.F1})
             Assert.Equal({page, page}, opened(2))
-            MenuItem(form, "MenuItemHelp", "HelpPDFToolStripMenuItem").PerformClick()
+            Item(form, "HelpPDFToolStripMenuItem").PerformClick()
             Assert.Equal({page, page, manual}, opened(3))
 
             Dim title As String = Nothing
-            OnForm(Function(f) TypeOf f Is About,
+            WhenShown(Function(f) TypeOf f Is About,
                 Sub(f)
                     title = f.Text
                     f.Close()
                 End Sub)
-            MenuItem(form, "MenuItemHelp", "MenuItemHelpAbout").PerformClick()
+            Item(form, "MenuItemHelpAbout").PerformClick()
             Assert.Equal("About 2000 Series Programming Software", title)
         Finally
             Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)

@@ -10,32 +10,18 @@ Imports BLL.PhoneBookEntry
 ' under Xvfb, each dialog answered as a user answers it; results read back from the list file.
 Public Class PackJobsTests
 
-    ' A folder standing for the program's: default.brt where the build puts it beside the program.
-    Private Shared Function NewAppDir() As String
-        Dim db As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "packs-" & Guid.NewGuid().ToString("N"), "resource", "db")).FullName
-        IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(NativeMainWin).Assembly.Location), "resource", "db", "default.brt"), IO.Path.Combine(db, "default.brt"))
-        Return IO.Directory.GetParent(IO.Directory.GetParent(db).FullName).FullName
-    End Function
-
-    ' A client list as CreateDatabaseWorker makes it, with the named packs added through BLL.
-    Private Shared Function NewList(ByVal app As String, ByVal ParamArray names() As String) As String
-        Dim path As String = IO.Path.Combine(app, "clients.brt")
-        Call New DatabaseCreation.ClientDatabaseSchema().CreateNewDatabase(path)
-        Dim list As TransceiverInfoCollection = Packs(path)
-        list.Version = 5.0
-        list.UpdateProperties()
-        For Each name As String In names
-            Dim t As TransceiverInfo = list.Create()
-            t.ClientName = name
-            t.DateCreated = DateTime.Now
-            t.DateModified = DateTime.Now
-            list.Update()
-        Next
-        Return path
+    ' A folder standing for the program's (default.brt where the build puts it beside the program)
+    ' holding a client list with the named packs.
+    Private Shared Function NewList(ByVal ParamArray names() As String) As String
+        Dim app As String = NewDir()
+        IO.Directory.CreateDirectory(IO.Path.Combine(app, "resource", "db"))
+        IO.File.Copy(DefaultList, IO.Path.Combine(app, "resource", "db", "default.brt"))
+        TestLists.NewList(IO.Path.Combine(app, "clients.brt"), names)
+        Return IO.Path.Combine(app, "clients.brt")
     End Function
 
     Private Shared Function Packs(ByVal path As String) As TransceiverInfoCollection
-        Dim list As New TransceiverInfoCollection(DatabaseConfig.Database.ConstructConnectionString(path))
+        Dim list As New TransceiverInfoCollection(Conn(path))
         list.GetAllTransceivers()
         Return list
     End Function
@@ -44,56 +30,14 @@ Public Class PackJobsTests
         Return Packs(path).Cast(Of TransceiverInfo)().Single(Function(t) t.ClientName = name)
     End Function
 
-    ' As Initialise.Main starts it: AppPath, then the main window, which opens the last list.
-    Private Shared Function ShowMainWin(ByVal app As String, ByVal list As String) As NativeMainWin
-        ApplicationSettings.GetInstance.TransceiverDatabasePath = list
-        GetType(NativeMainWin).Assembly.GetType("Series2000.globals").GetField("AppPath").SetValue(Nothing, app)
-        Dim form As New NativeMainWin
-        form.Show()
-        Return form
-    End Function
-
-    Private Shared Function Grid(ByVal form As Form) As DataGrid
-        Return CType(form.Controls.Find("DataGridTransceiver", True)(0), DataGrid)
-    End Function
-
-    Private Shared Function Item(ByVal form As Form, ByVal name As String) As ToolStripItem
-        Return CType(GetType(NativeMainWin).GetField("_" & name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), ToolStripItem)
-    End Function
-
-    ' Selects the pack's row alone as a click does; the grid's Paint then enables the row's items.
     Private Shared Sub Pick(ByVal form As Form, ByVal name As String)
-        Dim g As DataGrid = Grid(form)
-        Dim list As IList = CType(g.DataSource, IList)
-        For i As Integer = 0 To list.Count - 1
-            g.UnSelect(i)
-        Next
-        Dim row As Integer = list.Cast(Of TransceiverInfo)().ToList().FindIndex(Function(t) t.ClientName = name)
-        g.Focus()
-        g.CurrentRowIndex = row
-        g.Select(row)
-        g.Refresh()
-    End Sub
-
-    ' Once a form of that type shows, action runs on it, once.
-    Private Shared Sub WhenShown(ByVal typeName As String, ByVal action As Action(Of Form))
-        Dim poll As New Timer With {.Interval = 100}
-        AddHandler poll.Tick, Sub()
-                                  For Each f As Form In Application.OpenForms
-                                      If f.GetType().Name = typeName AndAlso f.Visible Then
-                                          poll.Stop()
-                                          action(f)
-                                          Return
-                                      End If
-                                  Next
-                              End Sub
-        poll.Start()
+        TestLists.Pick(form, "DataGridTransceiver", name)
     End Sub
 
     ' The next message box is answered; its text is returned through the list.
     Private Shared Function AnswerMessage(ByVal answer As DialogResult) As List(Of String)
         Dim texts As New List(Of String)
-        WhenShown("MessageBoxForm", Sub(f)
+        WhenShown(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f)
                                         texts.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                                         f.GetType().GetMethod(answer.ToString() & "Click", BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.IgnoreCase).Invoke(f, New Object() {f, EventArgs.Empty})
                                     End Sub)
@@ -104,16 +48,11 @@ Public Class PackJobsTests
         f.Controls.Find(name, True)(0).Text = text
     End Sub
 
-    Private Shared Sub Press(ByVal f As Form, ByVal name As String)
-        CType(f.Controls.Find(name, True)(0), Button).PerformClick()
-    End Sub
-
     <Fact>
     Public Sub AddPackCopiesTheTemplateAndWritesTheFormOverIt()
-        Dim app As String = NewAppDir()
-        Dim list As String = NewList(app, "Alpha")
-        Dim form As NativeMainWin = ShowMainWin(app, list)
-        WhenShown("AddTransceiver", Sub(f)
+        Dim list As String = NewList("Alpha")
+        Dim form As NativeMainWin = ShowMainWin(list)
+        WhenShown(Function(f) TypeOf f Is AddTransceiver, Sub(f)
                                         Type(f, "txtClientName", "Charlie")
                                         Type(f, "txtPowerOnPin", "1357")
                                         Type(f, "txtInt1", "1234")
@@ -143,11 +82,10 @@ Public Class PackJobsTests
     <InlineData("txtInt1", "12", "Error: International ID 1 must be a 4 digit ID.")>
     <InlineData("txtKillPassword", "12a", "Error: Kill Password must be a whole number")>
     Public Sub AddPackRefusesWhatItsChecksRefuse(ByVal field As String, ByVal text As String, ByVal message As String)
-        Dim app As String = NewAppDir()
-        Dim list As String = NewList(app, "Alpha")
-        Dim form As NativeMainWin = ShowMainWin(app, list)
+        Dim list As String = NewList("Alpha")
+        Dim form As NativeMainWin = ShowMainWin(list)
         Dim texts As List(Of String) = Nothing
-        WhenShown("AddTransceiver", Sub(f)
+        WhenShown(Function(f) TypeOf f Is AddTransceiver, Sub(f)
                                         Type(f, "txtClientName", "Charlie")
                                         Type(f, field, text)
                                         texts = AnswerMessage(DialogResult.OK)
@@ -162,11 +100,10 @@ Public Class PackJobsTests
 
     <Fact>
     Public Sub PropertiesSavesThePackAndShowsItInTheGrid()
-        Dim app As String = NewAppDir()
-        Dim list As String = NewList(app, "Alpha")
-        Dim form As NativeMainWin = ShowMainWin(app, list)
+        Dim list As String = NewList("Alpha")
+        Dim form As NativeMainWin = ShowMainWin(list)
         Pick(form, "Alpha")
-        WhenShown("EditTransceiver", Sub(f)
+        WhenShown(Function(f) TypeOf f Is EditTransceiver, Sub(f)
                                          Type(f, "txtClientName", "Bravo")
                                          Type(f, "txtPowerOnPin", "4321")
                                          Type(f, "cboInt1", "5555")
@@ -186,9 +123,9 @@ Public Class PackJobsTests
 
     ' The named pack given the template's rows (ALE included) through CopyTransceiverWorker, a
     ' selected self ID of the selcall and, with a depot, an ID book entry linked to it.
-    Private Shared Function FilledPack(ByVal app As String, ByVal list As String, ByVal name As String, ByVal selcall As String, ByVal depot As Boolean) As TransceiverInfo
+    Private Shared Function FilledPack(ByVal list As String, ByVal name As String, ByVal selcall As String, ByVal depot As Boolean) As TransceiverInfo
         Dim t As TransceiverInfo = Pack(list, name)
-        Assert.Null(RunWorker(New Series2000.Gui.WorkerThread.CopyTransceiverWorker(Pack(IO.Path.Combine(app, "resource", "db", "default.brt"), "Default"), t)))
+        Assert.Null(RunWorker(New Series2000.Gui.WorkerThread.CopyTransceiverWorker(Pack(IO.Path.Combine(IO.Path.GetDirectoryName(list), "resource", "db", "default.brt"), "Default"), t)))
         Dim self As BLL.SelfId.SelfIdInfo = t.SelfIDs.Create()
         self.TransceiverID = t.TransceiverID
         self.SelcallID = selcall
@@ -212,11 +149,10 @@ Public Class PackJobsTests
 
     <Fact>
     Public Sub DeletePackRemovesThePackAndAllItsRows()
-        Dim app As String = NewAppDir()
-        Dim list As String = NewList(app, "Alpha", "Bravo")
-        Dim id As Integer = FilledPack(app, list, "Alpha", "1234", True).TransceiverID
-        Dim conn As String = DatabaseConfig.Database.ConstructConnectionString(list)
-        Dim form As NativeMainWin = ShowMainWin(app, list)
+        Dim list As String = NewList("Alpha", "Bravo")
+        Dim id As Integer = FilledPack(list, "Alpha", "1234", True).TransceiverID
+        Dim db As String = Conn(list)
+        Dim form As NativeMainWin = ShowMainWin(list)
         Pick(form, "Alpha")
         Dim texts As List(Of String) = AnswerMessage(DialogResult.Yes)
         Item(form, "MenuItemClientsDelete").PerformClick()
@@ -224,20 +160,19 @@ Public Class PackJobsTests
 
         Assert.Equal("Are you sure you wish to delete the selected transceiver packs?", texts.Single())
         Assert.Equal(New String() {"Bravo"}, Packs(list).Cast(Of TransceiverInfo)().Select(Function(t) t.ClientName).ToArray())
-        Assert.Equal(0, New DAL.DIdBookEntry(conn).SelectIdBookEntries(id).Tables(0).Rows.Count)
-        Assert.Equal(0, New DAL.DChannelLabel(conn).SelectChannelLabelEntries(id).Tables(0).Rows.Count)
-        Assert.Equal(0, CType(New DAL.DChannel(conn).SelectChannelEntries(id), DataSet).Tables(0).Rows.Count)
-        Assert.Equal(0, ALE.Library.AddressList.GetAddressList(id, conn).Count)
+        Assert.Equal(0, New DAL.DIdBookEntry(db).SelectIdBookEntries(id).Tables(0).Rows.Count)
+        Assert.Equal(0, New DAL.DChannelLabel(db).SelectChannelLabelEntries(id).Tables(0).Rows.Count)
+        Assert.Equal(0, CType(New DAL.DChannel(db).SelectChannelEntries(id), DataSet).Tables(0).Rows.Count)
+        Assert.Equal(0, ALE.Library.AddressList.GetAddressList(id, db).Count)
     End Sub
 
     ' The clone holds everything the source holds, its self IDs selected and linked as the
     ' source's are, and its own ALE rows.
     <Fact>
     Public Sub ClonePackMakesAFullCopyWithItsALEData()
-        Dim app As String = NewAppDir()
-        Dim list As String = NewList(app, "Alpha")
-        Dim source As TransceiverInfo = FilledPack(app, list, "Alpha", "1234", True)
-        Dim form As NativeMainWin = ShowMainWin(app, list)
+        Dim list As String = NewList("Alpha")
+        Dim source As TransceiverInfo = FilledPack(list, "Alpha", "1234", True)
+        Dim form As NativeMainWin = ShowMainWin(list)
         Pick(form, "Alpha")
         Item(form, "MenuItemClientsCopy").PerformClick()
         form.Close()
@@ -281,9 +216,8 @@ Public Class PackJobsTests
     ' by position.
     <Fact>
     Public Sub PasteMergesEachCopiedListByItsDuplicateRule()
-        Dim app As String = NewAppDir()
-        Dim list As String = NewList(app, "Alpha", "Bravo")
-        Dim source As TransceiverInfo = FilledPack(app, list, "Alpha", "1234", True)
+        Dim list As String = NewList("Alpha", "Bravo")
+        Dim source As TransceiverInfo = FilledPack(list, "Alpha", "1234", True)
         AddPhones(source, "Depot", "5551234", "5559999")
         source.GetChannelLabelEntries()
         Dim relay As BLL.ChannelLabel.ChannelLabelInfo = source.ChannelLabels.Create()
@@ -293,10 +227,10 @@ Public Class PackJobsTests
         source.GetScanTableLabelEntries()
         source.ScanTableLabels(0).ScanTableLabel = "Marine"
         source.ScanTableLabels.Update()
-        Dim target As TransceiverInfo = FilledPack(app, list, "Bravo", "7777", False)
+        Dim target As TransceiverInfo = FilledPack(list, "Bravo", "7777", False)
         AddPhones(target, "Other", "5551234")
 
-        Dim form As NativeMainWin = ShowMainWin(app, list)
+        Dim form As NativeMainWin = ShowMainWin(list)
         CopyAndPaste(form, "MenuItemEditCopyPhoneBook", "Bravo")
         Assert.Equal("Paste (Phone Book)", Item(form, "MenuItemEditPaste").Text)
         CopyAndPaste(form, "MenuItemEditCopyAddressBook", "Bravo")
@@ -319,12 +253,11 @@ Public Class PackJobsTests
     ' A full table stops the paste with its warning; what fitted is kept.
     <Fact>
     Public Sub PhoneBookPasteStopsAtTheTableLimit()
-        Dim app As String = NewAppDir()
-        Dim list As String = NewList(app, "Alpha", "Bravo")
+        Dim list As String = NewList("Alpha", "Bravo")
         Dim max As Integer = Comms.DllDeclarations.GetMaxPhoneBookEntries()
         AddPhones(Pack(list, "Alpha"), "Depot", "Alpha1", "Alpha2", "Alpha3")
         AddPhones(Pack(list, "Bravo"), "Depot", Enumerable.Range(1, max - 1).Select(Function(n) "Bravo" & n).ToArray())
-        Dim form As NativeMainWin = ShowMainWin(app, list)
+        Dim form As NativeMainWin = ShowMainWin(list)
         Dim texts As List(Of String) = AnswerMessage(DialogResult.OK)
         CopyAndPaste(form, "MenuItemEditCopyPhoneBook", "Bravo")
         form.Close()

@@ -16,66 +16,12 @@ Public Class PrintingTests
     ' menu locks, as Receive makes them.
     Private Shared Function NewList(ByVal channels As Integer, ByVal ParamArray names() As String) As String
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "print-" & Guid.NewGuid().ToString("N") & ".brt")
-        Call New DatabaseCreation.ClientDatabaseSchema().CreateNewDatabase(path)
-        Dim transceivers As New TransceiverInfoCollection(DatabaseConfig.Database.ConstructConnectionString(path))
-        transceivers.Version = 5.0
-        transceivers.UpdateProperties()
-        transceivers.GetAllTransceivers()
-        For Each name As String In names
-            Dim t As TransceiverInfo = transceivers.Create()
-            t.ClientName = name
-            t.SelfIDINT4 = -1 : t.SelfIDINT6 = -1 : t.SelfIDOEM4 = -1 : t.SelfIDOEM6 = -1
-            t.DateCreated = DateTime.Now : t.DateModified = DateTime.Now
-            transceivers.Update()
-            t.GetScanTableLabelEntries()
-            For n As Integer = 1 To 8
-                With t.ScanTableLabels.Create() : .TransceiverID = t.TransceiverID : .ScanTableNumber = n : .ScanTableLabel = "TABLE " & n : End With
-            Next
-            t.ScanTableLabels.Update()
-            t.GetChannelLabelEntries()
-            With t.ChannelLabels.Create() : .TransceiverID = t.TransceiverID : .ChannelLabel = "HARBOUR" : End With
-            t.ChannelLabels.Update()
-            t.GetChannelEntries()
-            For n As Integer = 1 To channels
-                With t.Channels.Create()
-                    .TransceiverID = t.TransceiverID : .ChannelNumber = n : .ChannelLabelNumber = t.ChannelLabels(0).ID
-                    .RXFrequency = 8290000 + 1000 * n : .TXFrequency = .RXFrequency
-                End With
-            Next
-            t.Channels.Update()
-            t.GetTransceiverSettings()
-            t.TransceiverSettings.Create().TransceiverID = t.TransceiverID
-            t.TransceiverSettings.Update()
-            t.GetMenuLockSettings()
-            t.MenuLockSettings.Create().TransceiverID = t.TransceiverID
-            t.MenuLockSettings.Update()
+        For Each t As TransceiverInfo In TestLists.NewList(path, names)
+            AddRows(t, "HARBOUR")
+            AddChannels(t, Enumerable.Range(1, channels).ToArray())
         Next
         Return path
     End Function
-
-    ' The main window as Initialise.Main makes it, opening the list as the last one used.
-    Private Shared Function ShowMainWin(ByVal list As String) As NativeMainWin
-        ApplicationSettings.GetInstance.TransceiverDatabasePath = list
-        GetType(NativeMainWin).Assembly.GetType("Series2000.globals").GetField("AppPath").SetValue(Nothing, IO.Path.GetDirectoryName(list))
-        Dim form As New NativeMainWin
-        form.Show()
-        Return form
-    End Function
-
-    Private Shared Function MenuItem(ByVal form As Form, ByVal menu As String, ByVal name As String) As ToolStripItem
-        Dim strip As ToolStrip = CType(form.Controls.Find("MainMenu", True)(0), ToolStrip)
-        Return CType(strip.Items(menu), ToolStripDropDownItem).DropDownItems(name)
-    End Function
-
-    ' Once a form that matches shows, answer runs on it (on the UI thread, inside ShowDialog).
-    Private Shared Sub WhenShown(ByVal match As Func(Of Form, Boolean), ByVal answer As Action(Of Form))
-        Dim poll As New Timer With {.Interval = 100}
-        AddHandler poll.Tick, Sub()
-                                  Dim shown As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso match(f))
-                                  If shown IsNot Nothing Then poll.Stop() : answer(shown)
-                              End Sub
-        poll.Start()
-    End Sub
 
     Private Shared Function Inside(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) Inside(Of T)(c).Concat(If(TypeOf c Is T, {CType(c, T)}, {})))
@@ -125,7 +71,7 @@ Public Class PrintingTests
     Public Sub FilePrintPreviewPagesTheClientList()
         Dim form As NativeMainWin = ShowMainWin(NewList(0, "A1", "A2", "A3", "A4", "A5", "A6", "A7", "A8", "A9"))
         ' A page holds the header and eight client blocks; the ninth client starts page 2.
-        Assert.Equal(2, PreviewPages(Sub() MenuItem(form, "MenuItemFile", "MenuItemFilePrintPreview").PerformClick()).Length)
+        Assert.Equal(2, PreviewPages(Sub() Item(form, "MenuItemFilePrintPreview").PerformClick()).Length)
         form.Close()
     End Sub
 
@@ -133,7 +79,7 @@ Public Class PrintingTests
     Public Sub FilePrintLeavesAPdfListingEveryClient()
         Dim list As String = NewList(0, "Base Camp", "Ridge Station", "Harbour Office")
         Dim form As NativeMainWin = ShowMainWin(list)
-        Dim text As String = PrintedText(Sub() MenuItem(form, "MenuItemFile", "MenuItemFilePrint").PerformClick(), "Ridge Station")
+        Dim text As String = PrintedText(Sub() Item(form, "MenuItemFilePrint").PerformClick(), "Ridge Station")
         form.Close()
         ' The header names the list's file (its end may run past the page's right edge).
         Assert.Contains("Client listing for database '" & IO.Path.Combine(IO.Path.GetTempPath(), "print-"), text)
@@ -160,10 +106,10 @@ Public Class PrintingTests
                           Inside(Of TextBox)(margins).OrderBy(Function(b) b.Top).ThenBy(Function(b) b.Left).First().Text = If(metric, "40", "1.5")
                           PressOK(dialog)
                       End Sub)
-            MenuItem(form, "MenuItemFile", "MenuItemFilePageSetup").PerformClick()
+            Item(form, "MenuItemFilePageSetup").PerformClick()
             Assert.Equal(expected, ApplicationSettings.GetInstance.PageSettings.Margins.Left)
 
-            Dim page As System.Drawing.Bitmap = CType(PreviewPages(Sub() MenuItem(form, "MenuItemFile", "MenuItemFilePrintPreview").PerformClick())(0).Image, System.Drawing.Bitmap)
+            Dim page As System.Drawing.Bitmap = CType(PreviewPages(Sub() Item(form, "MenuItemFilePrintPreview").PerformClick())(0).Image, System.Drawing.Bitmap)
             ' Preview pages have one pixel per hundredth of an inch; the header's divider begins
             ' at the left margin and is the leftmost ink.
             Dim firstInk As Integer = Enumerable.Range(0, page.Width).First(Function(x) Enumerable.Range(0, page.Height).Any(Function(y) page.GetPixel(x, y).R < 128))
@@ -178,14 +124,14 @@ Public Class PrintingTests
     Public Sub PackPrintPreviewPagesSettingsLocksAndChannels()
         Dim form As NativeMainWin = ShowMainWin(NewList(70, "Base Camp"))
         ' Four pages of settings and locks, then 58 channels a page.
-        Assert.Equal(6, PreviewPages(Sub() MenuItem(form, "MenuItemTransceiver", "MenuItemTransceiverPrintPreview").PerformClick()).Length)
+        Assert.Equal(6, PreviewPages(Sub() Item(form, "MenuItemTransceiverPrintPreview").PerformClick()).Length)
         form.Close()
     End Sub
 
     <Fact>
     Public Sub PackPrintLeavesAPdfWithSettingsLocksAndChannels()
         Dim form As NativeMainWin = ShowMainWin(NewList(20, "Base Camp"))
-        Dim text As String = PrintedText(Sub() MenuItem(form, "MenuItemTransceiver", "MenuItemTransceiverPrint").PerformClick(), "Base Camp")
+        Dim text As String = PrintedText(Sub() Item(form, "MenuItemTransceiverPrint").PerformClick(), "Base Camp")
         form.Close()
         Assert.Equal(5, text.Count(Function(c) c = ControlChars.FormFeed))
         For Each heading As String In New String() {"Client: Base Camp", "ANTENNA SETTINGS", "AUDIO SETTINGS", "--- PROTECTED MENU LOCKS ---", "--- KEY LOCKS ---", "Rx Freq"}

@@ -16,66 +16,11 @@ Public Class ProgramStartTests
         ApplicationSettings.GetInstance.TransceiverDatabasePath = m_LastList
     End Sub
 
-    ' A client list as CreateDatabaseWorker makes it, with one pack added through BLL.
+    ' A list file as CreateDatabaseWorker makes it, holding one pack.
     Private Shared Function NewList(ByVal path As String, ByVal packName As String) As String
-        Dim schema As New DatabaseCreation.ClientDatabaseSchema
-        schema.CreateNewDatabase(path)
-        Dim transceivers As New TransceiverInfoCollection(DatabaseConfig.Database.ConstructConnectionString(path))
-        transceivers.Version = 5.0
-        transceivers.UpdateProperties()
-        AddPack(transceivers, packName)
+        TestLists.NewList(path, packName)
         Return path
     End Function
-
-    Private Shared Function AddPack(ByVal transceivers As TransceiverInfoCollection, ByVal packName As String) As TransceiverInfo
-        transceivers.GetAllTransceivers()
-        Dim t As TransceiverInfo = transceivers.Create()
-        t.ClientName = packName
-        t.DateCreated = DateTime.Now
-        t.DateModified = DateTime.Now
-        transceivers.Update()
-        Return t
-    End Function
-
-    Private Shared Function NewDir() As String
-        Return IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "start-" & Guid.NewGuid().ToString("N"))).FullName
-    End Function
-
-    ' The main window as Initialise.Main makes it: AppPath (where MainWin.ini is kept) first, then
-    ' the form, shown; its Load opens the list named on the command line or saved last.
-    Private Shared Function ShowMainWin(ByVal appPath As String, ByVal lastList As String) As NativeMainWin
-        ApplicationSettings.GetInstance.TransceiverDatabasePath = lastList
-        GetType(NativeMainWin).Assembly.GetType("Series2000.globals").GetField("AppPath").SetValue(Nothing, appPath)
-        Dim form As New NativeMainWin
-        form.Show()
-        Return form
-    End Function
-
-    Private Shared Function Grid(ByVal form As Form) As DataGrid
-        Return CType(form.Controls.Find("DataGridTransceiver", True)(0), DataGrid)
-    End Function
-
-    Private Shared Function FileMenu(ByVal form As Form, ByVal name As String) As ToolStripItem
-        Dim menu As ToolStrip = CType(form.Controls.Find("MainMenu", True)(0), ToolStrip)
-        Return CType(menu.Items("MenuItemFile"), ToolStripDropDownItem).DropDownItems(name)
-    End Function
-
-    ' Mono's file dialog is a form: once the dialog titled title shows, the file name is typed and
-    ' its Save/Open button pressed.
-    Private Shared Sub AnswerFileDialog(ByVal title As String, ByVal path As String)
-        Dim poll As New Timer With {.Interval = 100}
-        AddHandler poll.Tick, Sub()
-                                  For Each f As Form In Application.OpenForms
-                                      If f.Text = title AndAlso f.Visible Then
-                                          poll.Stop()
-                                          f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-                                          f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-                                          Return
-                                      End If
-                                  Next
-                              End Sub
-        poll.Start()
-    End Sub
 
     ' `mono Series2000.exe list` (run as a user with a home of its own): the list on the command line
     ' is opened through OpenDatabaseWorker, and stored as the last list once it shows.
@@ -105,14 +50,14 @@ Public Class ProgramStartTests
         Dim dir As String = NewDir()
         Dim path As String = IO.Path.Combine(dir, "new.brt")
         Dim form As NativeMainWin = ShowMainWin(dir, String.Empty)
-        Assert.False(FileMenu(form, "MenuItemFileCloseClientList").Enabled)
+        Assert.False(Item(form, "MenuItemFileCloseClientList").Enabled)
 
         AnswerFileDialog("New Client Database", path)
-        FileMenu(form, "MenuItemFileNewClientList").PerformClick()
-        Assert.Equal(5.0, New TransceiverInfoCollection(DatabaseConfig.Database.ConstructConnectionString(path)).Version)
+        Item(form, "MenuItemFileNewClientList").PerformClick()
+        Assert.Equal(5.0, New TransceiverInfoCollection(Conn(path)).Version)
         Assert.EndsWith(" - new.brt", form.Text)
         Assert.Equal(0, CType(Grid(form).DataSource, IList).Count)
-        Assert.True(FileMenu(form, "MenuItemFileCloseClientList").Enabled)
+        Assert.True(Item(form, "MenuItemFileCloseClientList").Enabled)
         Assert.Equal(path, ApplicationSettings.GetInstance.TransceiverDatabasePath)
         form.Close()
     End Sub
@@ -124,13 +69,13 @@ Public Class ProgramStartTests
         Dim form As NativeMainWin = ShowMainWin(dir, path)
         Assert.Equal("Base Camp", Grid(form)(0, 0))
 
-        FileMenu(form, "MenuItemFileCloseClientList").PerformClick()
+        Item(form, "MenuItemFileCloseClientList").PerformClick()
         Assert.Null(Grid(form).DataSource)
-        Assert.False(FileMenu(form, "MenuItemFileCloseClientList").Enabled)
+        Assert.False(Item(form, "MenuItemFileCloseClientList").Enabled)
         Assert.Equal(String.Empty, ApplicationSettings.GetInstance.TransceiverDatabasePath)
 
         AnswerFileDialog("Open Client Database", path)
-        FileMenu(form, "MenuItemFileOpenClientList").PerformClick()
+        Item(form, "MenuItemFileOpenClientList").PerformClick()
         Assert.Equal("Base Camp", Grid(form)(0, 0))
         Assert.EndsWith(" - clients.brt", form.Text)
         Assert.Equal(path, ApplicationSettings.GetInstance.TransceiverDatabasePath)
@@ -145,7 +90,7 @@ Public Class ProgramStartTests
         Dim path As String = NewList(IO.Path.Combine(dir, "clients.brt"), "Base Camp")
         Dim form As NativeMainWin = ShowMainWin(dir, path)
         Grid(form).TableStyles(0).GridColumnStyles("ClientName").Width = 222
-        FileMenu(form, "MenuItemFileExit").PerformClick()
+        Item(form, "MenuItemFileExit").PerformClick()
         ' Exit ends the message loop too (Application.Exit); taking that request here lets the next
         ' dialogs on this thread run.
         Application.DoEvents()
@@ -157,28 +102,6 @@ Public Class ProgramStartTests
         Assert.Equal(222, Grid(restarted).TableStyles(0).GridColumnStyles("ClientName").Width)
         restarted.Close()
     End Sub
-
-    ' Runs a worker on this thread, as Background.Controller runs it on its own.
-    Private Class Progress
-        Implements Background.IController
-        Public Cancelled As Boolean = True, Fault As Exception
-        Public ReadOnly Property Running As Boolean Implements Background.IController.Running
-            Get
-                Return True
-            End Get
-        End Property
-        Public ReadOnly Property Percent As Integer Implements Background.IController.Percent
-        Public Sub SetPercent(ByVal p As Integer) Implements Background.IController.SetPercent
-        End Sub
-        Public Sub Display(ByVal text As String) Implements Background.IController.Display
-        End Sub
-        Public Sub Completed(ByVal c As Boolean) Implements Background.IController.Completed
-            Cancelled = c
-        End Sub
-        Public Sub Failed(ByVal e As Exception) Implements Background.IController.Failed
-            Fault = e
-        End Sub
-    End Class
 
     ' A version-4 list keeps its selcall IDs (BCD) in Transceiver columns; opening it (No to the
     ' backup) moves them into SelfId rows the pack points at, drops the columns and stamps 5.0.
@@ -202,19 +125,8 @@ Public Class ProgramStartTests
         Next
         db.Close()
 
-        Dim worker As New Series2000.Gui.WorkerThread.OpenDatabaseWorker(Nothing, path)
-        Dim progress As New Progress
-        worker.Initialize(progress)
-        Dim poll As New Timer With {.Interval = 100}
-        AddHandler poll.Tick, Sub()
-                                  For Each f As Form In Application.OpenForms
-                                      If f.Text = "Incompatible Database" Then poll.Stop() : f.Controls.OfType(Of Button)().First(Function(b) b.Text = "No").PerformClick() : Return
-                                  Next
-                              End Sub
-        poll.Start()
-        worker.Start()
-        Assert.Null(progress.Fault)
-        Assert.False(progress.Cancelled)
+        WhenShown(Function(f) f.Text = "Incompatible Database", Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text = "No").PerformClick())
+        Assert.Null(RunHere(New Series2000.Gui.WorkerThread.OpenDatabaseWorker(Nothing, path)))
 
         Dim reopened As New TransceiverInfoCollection(conn)
         Assert.Equal(5.0, reopened.Version)

@@ -87,6 +87,11 @@ Public Module TestLists
         Return form
     End Function
 
+    ' The same, the program's folder being the list's.
+    Public Function ShowMainWin(ByVal list As String) As NativeMainWin
+        Return ShowMainWin(IO.Path.GetDirectoryName(list), list)
+    End Function
+
     Public Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
         Return CType(parent.Controls.Find(name, True)(0), T)
     End Function
