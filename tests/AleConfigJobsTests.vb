@@ -352,7 +352,7 @@ Public Class AleConfigJobsTests
     ' Modified in the main window's list.
     <Fact>
     Public Sub EditAleFromThePackMenuStampsDateModified()
-        Dim main As Series2000.Gui.FormsNative.NativeMainWin = ShowMainWin(IO.Path.GetDirectoryName(m_Path), m_Path)
+        Dim main As Series2000.Gui.FormsNative.NativeMainWin = ShowMainWin(m_Path)
         Pick(main, "DataGridTransceiver", "Base Camp")
         WhenShown("ALEConfig", Sub(f)
             Tab(f, "TabAddress")

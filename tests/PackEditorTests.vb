@@ -329,7 +329,7 @@ Public Class PackEditorTests
     Public Sub CtrlShiftEOnAPackInTheMainWindowOpensTheEditor()
         Dim list As String = IO.Path.Combine(NewDir(), "clients.brt")
         IO.File.Copy(DefaultList, list)
-        Dim form As NativeMainWin = ShowMainWin(IO.Path.GetDirectoryName(list), list)
+        Dim form As NativeMainWin = ShowMainWin(list)
         Pick(form, "DataGridTransceiver", "Default")
         Dim shown As String = Nothing
         Dim poll As Timer = WhenShown(Function(f) TypeOf f Is TransceiverConfiguration,
@@ -364,18 +364,17 @@ Public Class PackEditorTests
         form.Close()
     End Sub
 
-    ' The rules the contact entries rest on: too long, not numeric.
+    ' The rules the ID book entries rest on: a selcall ID or a label too long (the phone book's
+    ' numeric rule: ContactsAddedThroughTheirDialogs).
     <Fact>
     Public Sub EntryRulesRefuseWhatTheTransceiverCannotHold()
         Dim t As TransceiverInfo = Reload(NewPack())
         t.GetIdBookEntries()
-        t.GetPhoneBookEntries()
         Dim seen As New List(Of String)
-        Steps(Answer("Selcall ID Too Long", seen), Answer("Label Too Long", seen), Answer("Invalid Phone Number. Must be numeric", seen))
+        Steps(Answer("Selcall ID Too Long", seen), Answer("Label Too Long", seen))
         Assert.False(Series2000.IDBookEntryRules.CheckValidity(Nothing, "Depot", New String("1"c, ConstIDLIST_DIGITS + 1), t.IdBookEntries))
         Assert.False(Series2000.IDBookEntryRules.CheckValidity(Nothing, New String("x"c, ConstADDRESS_LABELSIZE + 1), "1234", t.IdBookEntries))
-        Assert.False(Series2000.PhoneBookEntryRules.CheckValidity(Nothing, "Office", "12ab", t.PhoneBookEntries))
-        Assert.Equal(3, seen.Count)
+        Assert.Equal(2, seen.Count)
         Assert.True(Series2000.IDBookEntryRules.CheckValidity(Nothing, "Depot", "1234", t.IdBookEntries))
     End Sub
 
