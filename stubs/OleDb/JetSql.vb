@@ -23,7 +23,6 @@ Namespace Global.System.Data.OleDb
         Number
         Symbol
         Marker
-        Hash
     End Enum
 
     Friend NotInheritable Class JetToken
@@ -79,13 +78,11 @@ Namespace Global.System.Data.OleDb
         ' Column standing in a table made by "CREATE TABLE t" with no columns (SQLite needs one).
         Friend Const EmptyTableColumn As String = "JetEmptyTable"
 
-        Private Shared ReadOnly m_Cache As New Dictionary(Of String, JetStatement)
-
         Private Sub New()
         End Sub
 
 #Region "Tokens"
-        Friend Shared Function Tokenize(ByVal sql As String) As List(Of JetToken)
+        Private Shared Function Tokenize(ByVal sql As String) As List(Of JetToken)
             Dim list As New List(Of JetToken)
             Dim i As Integer = 0
             Dim n As Integer = sql.Length
@@ -117,35 +114,21 @@ Namespace Global.System.Data.OleDb
                         i += 1
                     End While
                     list.Add(New JetToken(If(c = "'"c, JetTokenKind.Str, JetTokenKind.Quoted), sql.Substring(start, i - start)))
-                ElseIf c = "#"c AndAlso sql.IndexOf("#"c, i + 1) > i + 1 AndAlso i + 1 < n AndAlso Char.IsDigit(sql(i + 1)) Then
-                    i = sql.IndexOf("#"c, i + 1) + 1
-                    list.Add(New JetToken(JetTokenKind.Hash, sql.Substring(start, i - start)))
                 ElseIf Char.IsLetter(c) OrElse c = "_"c OrElse c = "@"c Then
                     While i < n AndAlso (Char.IsLetterOrDigit(sql(i)) OrElse sql(i) = "_"c OrElse sql(i) = "@"c OrElse sql(i) = "$"c)
                         i += 1
                     End While
                     list.Add(New JetToken(JetTokenKind.Word, sql.Substring(start, i - start)))
-                ElseIf Char.IsDigit(c) OrElse (c = "."c AndAlso i + 1 < n AndAlso Char.IsDigit(sql(i + 1))) Then
+                ElseIf Char.IsDigit(c) Then
                     While i < n AndAlso (Char.IsDigit(sql(i)) OrElse sql(i) = "."c)
                         i += 1
                     End While
-                    If i < n AndAlso (sql(i) = "e"c OrElse sql(i) = "E"c) Then
-                        i += 1
-                        If i < n AndAlso (sql(i) = "+"c OrElse sql(i) = "-"c) Then i += 1
-                        While i < n AndAlso Char.IsDigit(sql(i))
-                            i += 1
-                        End While
-                    End If
                     list.Add(New JetToken(JetTokenKind.Number, sql.Substring(start, i - start)))
                 ElseIf c = "?"c Then
                     i += 1
                     list.Add(New JetToken(JetTokenKind.Marker, "?"))
                 Else
                     i += 1
-                    If i < n Then
-                        Dim two As String = sql.Substring(start, 2)
-                        If two = "<>" OrElse two = "<=" OrElse two = ">=" OrElse two = "!=" OrElse two = "||" Then i += 1
-                    End If
                     list.Add(New JetToken(JetTokenKind.Symbol, sql.Substring(start, i - start)))
                 End If
             End While
@@ -153,7 +136,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         ''' <summary>Index of the next token after pos that is not white space, or -1.</summary>
-        Friend Shared Function NextIndex(ByVal tokens As List(Of JetToken), ByVal pos As Integer) As Integer
+        Private Shared Function NextIndex(ByVal tokens As List(Of JetToken), ByVal pos As Integer) As Integer
             Dim i As Integer = pos + 1
             While i < tokens.Count
                 If tokens(i).Kind <> JetTokenKind.Space Then Return i
@@ -170,28 +153,14 @@ Namespace Global.System.Data.OleDb
             Return list
         End Function
 
-        Friend Shared Function Quote(ByVal name As String) As String
+        Private Shared Function Quote(ByVal name As String) As String
             Return """" & name.Replace("""", """""") & """"
         End Function
 #End Region
 
 #Region "Statements"
-        ''' <summary>Translates one Jet statement (cached by its text).</summary>
+        ''' <summary>Translates one Jet statement.</summary>
         Friend Shared Function Translate(ByVal jetSql As String) As JetStatement
-            SyncLock m_Cache
-                Dim found As JetStatement = Nothing
-                If m_Cache.TryGetValue(jetSql, found) Then Return found
-            End SyncLock
-            Dim stmt As JetStatement = Build(jetSql)
-            SyncLock m_Cache
-                ' Texts built with values in them would grow the cache without end.
-                If m_Cache.Count >= 2000 Then m_Cache.Clear()
-                m_Cache(jetSql) = stmt
-            End SyncLock
-            Return stmt
-        End Function
-
-        Private Shared Function Build(ByVal jetSql As String) As JetStatement
             Dim tokens As List(Of JetToken) = Tokenize(jetSql)
             Dim stmt As New JetStatement
             Dim declared As New List(Of String)
@@ -298,67 +267,27 @@ Namespace Global.System.Data.OleDb
             If stmt.Verb = "UPDATE" OrElse stmt.Verb = "DELETE" Then RemoveAlias(tokens, stmt.Verb)
 
             Dim sb As New StringBuilder
-            For i As Integer = 0 To tokens.Count - 1
-                Dim t As JetToken = tokens(i)
-                Dim qualified As Boolean = i > 0 AndAlso tokens(i - 1).IsSym(".")
-                Select Case t.Kind
-                    Case JetTokenKind.Word
-                        If t.Text.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase) Then
-                            stmt.UsesIdentity = True
-                            sb.Append("@jetidentity")
-                        ElseIf Not qualified AndAlso t.Is_("True") Then
-                            sb.Append("-1")
-                        ElseIf Not qualified AndAlso t.Is_("False") Then
-                            sb.Append("0")
-                        Else
-                            sb.Append(t.Text)
-                        End If
-                    Case JetTokenKind.Quoted
-                        ' Jet reads "text" as a string literal.
-                        sb.Append("'").Append(t.Name.Replace("'", "''")).Append("'")
-                    Case JetTokenKind.Hash
-                        Dim d As DateTime = DateTime.Parse(t.Text.Trim("#"c), CultureInfo.InvariantCulture)
-                        sb.Append("'").Append(d.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)).Append("'")
-                    Case JetTokenKind.Symbol
-                        ' Jet joins strings with &.
-                        sb.Append(If(t.Text = "&", "||", t.Text))
-                    Case Else
-                        sb.Append(t.Text)
-                End Select
+            For Each t As JetToken In tokens
+                If t.Text.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase) Then
+                    stmt.UsesIdentity = True
+                    sb.Append("@jetidentity")
+                Else
+                    sb.Append(t.Text)
+                End If
             Next
-            Dim highest As Integer = -1
-            For Each v As Integer In named.Values
-                highest = Math.Max(highest, v)
-            Next
-            stmt.ParameterCount = Math.Max(counter, highest + 1)
+            stmt.ParameterCount = counter
             stmt.Sql = sb.ToString()
             Return stmt
         End Function
 
         ''' <summary>
-        ''' UPDATE t [AS] a SET a.x = ... / DELETE [a.*] FROM t [AS] a WHERE a.x = ...: SQLite takes
+        ''' UPDATE t [AS] a SET a.x = ... / DELETE FROM t [AS] a WHERE a.x = ...: SQLite takes
         ''' neither a qualified SET target nor an alias without AS, so the alias goes and every
         ''' column qualified by the alias or the table name is written bare.
         ''' </summary>
         Private Shared Sub RemoveAlias(ByVal tokens As List(Of JetToken), ByVal verb As String)
-            Dim tableAt As Integer
-            If verb = "DELETE" Then
-                ' DELETE * FROM / DELETE a.* FROM: the selection before FROM goes.
-                Dim fromAt As Integer = -1
-                For i As Integer = 1 To tokens.Count - 1
-                    If tokens(i).Is_("FROM") Then
-                        fromAt = i
-                        Exit For
-                    End If
-                Next
-                If fromAt < 0 Then Return
-                tokens.RemoveRange(1, fromAt - 1)
-                tokens.Insert(1, New JetToken(JetTokenKind.Space, " "))
-                tableAt = NextIndex(tokens, 2)
-            Else
-                tableAt = NextIndex(tokens, 0)
-            End If
-            If tableAt < 0 OrElse Not tokens(tableAt).IsName Then Return
+            Dim tableAt As Integer = NextIndex(tokens, 0)
+            If verb = "DELETE" Then tableAt = NextIndex(tokens, tableAt)
             Dim table As String = tokens(tableAt).Name
             Dim aliasName As String = Nothing
             Dim aliasAt As Integer = NextIndex(tokens, tableAt)
@@ -385,42 +314,26 @@ Namespace Global.System.Data.OleDb
 #End Region
 
 #Region "Types"
-        ''' <summary>The SQLite declared type of a column, upper case, without size or collation.</summary>
-        Friend Shared Function BaseType(ByVal declared As String) As String
-            If String.IsNullOrEmpty(declared) Then Return ""
-            Dim s As String = declared.Trim().ToUpperInvariant()
-            Dim cut As Integer = s.IndexOfAny(New Char() {"("c, " "c})
-            Return If(cut >= 0, s.Substring(0, cut), s)
-        End Function
-
         ''' <summary>
         ''' The .NET type Jet hands back for a column of this declared type (Nothing when the
-        ''' declared type is none of the stand-in's).
+        ''' declared type is none of those the stand-ins write).
         ''' </summary>
         Friend Shared Function ClrType(ByVal declared As String) As Type
-            Select Case BaseType(declared)
-                Case "INT", "INTEGER", "LONG", "COUNTER", "AUTOINCREMENT"
+            Dim s As String = If(declared, String.Empty).ToUpperInvariant()
+            Dim cut As Integer = s.IndexOfAny(New Char() {"("c, " "c})
+            Select Case If(cut >= 0, s.Substring(0, cut), s)
+                Case "INT", "INTEGER"
                     Return GetType(Integer)
-                Case "SMALLINT", "SHORT"
-                    Return GetType(Short)
-                Case "TINYINT", "BYTE"
-                    Return GetType(Byte)
-                Case "BOOLEAN", "BIT", "YESNO", "LOGICAL"
+                Case "BOOLEAN"
                     Return GetType(Boolean)
-                Case "DOUBLE", "FLOAT"
+                Case "DOUBLE"
                     Return GetType(Double)
-                Case "REAL", "SINGLE"
-                    Return GetType(Single)
-                Case "CURRENCY", "MONEY", "DECIMAL", "NUMERIC"
-                    Return GetType(Decimal)
-                Case "DATETIME", "DATE", "TIME", "TIMESTAMP"
+                Case "DATETIME"
                     Return GetType(DateTime)
-                Case "GUID", "UNIQUEIDENTIFIER"
+                Case "GUID"
                     Return GetType(Guid)
-                Case "VARCHAR", "TEXT", "CHAR", "NVARCHAR", "NCHAR", "MEMO", "STRING"
+                Case "VARCHAR"
                     Return GetType(String)
-                Case "BLOB", "BINARY", "VARBINARY", "IMAGE"
-                    Return GetType(Byte())
                 Case Else
                     Return Nothing
             End Select
@@ -429,16 +342,10 @@ Namespace Global.System.Data.OleDb
         ''' <summary>The OleDbType Jet reports for a .NET column type.</summary>
         Friend Shared Function OleDbTypeOf(ByVal t As Type) As OleDbType
             If t Is GetType(Integer) Then Return OleDbType.Integer
-            If t Is GetType(Short) Then Return OleDbType.SmallInt
-            If t Is GetType(Byte) Then Return OleDbType.UnsignedTinyInt
-            If t Is GetType(Long) Then Return OleDbType.BigInt
             If t Is GetType(Boolean) Then Return OleDbType.Boolean
             If t Is GetType(Double) Then Return OleDbType.Double
-            If t Is GetType(Single) Then Return OleDbType.Single
-            If t Is GetType(Decimal) Then Return OleDbType.Currency
             If t Is GetType(DateTime) Then Return OleDbType.Date
             If t Is GetType(Guid) Then Return OleDbType.Guid
-            If t Is GetType(Byte()) Then Return OleDbType.Binary
             Return OleDbType.WChar
         End Function
 #End Region
@@ -454,7 +361,7 @@ Namespace Global.System.Data.OleDb
                     For Each part As List(Of JetToken) In SplitList(t, 4, t.Count - 1)
                         created.Add(JetItem(part))
                     Next
-                    ApplyIdentityKeys(created, New List(Of String))
+                    ApplyIdentityKey(created)
                 Else
                     created.Add(Quote(EmptyTableColumn) & " INTEGER")
                 End If
@@ -463,86 +370,45 @@ Namespace Global.System.Data.OleDb
             End If
 
             ' ALTER TABLE t ADD [COLUMN] ... | DROP [COLUMN] c
-            Dim verbAt As Integer = 3
             Dim bodyAt As Integer = 4
-            If t.Count > bodyAt AndAlso t(bodyAt).Is_("COLUMN") Then bodyAt += 1
+            If t(bodyAt).Is_("COLUMN") Then bodyAt += 1
             Dim current As List(Of String) = ReadTableItems(conn, table)
-            If t(verbAt).Is_("DROP") Then
-                Dim column As String = t(bodyAt).Name
-                Dim kept As New List(Of String)
-                For Each item As String In current
-                    If Not MentionsColumn(item, column) Then kept.Add(item)
-                Next
-                If kept.Count = current.Count Then Throw New OleDbException("Field '" & column & "' does not exist in table '" & table & "'.")
-                If kept.Count = 0 Then kept.Add(Quote(EmptyTableColumn) & " INTEGER")
-                Rebuild(conn, table, kept)
+            If t(3).Is_("DROP") Then
+                Rebuild(conn, table, current.FindAll(Function(item) Not MentionsColumn(item, t(bodyAt).Name)))
                 Return
             End If
-            If Not t(verbAt).Is_("ADD") Then Throw New OleDbException("Syntax error in ALTER TABLE statement.")
 
             Dim added As New List(Of String)
-            Dim keyColumns As New List(Of String)
-            Dim simple As Boolean = True
             For Each part As List(Of JetToken) In SplitList(t, bodyAt, t.Count)
-                Dim item As String = JetItem(part)
-                If IsConstraintItem(part(0)) Then
-                    simple = False
-                    If part.Exists(Function(p) p.Is_("PRIMARY")) Then
-                        keyColumns.AddRange(ColumnsInParens(part))
-                    End If
-                ElseIf item.IndexOf(" PRIMARY KEY", StringComparison.OrdinalIgnoreCase) >= 0 OrElse _
-                       (item.IndexOf("NOT NULL", StringComparison.OrdinalIgnoreCase) >= 0 AndAlso item.IndexOf(" DEFAULT ", StringComparison.OrdinalIgnoreCase) < 0) Then
-                    simple = False
-                End If
-                If item.IndexOf(" JETIDENTITY", StringComparison.Ordinal) >= 0 Then simple = False
-                added.Add(item)
+                added.Add(JetItem(part))
             Next
-            Dim hasPlaceholder As Boolean = current.Exists(Function(s) MentionsColumn(s, EmptyTableColumn) AndAlso Not IsConstraintText(s))
-            If simple AndAlso Not hasPlaceholder Then
+            ' SQLite adds a plain column itself; a key, an identity, a required column without a
+            ' default, or a table holding only its placeholder column is made anew.
+            Dim remade As Boolean = current.Exists(Function(s) MentionsColumn(s, EmptyTableColumn)) OrElse added.Exists(Function(s) IsConstraintText(s) OrElse _
+                s.IndexOf(" JETIDENTITY", StringComparison.Ordinal) >= 0 OrElse (s.IndexOf(" NOT NULL", StringComparison.Ordinal) >= 0 AndAlso s.IndexOf(" DEFAULT ", StringComparison.Ordinal) < 0))
+            If Not remade Then
                 For Each item As String In added
                     Exec(conn, "ALTER TABLE " & Quote(table) & " ADD COLUMN " & item)
                 Next
                 Return
             End If
-            Dim items As New List(Of String)
-            For Each item As String In current
-                If Not (MentionsColumn(item, EmptyTableColumn) AndAlso Not IsConstraintText(item)) Then items.Add(item)
-            Next
+            Dim items As List(Of String) = current.FindAll(Function(s) Not MentionsColumn(s, EmptyTableColumn))
             items.AddRange(added)
-            ApplyIdentityKeys(items, keyColumns)
+            ApplyIdentityKey(items)
             Rebuild(conn, table, items)
         End Sub
 
         ''' <summary>
-        ''' An identity column becomes SQLite's INTEGER PRIMARY KEY AUTOINCREMENT (numbers start at 1
-        ''' and are never given out again); the PRIMARY KEY constraint naming it alone then goes.
+        ''' The identity column becomes SQLite's INTEGER PRIMARY KEY AUTOINCREMENT (numbers start at 1
+        ''' and are never given out again); the PRIMARY KEY constraint naming it then goes.
         ''' </summary>
-        Private Shared Sub ApplyIdentityKeys(ByVal items As List(Of String), ByVal keyColumns As List(Of String))
-            Dim i As Integer = 0
-            While i < items.Count
-                Dim at As Integer = items(i).IndexOf(" JETIDENTITY", StringComparison.Ordinal)
-                If at < 0 Then
-                    i += 1
-                    Continue While
-                End If
-                Dim name As String = items(i).Substring(0, at)
-                Dim plain As String = Significant(Tokenize(name))(0).Name
-                Dim keyed As Boolean = items(i).IndexOf("PRIMARY KEY", StringComparison.OrdinalIgnoreCase) >= 0 OrElse _
-                    keyColumns.Exists(Function(k) String.Equals(k, plain, StringComparison.OrdinalIgnoreCase))
-                For j As Integer = items.Count - 1 To 0 Step -1
-                    If IsConstraintText(items(j)) AndAlso items(j).IndexOf("PRIMARY KEY", StringComparison.OrdinalIgnoreCase) >= 0 Then
-                        Dim cols As List(Of String) = ColumnsInParens(Significant(Tokenize(items(j))))
-                        If cols.Count = 1 AndAlso String.Equals(cols(0), plain, StringComparison.OrdinalIgnoreCase) Then
-                            items.RemoveAt(j)
-                            If j < i Then i -= 1
-                            keyed = True
-                        End If
-                    End If
-                Next
-                Dim otherKey As Boolean = items.Exists(Function(s) s.IndexOf("PRIMARY KEY", StringComparison.OrdinalIgnoreCase) >= 0 AndAlso Not s.StartsWith(name, StringComparison.Ordinal))
-                items(i) = name & If(keyed OrElse Not otherKey, " INTEGER PRIMARY KEY AUTOINCREMENT", " INTEGER NOT NULL")
-                i += 1
-            End While
+        Private Shared Sub ApplyIdentityKey(ByVal items As List(Of String))
+            Dim i As Integer = items.FindIndex(Function(s) s.IndexOf(" JETIDENTITY", StringComparison.Ordinal) >= 0)
+            If i < 0 Then Return
+            Dim name As String = items(i).Substring(0, items(i).IndexOf(" JETIDENTITY", StringComparison.Ordinal))
+            items(i) = name & " INTEGER PRIMARY KEY AUTOINCREMENT"
+            Dim plain As String = Significant(Tokenize(name))(0).Name
+            items.RemoveAll(Function(s) IsConstraintText(s) AndAlso s.IndexOf("PRIMARY KEY", StringComparison.OrdinalIgnoreCase) >= 0 AndAlso MentionsColumn(s, plain))
         End Sub
 
         ''' <summary>Splits a comma list (top level only) of tokens t(from) .. t(upTo - 1).</summary>
@@ -554,54 +420,42 @@ Namespace Global.System.Data.OleDb
                 If t(i).IsSym("(") Then depth += 1
                 If t(i).IsSym(")") Then depth -= 1
                 If depth = 0 AndAlso t(i).IsSym(",") Then
-                    If part.Count > 0 Then parts.Add(part)
+                    parts.Add(part)
                     part = New List(Of JetToken)
                 Else
                     part.Add(t(i))
                 End If
             Next
-            If part.Count > 0 Then parts.Add(part)
+            parts.Add(part)
             Return parts
         End Function
 
-        Private Shared Function IsConstraintItem(ByVal first As JetToken) As Boolean
-            Return first.Is_("CONSTRAINT") OrElse first.Is_("PRIMARY") OrElse first.Is_("FOREIGN") OrElse first.Is_("UNIQUE") OrElse first.Is_("CHECK")
-        End Function
-
         Private Shared Function IsConstraintText(ByVal item As String) As Boolean
-            Dim t As List(Of JetToken) = Significant(Tokenize(item))
-            Return t.Count > 0 AndAlso IsConstraintItem(t(0))
-        End Function
-
-        Private Shared Function ColumnsInParens(ByVal part As List(Of JetToken)) As List(Of String)
-            Dim cols As New List(Of String)
-            Dim open As Integer = part.FindIndex(Function(p) p.IsSym("("))
-            If open < 0 Then Return cols
-            For i As Integer = open + 1 To part.Count - 1
-                If part(i).IsSym(")") Then Exit For
-                If part(i).IsName OrElse part(i).Kind = JetTokenKind.Quoted Then cols.Add(part(i).Name)
-            Next
-            Return cols
+            Return Significant(Tokenize(item))(0).Is_("CONSTRAINT")
         End Function
 
         ''' <summary>True when a table item is the column's definition or a constraint naming it.</summary>
         Private Shared Function MentionsColumn(ByVal item As String, ByVal column As String) As Boolean
             Dim t As List(Of JetToken) = Significant(Tokenize(item))
-            If t.Count = 0 Then Return False
-            If Not IsConstraintItem(t(0)) Then Return String.Equals(t(0).Name, column, StringComparison.OrdinalIgnoreCase)
-            Return ColumnsInParens(t).Exists(Function(c) String.Equals(c, column, StringComparison.OrdinalIgnoreCase))
+            If Not t(0).Is_("CONSTRAINT") Then Return String.Equals(t(0).Name, column, StringComparison.OrdinalIgnoreCase)
+            Dim open As Integer = t.FindIndex(Function(p) p.IsSym("("))
+            For i As Integer = open + 1 To t.Count - 1
+                If t(i).IsSym(")") Then Exit For
+                If String.Equals(t(i).Name, column, StringComparison.OrdinalIgnoreCase) Then Return True
+            Next
+            Return False
         End Function
 
         ''' <summary>
-        ''' One column definition or table constraint in Jet DDL, written for SQLite. Identity
-        ''' columns are marked " JETIDENTITY" for ApplyIdentityKeys.
+        ''' One column definition or table constraint in Jet DDL, written for SQLite. An identity
+        ''' column is marked " JETIDENTITY" for ApplyIdentityKey.
         ''' </summary>
         Private Shared Function JetItem(ByVal part As List(Of JetToken)) As String
-            If IsConstraintItem(part(0)) Then
+            If part(0).Is_("CONSTRAINT") Then
                 Dim sbc As New StringBuilder
                 For Each p As JetToken In part
                     If sbc.Length > 0 Then sbc.Append(" ")
-                    sbc.Append(If(p.Kind = JetTokenKind.Quoted, Quote(p.Name), p.Text))
+                    sbc.Append(p.Text)
                 Next
                 Return sbc.ToString()
             End If
@@ -609,37 +463,29 @@ Namespace Global.System.Data.OleDb
             Dim typeWords As New List(Of String)
             Dim size As String = Nothing
             Dim i As Integer = 1
-            While i < part.Count AndAlso part(i).Kind = JetTokenKind.Word AndAlso Not IsConstraintWord(part(i))
+            While i < part.Count AndAlso part(i).Kind = JetTokenKind.Word AndAlso Not (part(i).Is_("NOT") OrElse part(i).Is_("IDENTITY") OrElse part(i).Is_("WITH"))
                 typeWords.Add(part(i).Text.ToUpperInvariant())
                 i += 1
                 If i < part.Count AndAlso part(i).IsSym("(") Then
-                    Dim close As Integer = part.FindIndex(i, Function(p) p.IsSym(")"))
-                    Dim sbs As New StringBuilder
-                    For j As Integer = i + 1 To close - 1
-                        sbs.Append(part(j).Text)
-                    Next
-                    size = sbs.ToString()
-                    i = close + 1
+                    size = part(i + 1).Text
+                    i += 3
                 End If
             End While
             Dim identity As Boolean = False
             Dim rest As New StringBuilder
             While i < part.Count
                 Dim p As JetToken = part(i)
-                If p.Is_("IDENTITY") OrElse p.Is_("COUNTER") OrElse p.Is_("AUTOINCREMENT") Then
+                If p.Is_("IDENTITY") Then
                     identity = True
-                    If i + 1 < part.Count AndAlso part(i + 1).IsSym("(") Then i = part.FindIndex(i, Function(x) x.IsSym(")"))
-                ElseIf p.Is_("WITH") AndAlso i + 1 < part.Count AndAlso (part(i + 1).Is_("COMPRESSION") OrElse part(i + 1).Is_("COMP")) Then
+                ElseIf p.Is_("WITH") AndAlso i + 1 < part.Count AndAlso part(i + 1).Is_("COMPRESSION") Then
                     i += 1
                 Else
-                    rest.Append(" ").Append(If(p.Is_("True"), "-1", If(p.Is_("False"), "0", If(p.Kind = JetTokenKind.Quoted, "'" & p.Name.Replace("'", "''") & "'", p.Text))))
+                    rest.Append(" ").Append(p.Text)
                 End If
                 i += 1
             End While
-            Dim typeName As String = String.Join(" ", typeWords.ToArray())
-            If typeName = "COUNTER" OrElse typeName = "AUTOINCREMENT" OrElse typeName = "IDENTITY" Then identity = True
             If identity Then Return name & " JETIDENTITY" & rest.ToString()
-            Dim mapped As String = MapType(typeName, size)
+            Dim mapped As String = MapType(String.Join(" ", typeWords.ToArray()), size)
             If mapped Is Nothing Then
                 ' Yes/No: never Null; a Null written to it stores False.
                 Return name & " BOOLEAN NOT NULL ON CONFLICT REPLACE DEFAULT 0"
@@ -647,104 +493,50 @@ Namespace Global.System.Data.OleDb
             Return name & " " & mapped & rest.ToString()
         End Function
 
-        Private Shared Function IsConstraintWord(ByVal p As JetToken) As Boolean
-            For Each w As String In New String() {"NOT", "NULL", "DEFAULT", "PRIMARY", "UNIQUE", "REFERENCES", "CONSTRAINT", "CHECK", "COLLATE", "IDENTITY", "WITH"}
-                If p.Is_(w) Then Return True
-            Next
-            Return False
-        End Function
-
         ''' <summary>
         ''' The SQLite declared type for a Jet type name (Nothing for Yes/No). The declared types are
         ''' the ones OleDbDataReader maps back to Jet's .NET types.
         ''' </summary>
-        Friend Shared Function MapType(ByVal jetType As String, ByVal size As String) As String
+        Private Shared Function MapType(ByVal jetType As String, ByVal size As String) As String
             Select Case jetType
-                Case "BIT", "YESNO", "LOGICAL", "LOGICAL1", "BOOLEAN"
+                Case "YESNO"
                     Return Nothing
-                Case "INTEGER", "INT", "LONG", "INTEGER4", "INT4", "LONG INTEGER"
+                Case "INTEGER", "INT", "LONG", "LONG INTEGER"
                     Return "INT"
-                Case "SMALLINT", "SHORT", "INTEGER2", "INT2"
-                    Return "SMALLINT"
-                Case "TINYINT", "BYTE", "INTEGER1"
-                    Return "TINYINT"
-                Case "DOUBLE", "FLOAT", "FLOAT8", "NUMBER", "IEEEDOUBLE", "DOUBLE PRECISION"
+                Case "DOUBLE"
                     Return "DOUBLE"
-                Case "REAL", "SINGLE", "FLOAT4", "IEEESINGLE"
-                    Return "REAL"
-                Case "CURRENCY", "MONEY"
-                    Return "CURRENCY"
-                Case "DECIMAL", "NUMERIC", "DEC"
-                    Return If(size Is Nothing, "DECIMAL", "DECIMAL(" & size & ")")
-                Case "DATETIME", "DATE", "TIME", "TIMESTAMP"
-                    Return "DATETIME"
-                Case "GUID", "UNIQUEIDENTIFIER"
-                    Return "GUID COLLATE NOCASE"
-                Case "MEMO", "LONGTEXT", "LONGCHAR", "NOTE", "NTEXT"
-                    Return "TEXT COLLATE NOCASE"
-                Case "TEXT", "VARCHAR", "CHAR", "STRING", "ALPHANUMERIC", "NVARCHAR", "NCHAR", "CHARACTER", "CHARACTER VARYING", "NATIONAL CHARACTER", "NATIONAL CHARACTER VARYING"
+                Case "TEXT", "STRING"
                     Return "VARCHAR(" & If(size, "255") & ") COLLATE NOCASE"
-                Case "BINARY", "VARBINARY", "LONGBINARY", "OLEOBJECT", "GENERAL", "IMAGE"
-                    Return "BLOB"
                 Case Else
                     Return If(size Is Nothing, jetType, jetType & "(" & size & ")")
             End Select
         End Function
 
         ''' <summary>The items (columns and constraints) of a table's CREATE TABLE statement.</summary>
-        Friend Shared Function ReadTableItems(ByVal conn As SqliteConnection, ByVal table As String) As List(Of String)
-            Dim sql As String = Nothing
+        Private Shared Function ReadTableItems(ByVal conn As SqliteConnection, ByVal table As String) As List(Of String)
+            Dim t As List(Of JetToken)
             Using cmd As New SqliteCommand("SELECT sql FROM sqlite_master WHERE type = 'table' AND name = @n COLLATE NOCASE", conn)
                 cmd.Parameters.Add(New SqliteParameter("@n", table))
-                Dim v As Object = cmd.ExecuteScalar()
-                If v IsNot Nothing AndAlso Not TypeOf v Is DBNull Then sql = CStr(v)
+                t = Tokenize(CStr(cmd.ExecuteScalar()))
             End Using
-            If sql Is Nothing Then Throw New OleDbException("The Microsoft Jet database engine cannot find the input table or query '" & table & "'.")
-            Dim open As Integer = sql.IndexOf("("c)
-            Dim close As Integer = sql.LastIndexOf(")"c)
             Dim items As New List(Of String)
-            Dim depth As Integer = 0
-            Dim quote As Char = Nothing
-            Dim start As Integer = open + 1
-            For i As Integer = open + 1 To close - 1
-                Dim c As Char = sql(i)
-                If quote <> Nothing Then
-                    If c = quote OrElse (quote = "["c AndAlso c = "]"c) Then quote = Nothing
-                ElseIf c = "'"c OrElse c = """"c OrElse c = "["c OrElse c = "`"c Then
-                    quote = c
-                ElseIf c = "("c Then
-                    depth += 1
-                ElseIf c = ")"c Then
-                    depth -= 1
-                ElseIf c = ","c AndAlso depth = 0 Then
-                    items.Add(sql.Substring(start, i - start).Trim())
-                    start = i + 1
-                End If
+            For Each part As List(Of JetToken) In SplitList(t, t.FindIndex(Function(p) p.IsSym("(")) + 1, t.FindLastIndex(Function(p) p.IsSym(")")))
+                items.Add(String.Concat(part.ConvertAll(Function(p) p.Text)).Trim())
             Next
-            items.Add(sql.Substring(start, close - start).Trim())
             Return items
         End Function
 
         ''' <summary>
-        ''' Makes the table anew from items, keeping its rows (columns of the same name), its
-        ''' indexes and its autonumber counter. Foreign keys are off meanwhile so that dropping the
+        ''' Makes the table anew from items, keeping its rows (columns of the same name) and its
+        ''' autonumber counter. Foreign keys are off meanwhile so that dropping the
         ''' old table cascades nothing.
         ''' </summary>
-        Friend Shared Sub Rebuild(ByVal conn As SqliteConnection, ByVal table As String, ByVal items As List(Of String))
-            Dim realName As String = table
-            Dim indexes As New List(Of String)
+        Private Shared Sub Rebuild(ByVal conn As SqliteConnection, ByVal table As String, ByVal items As List(Of String))
+            Dim realName As String
             Dim sequence As Object = Nothing
             Using cmd As New SqliteCommand("SELECT name FROM sqlite_master WHERE type = 'table' AND name = @n COLLATE NOCASE", conn)
                 cmd.Parameters.Add(New SqliteParameter("@n", table))
                 realName = CStr(cmd.ExecuteScalar())
-            End Using
-            Using cmd As New SqliteCommand("SELECT sql FROM sqlite_master WHERE type = 'index' AND tbl_name = @n AND sql IS NOT NULL", conn)
-                cmd.Parameters.Add(New SqliteParameter("@n", realName))
-                Using r As SqliteDataReader = cmd.ExecuteReader()
-                    While r.Read()
-                        indexes.Add(r.GetString(0))
-                    End While
-                End Using
             End Using
             Dim oldColumns As List(Of String) = TableColumns(conn, realName)
             Using cmd As New SqliteCommand("SELECT count(*) FROM sqlite_master WHERE name = 'sqlite_sequence'", conn)
@@ -772,13 +564,6 @@ Namespace Global.System.Data.OleDb
                     End If
                     Exec(conn, "DROP TABLE " & Quote(realName))
                     Exec(conn, "ALTER TABLE " & Quote(temp) & " RENAME TO " & Quote(realName))
-                    For Each ix As String In indexes
-                        Try
-                            Exec(conn, ix)
-                        Catch ex As SqliteException
-                            ' An index on a dropped column goes with it.
-                        End Try
-                    Next
                     If sequence IsNot Nothing AndAlso Not TypeOf sequence Is DBNull Then
                         Using cmd As New SqliteCommand("UPDATE sqlite_sequence SET seq = max(seq, @s) WHERE name = @n", conn)
                             cmd.Parameters.Add(New SqliteParameter("@s", sequence))
@@ -799,7 +584,7 @@ Namespace Global.System.Data.OleDb
             End Try
         End Sub
 
-        Friend Shared Function TableColumns(ByVal conn As SqliteConnection, ByVal table As String) As List(Of String)
+        Private Shared Function TableColumns(ByVal conn As SqliteConnection, ByVal table As String) As List(Of String)
             Dim cols As New List(Of String)
             Using cmd As New SqliteCommand("PRAGMA table_info(" & Quote(table) & ")", conn)
                 Using r As SqliteDataReader = cmd.ExecuteReader()

@@ -133,7 +133,7 @@ Namespace Global.System.Data.OleDb
         Public Overrides Sub Cancel()
         End Sub
 
-        ''' <summary>Checks the SQL now (the translation is kept for the runs that follow).</summary>
+        ''' <summary>Checks the SQL now.</summary>
         Public Overrides Sub Prepare()
             JetSql.Translate(m_CommandText)
         End Sub

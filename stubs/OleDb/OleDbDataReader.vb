@@ -141,18 +141,8 @@ Namespace Global.System.Data.OleDb
                 End If
                 Dim v As Object = m_Inner.GetValue(ordinal)
                 If v.GetType() Is target Then Return v
-                If target Is GetType(Guid) Then
-                    If TypeOf v Is Byte() Then Return New Guid(DirectCast(v, Byte()))
-                    Return New Guid(Convert.ToString(v, CultureInfo.InvariantCulture))
-                End If
-                If target Is GetType(Boolean) Then
-                    If TypeOf v Is String Then Return Boolean.Parse(CStr(v))
-                    Return Convert.ToDouble(v, CultureInfo.InvariantCulture) <> 0
-                End If
-                If target Is GetType(Byte()) Then
-                    If TypeOf v Is String Then Return Text.Encoding.UTF8.GetBytes(CStr(v))
-                    Return v
-                End If
+                If target Is GetType(Guid) Then Return New Guid(Convert.ToString(v, CultureInfo.InvariantCulture))
+                If target Is GetType(Boolean) Then Return Convert.ToDouble(v, CultureInfo.InvariantCulture) <> 0
                 Return Convert.ChangeType(v, target, CultureInfo.InvariantCulture)
             Catch ex As SqliteException
                 Throw OleDbException.Wrap(ex)

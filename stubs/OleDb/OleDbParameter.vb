@@ -70,44 +70,20 @@ Namespace Global.System.Data.OleDb
             Get
                 Select Case OleDbType
                     Case OleDbType.Boolean : Return DbType.Boolean
-                    Case OleDbType.TinyInt : Return DbType.SByte
-                    Case OleDbType.UnsignedTinyInt : Return DbType.Byte
-                    Case OleDbType.SmallInt : Return DbType.Int16
                     Case OleDbType.Integer : Return DbType.Int32
-                    Case OleDbType.BigInt : Return DbType.Int64
-                    Case OleDbType.Single : Return DbType.Single
                     Case OleDbType.Double : Return DbType.Double
-                    Case OleDbType.Currency : Return DbType.Currency
-                    Case OleDbType.Decimal, OleDbType.Numeric : Return DbType.Decimal
-                    Case OleDbType.Date, OleDbType.DBTimeStamp : Return DbType.DateTime
-                    Case OleDbType.DBDate : Return DbType.Date
-                    Case OleDbType.DBTime : Return DbType.Time
+                    Case OleDbType.Date : Return DbType.DateTime
                     Case OleDbType.Guid : Return DbType.Guid
-                    Case OleDbType.Char, OleDbType.VarChar, OleDbType.LongVarChar : Return DbType.AnsiString
-                    Case OleDbType.Binary, OleDbType.VarBinary, OleDbType.LongVarBinary : Return DbType.Binary
-                    Case OleDbType.Variant : Return DbType.Object
                     Case Else : Return DbType.String
                 End Select
             End Get
             Set(ByVal value As DbType)
                 Select Case value
                     Case DbType.Boolean : OleDbType = OleDbType.Boolean
-                    Case DbType.SByte : OleDbType = OleDbType.TinyInt
-                    Case DbType.Byte : OleDbType = OleDbType.UnsignedTinyInt
-                    Case DbType.Int16 : OleDbType = OleDbType.SmallInt
                     Case DbType.Int32 : OleDbType = OleDbType.Integer
-                    Case DbType.Int64 : OleDbType = OleDbType.BigInt
-                    Case DbType.Single : OleDbType = OleDbType.Single
                     Case DbType.Double : OleDbType = OleDbType.Double
-                    Case DbType.Currency : OleDbType = OleDbType.Currency
-                    Case DbType.Decimal : OleDbType = OleDbType.Decimal
-                    Case DbType.DateTime : OleDbType = OleDbType.DBTimeStamp
-                    Case DbType.Date : OleDbType = OleDbType.DBDate
-                    Case DbType.Time : OleDbType = OleDbType.DBTime
+                    Case DbType.DateTime : OleDbType = OleDbType.Date
                     Case DbType.Guid : OleDbType = OleDbType.Guid
-                    Case DbType.AnsiString, DbType.AnsiStringFixedLength : OleDbType = OleDbType.VarChar
-                    Case DbType.Binary : OleDbType = OleDbType.VarBinary
-                    Case DbType.Object : OleDbType = OleDbType.Variant
                     Case Else : OleDbType = OleDbType.VarWChar
                 End Select
             End Set
@@ -191,19 +167,12 @@ Namespace Global.System.Data.OleDb
             If TypeOf value Is [Enum] Then value = Convert.ChangeType(value, [Enum].GetUnderlyingType(value.GetType()), CultureInfo.InvariantCulture)
             Select Case Type.GetTypeCode(value.GetType())
                 Case TypeCode.Boolean : Return OleDbType.Boolean
-                Case TypeCode.Byte : Return OleDbType.UnsignedTinyInt
-                Case TypeCode.SByte : Return OleDbType.TinyInt
-                Case TypeCode.Int16 : Return OleDbType.SmallInt
-                Case TypeCode.UInt16, TypeCode.Int32 : Return OleDbType.Integer
-                Case TypeCode.UInt32, TypeCode.Int64, TypeCode.UInt64 : Return OleDbType.BigInt
-                Case TypeCode.Single : Return OleDbType.Single
-                Case TypeCode.Double : Return OleDbType.Double
-                Case TypeCode.Decimal : Return OleDbType.Decimal
-                Case TypeCode.DateTime : Return OleDbType.DBTimeStamp
+                Case TypeCode.Byte, TypeCode.SByte, TypeCode.Int16, TypeCode.UInt16, TypeCode.Int32, TypeCode.UInt32, TypeCode.Int64, TypeCode.UInt64 : Return OleDbType.Integer
+                Case TypeCode.Single, TypeCode.Double, TypeCode.Decimal : Return OleDbType.Double
+                Case TypeCode.DateTime : Return OleDbType.Date
                 Case TypeCode.Char, TypeCode.String : Return OleDbType.VarWChar
             End Select
             If TypeOf value Is Guid Then Return OleDbType.Guid
-            If TypeOf value Is Byte() Then Return OleDbType.VarBinary
             Return OleDbType.Variant
         End Function
 
@@ -221,30 +190,22 @@ Namespace Global.System.Data.OleDb
                 Select Case OleDbType
                     Case OleDbType.Boolean
                         Return If(CBool(v), -1L, 0L)
-                    Case OleDbType.TinyInt, OleDbType.UnsignedTinyInt, OleDbType.SmallInt, OleDbType.UnsignedSmallInt, _
-                         OleDbType.Integer, OleDbType.UnsignedInt, OleDbType.BigInt, OleDbType.UnsignedBigInt
+                    Case OleDbType.Integer
                         Return CLng(v)
-                    Case OleDbType.Single, OleDbType.Double, OleDbType.Decimal, OleDbType.Numeric, OleDbType.Currency, OleDbType.VarNumeric
+                    Case OleDbType.Double
                         Return CDbl(v)
-                    Case OleDbType.Date, OleDbType.DBDate, OleDbType.DBTime, OleDbType.DBTimeStamp, OleDbType.Filetime
+                    Case OleDbType.Date
                         Return CDate(v)
-                    Case OleDbType.Guid
+                    Case OleDbType.Guid, OleDbType.WChar, OleDbType.VarWChar
                         If TypeOf v Is Guid Then Return DirectCast(v, Guid).ToString("D")
-                        Return New Guid(CStr(v)).ToString("D")
-                    Case OleDbType.Char, OleDbType.VarChar, OleDbType.LongVarChar, OleDbType.WChar, OleDbType.VarWChar, OleDbType.LongVarWChar, OleDbType.BSTR
-                        If TypeOf v Is Guid Then Return DirectCast(v, Guid).ToString("D")
+                        If OleDbType = OleDbType.Guid Then Return New Guid(CStr(v)).ToString("D")
                         Return CStr(v)
-                    Case OleDbType.Binary, OleDbType.VarBinary, OleDbType.LongVarBinary
-                        Return DirectCast(v, Byte())
                 End Select
             Catch ex As InvalidCastException
                 Throw New OleDbException("Data type mismatch in criteria expression.", ex)
             Catch ex As FormatException
                 Throw New OleDbException("Data type mismatch in criteria expression.", ex)
             End Try
-            If TypeOf v Is Boolean Then Return If(CBool(v), -1L, 0L)
-            If TypeOf v Is Guid Then Return DirectCast(v, Guid).ToString("D")
-            If TypeOf v Is Decimal OrElse TypeOf v Is Single Then Return CDbl(v)
             Return v
         End Function
 
