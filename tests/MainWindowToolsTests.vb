@@ -58,24 +58,11 @@ Public Class MainWindowToolsTests
     ' An old-format (950) client list with the tables and columns ConvertTransceiverWorker reads,
     ' made through the Jet stand-in: "Old Camp" complete, "Broken Camp" without settings rows.
     Private Shared Function OldList(ByVal path As String) As String
-        Dim jet As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & path
-        Call New ADOX.Catalog().Create(jet)
-        Dim db As Common.DbConnection = CType(Activator.CreateInstance(GetType(NativeMainWin).Assembly.GetType("System.Data.OleDb.OleDbConnection"), jet), Common.DbConnection)
-        db.Open()
-        Dim run = Sub(sql As String, values As Object())
-                      Dim cmd As Common.DbCommand = db.CreateCommand()
-                      cmd.CommandText = sql
-                      For Each value As Object In values
-                          Dim p As Common.DbParameter = cmd.CreateParameter()
-                          p.Value = value
-                          cmd.Parameters.Add(p)
-                      Next
-                      cmd.ExecuteNonQuery()
-                  End Sub
+        Call New ADOX.Catalog().Create(Conn(path))
         ' Columns: L Long, B Yes/No, T Text.
-        Dim table = Sub(name As String, columns As String) run("CREATE TABLE " & name & " (" & String.Join(", ", columns.Split(","c).Select(
-                        Function(c) "[" & c.Substring(2) & "] " & If(c(0) = "B"c, "YESNO", If(c(0) = "T"c, "TEXT(50)", "LONG")))) & ")", {})
-        Dim row = Sub(name As String, values As Object()) run("INSERT INTO " & name & " VALUES (" & String.Join(", ", values.Select(Function(v) "?")) & ")", values)
+        Dim table = Sub(name As String, columns As String) RunSql(path, "CREATE TABLE " & name & " (" & String.Join(", ", columns.Split(","c).Select(
+                        Function(c) "[" & c.Substring(2) & "] " & If(c(0) = "B"c, "YESNO", If(c(0) = "T"c, "TEXT(50)", "LONG")))) & ")")
+        Dim row = Sub(name As String, values As Object()) RunSql(path, "INSERT INTO " & name & " VALUES (" & String.Join(", ", values.Select(Function(v) "?")) & ")", values)
         table("Clients", "L Client ID,T Client Name,T Selcall ID1,T Selcall ID2")
         table("Labels", "L Client ID,L Label ID,T Label")
         table("Channel", "L Client ID,L Channel No,L Rx Frequency,L Tx Frequency,L Mode,L Alarm,L SelcallID,B Tx Low Power,B Antenna 2,B Emergency,B All Modes,B PreProgrammed,L Label ID,L Scan")
@@ -94,7 +81,6 @@ Public Class MainWindowToolsTests
         row("Locks", {3, True, False, True, False, True, False, True, True, True, False, True, True})
         row("TxBand", {3, 2000000, 3000000})
         row("TxBand", {3, 5000000, 8000000})
-        db.Close()
         Return path
     End Function
 

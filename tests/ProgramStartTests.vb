@@ -108,27 +108,16 @@ Public Class ProgramStartTests
     <Fact>
     Public Sub OpeningAVersion4ListMovesItsSelcallIdsIntoSelfIds()
         Dim path As String = NewList(IO.Path.Combine(NewDir(), "old.brt"), "Old Pack")
-        Dim conn As String = DatabaseConfig.Database.ConstructConnectionString(path)
-        ' The stand-in's own OleDbConnection, through the base classes.
-        Dim db As Common.DbConnection = CType(Activator.CreateInstance(GetType(TransceiverInfoCollection).Assembly.GetType("System.Data.OleDb.OleDbConnection"), conn), Common.DbConnection)
-        db.Open()
-        For Each sql As String In New String() {"ALTER TABLE Transceiver ADD COLUMN Selcall_ID1 LONG", "ALTER TABLE Transceiver ADD COLUMN Selcall_ID2 LONG", _
-                "ALTER TABLE Transceiver ADD COLUMN Selcall_SixDigit_ID LONG", "UPDATE Transceiver SET Selcall_ID1 = ?, Selcall_ID2 = ?, Selcall_SixDigit_ID = ?", "UPDATE Properties SET Version = ?"}
-            Dim cmd As Common.DbCommand = db.CreateCommand()
-            cmd.CommandText = sql
-            For Each value As Object In If(sql.StartsWith("UPDATE T"), New Object() {&H1234, &HA000, &H123456}, If(sql.StartsWith("UPDATE P"), New Object() {4.0}, New Object() {}))
-                Dim p As Common.DbParameter = cmd.CreateParameter()
-                p.Value = value
-                cmd.Parameters.Add(p)
-            Next
-            cmd.ExecuteNonQuery()
+        For Each column As String In {"Selcall_ID1", "Selcall_ID2", "Selcall_SixDigit_ID"}
+            RunSql(path, "ALTER TABLE Transceiver ADD COLUMN " & column & " LONG")
         Next
-        db.Close()
+        RunSql(path, "UPDATE Transceiver SET Selcall_ID1 = ?, Selcall_ID2 = ?, Selcall_SixDigit_ID = ?", &H1234, &HA000, &H123456)
+        RunSql(path, "UPDATE Properties SET Version = ?", 4.0)
 
         WhenShown(Function(f) f.Text = "Incompatible Database", Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text = "No").PerformClick())
         Assert.Null(RunHere(New Series2000.Gui.WorkerThread.OpenDatabaseWorker(Nothing, path)))
 
-        Dim reopened As New TransceiverInfoCollection(conn)
+        Dim reopened As New TransceiverInfoCollection(Conn(path))
         Assert.Equal(5.0, reopened.Version)
         reopened.GetAllTransceivers()
         Dim t As TransceiverInfo = reopened(0)

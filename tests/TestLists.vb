@@ -77,6 +77,22 @@ Public Module TestLists
         ale.AdditionalDefaults()
     End Sub
 
+    ' Runs a statement on the list file through the Jet stand-in's own OleDbConnection (reached
+    ' through its base classes), each ? taking the next value.
+    Public Sub RunSql(ByVal path As String, ByVal sql As String, ByVal ParamArray values() As Object)
+        Using db As Common.DbConnection = CType(Activator.CreateInstance(GetType(NativeMainWin).Assembly.GetType("System.Data.OleDb.OleDbConnection"), Conn(path)), Common.DbConnection)
+            db.Open()
+            Dim cmd As Common.DbCommand = db.CreateCommand()
+            cmd.CommandText = sql
+            For Each value As Object In values
+                Dim p As Common.DbParameter = cmd.CreateParameter()
+                p.Value = value
+                cmd.Parameters.Add(p)
+            Next
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
     ' The main window as Initialise.Main makes it (AppPath, where MainWin.ini is kept, first),
     ' shown; its Load opens the list saved last.
     Public Function ShowMainWin(ByVal appPath As String, ByVal lastList As String) As NativeMainWin
