@@ -38,7 +38,7 @@ Namespace Global.System.Data.OleDb
         Public ReadOnly Property Name() As String
             Get
                 If Kind = JetTokenKind.Bracket Then Return Text.Substring(1, Text.Length - 2)
-                If Kind = JetTokenKind.Quoted AndAlso Text.Length >= 2 Then Return Text.Substring(1, Text.Length - 2).Replace("""""", """")
+                If Kind = JetTokenKind.Quoted Then Return Text.Substring(1, Text.Length - 2).Replace("""""", """")
                 Return Text
             End Get
         End Property

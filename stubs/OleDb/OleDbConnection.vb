@@ -5,7 +5,6 @@
 Option Strict On
 Option Explicit On
 
-Imports System.Collections.Generic
 Imports System.Data.Common
 Imports System.Globalization
 Imports System.IO
@@ -45,7 +44,9 @@ Namespace Global.System.Data.OleDb
         ''' <summary>The file named by Data Source, as written in the connection string.</summary>
         Public Overrides ReadOnly Property DataSource() As String
             Get
-                Return If(Setting("Data Source"), String.Empty)
+                Dim builder As New DbConnectionStringBuilder
+                builder.ConnectionString = m_ConnectionString
+                Return CStr(builder("Data Source"))
             End Get
         End Property
 
@@ -84,21 +85,16 @@ Namespace Global.System.Data.OleDb
 #Region "Open and close"
         Public Overrides Sub Open()
             Dim path As String = FilePath()
-            If path.Length = 0 OrElse Not File.Exists(path) Then Throw New OleDbException("Could not find file '" & DataSource & "'.")
+            If Not File.Exists(path) Then Throw New OleDbException("Could not find file '" & DataSource & "'.")
             If New FileInfo(path).Length = 0 Then Throw New OleDbException("Unrecognized database format '" & DataSource & "'.")
 
             Dim builder As New SqliteConnectionStringBuilder
             builder.DataSource = path
-            builder.FailIfMissing = True
-            builder.Version = 3
-            builder.DefaultTimeout = 30
             Dim inner As New SqliteConnection(builder.ConnectionString)
             Try
                 inner.Open()
                 JetSql.Exec(inner, "PRAGMA foreign_keys = ON")
-                Using cmd As New SqliteCommand("SELECT count(*) FROM sqlite_master", inner)
-                    cmd.ExecuteScalar()
-                End Using
+                JetSql.Exec(inner, "SELECT count(*) FROM sqlite_master")
             Catch ex As SqliteException
                 inner.Dispose()
                 Throw New OleDbException("Unrecognized database format '" & DataSource & "'.", ex)
@@ -211,18 +207,9 @@ Namespace Global.System.Data.OleDb
 #End Region
 
 #Region "Connection string"
-        Private Function Setting(ByVal key As String) As String
-            Dim builder As New DbConnectionStringBuilder
-            builder.ConnectionString = m_ConnectionString
-            Dim value As Object = Nothing
-            If builder.TryGetValue(key, value) AndAlso value IsNot Nothing Then Return Convert.ToString(value, CultureInfo.InvariantCulture)
-            Return Nothing
-        End Function
-
         ''' <summary>The Data Source as a path of this machine (Windows separators turned round).</summary>
         Private Function FilePath() As String
             Dim path As String = DataSource.Trim()
-            If path.Length = 0 Then Return path
             If IO.Path.DirectorySeparatorChar = "/"c Then path = path.Replace("\"c, "/"c)
             Return IO.Path.GetFullPath(path)
         End Function
