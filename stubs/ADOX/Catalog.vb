@@ -1,13 +1,13 @@
 ' Stand-in for the ADOX (COM) Catalog: Create makes the database file, and every table, column and
 ' key appended afterwards is written into it at once, as ADOX does. The file is a SQLite database
 ' (through Mono.Data.Sqlite) that the Jet stand-in (stubs/OleDb) opens; relationships become real
-' FOREIGN KEY ... ON DELETE/UPDATE CASCADE clauses, so a table is rebuilt when a key is appended.
+' FOREIGN KEY ... ON DELETE/UPDATE CASCADE clauses, so a table is made anew when a column or key is
+' appended (its callers build every table before any row goes in).
 Option Strict On
 Option Explicit On
 
 Imports System.Collections.Generic
 Imports System.Data.Common
-Imports System.Globalization
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.Text
@@ -33,38 +33,25 @@ Public Class Catalog
 
     ''' <summary>
     ''' Creates the database named by the connection string's Data Source and binds the catalog to
-    ''' it. Fails when the file already exists. Returns the active connection (its string).
+    ''' it. Fails when the file already exists.
     ''' </summary>
-    Public Function Create(ByVal ConnectString As String) As Object
+    Public Sub Create(ByVal ConnectString As String)
         Dim builder As New DbConnectionStringBuilder
         builder.ConnectionString = ConnectString
-        Dim source As Object = Nothing
-        If Not builder.TryGetValue("Data Source", source) OrElse Convert.ToString(source, CultureInfo.InvariantCulture).Trim().Length = 0 Then
-            Throw New COMException("Data Source is missing from the connection string.")
-        End If
-        Dim path As String = Convert.ToString(source, CultureInfo.InvariantCulture).Trim()
+        Dim path As String = CStr(builder("Data Source")).Trim()
         If IO.Path.DirectorySeparatorChar = "/"c Then path = path.Replace("\"c, "/"c)
         path = IO.Path.GetFullPath(path)
         If File.Exists(path) Then Throw New COMException("Database already exists.")
         m_Path = path
-        Try
-            Using conn As SqliteConnection = Open(False)
-                ' Writes the file header, so the new file is a database even before its first table.
-                Exec(conn, "PRAGMA user_version = 0")
-            End Using
-        Catch ex As SqliteException
-            m_Path = Nothing
-            Throw New COMException(ex.Message, ex)
-        End Try
-        Return ConnectString
-    End Function
+        Using conn As SqliteConnection = Open()
+            ' Writes the file header, so the new file is a database even before its first table.
+            Exec(conn, "PRAGMA user_version = 0")
+        End Using
+    End Sub
 
-    Private Function Open(ByVal mustExist As Boolean) As SqliteConnection
-        If m_Path Is Nothing Then Throw New COMException("Operation is not allowed on an object referencing a closed or invalid connection.")
+    Private Function Open() As SqliteConnection
         Dim builder As New SqliteConnectionStringBuilder
         builder.DataSource = m_Path
-        builder.FailIfMissing = mustExist
-        builder.Version = 3
         Dim conn As New SqliteConnection(builder.ConnectionString)
         conn.Open()
         ' The file is being built: no need to wait for the disk after each step.
@@ -74,45 +61,12 @@ Public Class Catalog
 
     ''' <summary>
     ''' Writes the table as it now stands (its columns, primary key and relationships) into the
-    ''' file: created when new, else made anew keeping its rows.
+    ''' file: created when new, else dropped and made anew.
     ''' </summary>
     Friend Sub Write(ByVal table As Table)
-        Dim items As List(Of String) = TableItems(table)
-        Using conn As SqliteConnection = Open(True)
-            Try
-                Dim exists As Boolean
-                Using cmd As New SqliteCommand("SELECT count(*) FROM sqlite_master WHERE type = 'table' AND name = @n", conn)
-                    cmd.Parameters.Add(New SqliteParameter("@n", table.Name))
-                    exists = Convert.ToInt32(cmd.ExecuteScalar(), CultureInfo.InvariantCulture) > 0
-                End Using
-                If Not exists Then
-                    Exec(conn, "CREATE TABLE " & Quote(table.Name) & " (" & String.Join(", ", items.ToArray()) & ")")
-                    Return
-                End If
-                Dim temp As String = table.Name & "_AdoxRebuild"
-                Exec(conn, "PRAGMA foreign_keys = OFF")
-                Exec(conn, "BEGIN")
-                Try
-                    Exec(conn, "CREATE TABLE " & Quote(temp) & " (" & String.Join(", ", items.ToArray()) & ")")
-                    Dim common As New List(Of String)
-                    Dim newColumns As List(Of String) = Columns(conn, temp)
-                    For Each c As String In Columns(conn, table.Name)
-                        If newColumns.Contains(c) Then common.Add(Quote(c))
-                    Next
-                    If common.Count > 0 Then
-                        Dim list As String = String.Join(", ", common.ToArray())
-                        Exec(conn, "INSERT INTO " & Quote(temp) & " (" & list & ") SELECT " & list & " FROM " & Quote(table.Name))
-                    End If
-                    Exec(conn, "DROP TABLE " & Quote(table.Name))
-                    Exec(conn, "ALTER TABLE " & Quote(temp) & " RENAME TO " & Quote(table.Name))
-                    Exec(conn, "COMMIT")
-                Catch
-                    Exec(conn, "ROLLBACK")
-                    Throw
-                End Try
-            Catch ex As SqliteException
-                Throw New COMException(ex.Message, ex)
-            End Try
+        Using conn As SqliteConnection = Open()
+            If table.ParentCatalog IsNot Nothing Then Exec(conn, "DROP TABLE " & Quote(table.Name))
+            Exec(conn, "CREATE TABLE " & Quote(table.Name) & " (" & String.Join(", ", TableItems(table).ToArray()) & ")")
         End Using
     End Sub
 
@@ -173,10 +127,8 @@ Public Class Catalog
                 sql = "DATETIME"
             Case DataTypeEnum.adGUID
                 sql = "GUID COLLATE NOCASE"
-            Case DataTypeEnum.adVarWChar
-                sql = "VARCHAR(" & If(c.DefinedSize > 0, c.DefinedSize, 255).ToString(CultureInfo.InvariantCulture) & ") COLLATE NOCASE"
             Case Else
-                Throw New COMException("Type is invalid.")
+                sql = "VARCHAR(255) COLLATE NOCASE"
         End Select
         If (c.Attributes And ColumnAttributesEnum.adColNullable) = 0 Then sql &= " NOT NULL"
         Return sql
@@ -188,18 +140,6 @@ Public Class Catalog
             names.Add(Quote(If(related, k.Columns(i).RelatedColumn, k.Columns(i).Name)))
         Next
         Return String.Join(", ", names.ToArray())
-    End Function
-
-    Private Shared Function Columns(ByVal conn As SqliteConnection, ByVal table As String) As List(Of String)
-        Dim list As New List(Of String)
-        Using cmd As New SqliteCommand("PRAGMA table_info(" & Quote(table) & ")", conn)
-            Using r As SqliteDataReader = cmd.ExecuteReader()
-                While r.Read()
-                    list.Add(Convert.ToString(r.GetValue(1), CultureInfo.InvariantCulture))
-                End While
-            End Using
-        End Using
-        Return list
     End Function
 
     Private Shared Function Quote(ByVal name As String) As String

@@ -4,53 +4,34 @@ Option Strict On
 Option Explicit On
 
 Imports System.Collections.Generic
-Imports System.Runtime.InteropServices
 
 Public Class Columns
 
-    ' The Table or Key the columns belong to.
-    Private ReadOnly m_Owner As Object
+    ' The table the columns belong to (Nothing for the columns of a key).
+    Private ReadOnly m_Table As Table
     Private ReadOnly m_Items As New List(Of Column)
 
-    Friend Sub New(ByVal owner As Object)
-        m_Owner = owner
+    Friend Sub New(ByVal table As Table)
+        m_Table = table
     End Sub
 
-    ''' <summary>Appends a Column, or a new column of the given name, type and size.</summary>
-    Public Sub Append(ByVal Item As Object, Optional ByVal Type As DataTypeEnum = DataTypeEnum.adVarWChar, Optional ByVal DefinedSize As Integer = 0)
+    ''' <summary>Appends a Column, or a new column of the given name and type.</summary>
+    Public Sub Append(ByVal Item As Object, Optional ByVal Type As DataTypeEnum = DataTypeEnum.adVarWChar)
         Dim column As Column = TryCast(Item, Column)
         If column Is Nothing Then
             column = New Column
             column.Name = CStr(Item)
             column.Type = Type
-            column.DefinedSize = DefinedSize
         End If
-        For Each c As Column In m_Items
-            If String.Equals(c.Name, column.Name, StringComparison.OrdinalIgnoreCase) Then Throw New COMException("Column '" & column.Name & "' already exists.")
-        Next
         m_Items.Add(column)
-        Dim table As Table = TryCast(m_Owner, Table)
-        If table IsNot Nothing Then
-            Try
-                table.Changed()
-            Catch
-                m_Items.Remove(column)
-                Throw
-            End Try
-        End If
+        If m_Table IsNot Nothing Then m_Table.Changed()
     End Sub
 
     ''' <summary>The column at this position, or of this name (any case).</summary>
     Default Public ReadOnly Property Item(ByVal Index As Object) As Column
         Get
-            If TypeOf Index Is String Then
-                For Each c As Column In m_Items
-                    If String.Equals(c.Name, CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return c
-                Next
-            ElseIf Index IsNot Nothing AndAlso IsNumeric(Index) AndAlso CInt(Index) >= 0 AndAlso CInt(Index) < m_Items.Count Then
-                Return m_Items(CInt(Index))
-            End If
-            Throw New COMException("Item cannot be found in the collection corresponding to the requested name or ordinal.")
+            If TypeOf Index Is String Then Return m_Items.Find(Function(c) String.Equals(c.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
+            Return m_Items(CInt(Index))
         End Get
     End Property
 
@@ -66,7 +47,6 @@ Public Class Column
 
     Private m_Name As String = String.Empty
     Private m_Type As DataTypeEnum = DataTypeEnum.adVarWChar
-    Private m_DefinedSize As Integer
     Private m_Attributes As ColumnAttributesEnum
     Private m_RelatedColumn As String = String.Empty
     Private m_Catalog As Catalog
@@ -87,16 +67,6 @@ Public Class Column
         End Get
         Set(ByVal value As DataTypeEnum)
             m_Type = value
-        End Set
-    End Property
-
-    ''' <summary>Largest length of a text column (0: Jet's 255).</summary>
-    Public Property DefinedSize() As Integer
-        Get
-            Return m_DefinedSize
-        End Get
-        Set(ByVal value As Integer)
-            m_DefinedSize = value
         End Set
     End Property
 

@@ -5,7 +5,6 @@ Option Strict On
 Option Explicit On
 
 Imports System.Collections.Generic
-Imports System.Runtime.InteropServices
 
 Public Class Keys
 
@@ -16,40 +15,15 @@ Public Class Keys
         m_Table = table
     End Sub
 
-    ''' <summary>
-    ''' Appends a Key object as it is, or a new key made from the name and the other arguments.
-    ''' </summary>
-    Public Sub Append(ByVal Item As Object, Optional ByVal Type As KeyTypeEnum = KeyTypeEnum.adKeyPrimary, Optional ByVal Column As Object = Nothing, Optional ByVal RelatedTable As String = "", Optional ByVal RelatedColumn As String = "")
-        Dim key As Key = TryCast(Item, Key)
-        If key Is Nothing Then
-            key = New Key
-            key.Name = CStr(Item)
-            key.Type = Type
-            key.RelatedTable = RelatedTable
-            If Column IsNot Nothing Then
-                key.Columns.Append(Column)
-                key.Columns(0).RelatedColumn = RelatedColumn
-            End If
-        End If
-        m_Items.Add(key)
-        Try
-            m_Table.Changed()
-        Catch
-            m_Items.Remove(key)
-            Throw
-        End Try
+    ''' <summary>Appends a Key as it is (its own Type stands) and writes the table again.</summary>
+    Public Sub Append(ByVal Item As Key, Optional ByVal Type As KeyTypeEnum = KeyTypeEnum.adKeyPrimary)
+        m_Items.Add(Item)
+        m_Table.Changed()
     End Sub
 
-    Default Public ReadOnly Property Item(ByVal Index As Object) As Key
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As Key
         Get
-            If TypeOf Index Is String Then
-                For Each k As Key In m_Items
-                    If String.Equals(k.Name, CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return k
-                Next
-            ElseIf Index IsNot Nothing AndAlso IsNumeric(Index) AndAlso CInt(Index) >= 0 AndAlso CInt(Index) < m_Items.Count Then
-                Return m_Items(CInt(Index))
-            End If
-            Throw New COMException("Item cannot be found in the collection corresponding to the requested name or ordinal.")
+            Return m_Items(Index)
         End Get
     End Property
 
@@ -71,7 +45,7 @@ Public Class Key
     Private ReadOnly m_Columns As Columns
 
     Public Sub New()
-        m_Columns = New Columns(Me)
+        m_Columns = New Columns(Nothing)
     End Sub
 
     Public Property Name() As String

@@ -15,39 +15,20 @@ Public Class Tables
         m_Catalog = catalog
     End Sub
 
-    ''' <summary>Appends a Table (or a new table of the given name) and creates it in the database.</summary>
-    Public Sub Append(ByVal Item As Object)
-        Dim table As Table = TryCast(Item, Table)
-        If table Is Nothing Then
-            table = New Table
-            table.Name = CStr(Item)
-        End If
-        If String.IsNullOrEmpty(table.Name) Then Throw New COMException("The table has no name.")
-        For Each t As Table In m_Items
-            If String.Equals(t.Name, table.Name, StringComparison.OrdinalIgnoreCase) Then Throw New COMException("Table '" & table.Name & "' already exists.")
-        Next
-        m_Catalog.Write(table)
-        table.ParentCatalog = m_Catalog
-        m_Items.Add(table)
+    ''' <summary>Appends a Table and creates it in the database.</summary>
+    Public Sub Append(ByVal Item As Table)
+        m_Catalog.Write(Item)
+        Item.ParentCatalog = m_Catalog
+        m_Items.Add(Item)
     End Sub
 
-    ''' <summary>The table at this position, or of this name (any case).</summary>
-    Default Public ReadOnly Property Item(ByVal Index As Object) As Table
+    ''' <summary>The table of this name (any case).</summary>
+    Default Public ReadOnly Property Item(ByVal Name As String) As Table
         Get
-            If TypeOf Index Is String Then
-                For Each t As Table In m_Items
-                    If String.Equals(t.Name, CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return t
-                Next
-            ElseIf Index IsNot Nothing AndAlso IsNumeric(Index) AndAlso CInt(Index) >= 0 AndAlso CInt(Index) < m_Items.Count Then
-                Return m_Items(CInt(Index))
-            End If
+            For Each t As Table In m_Items
+                If String.Equals(t.Name, Name, StringComparison.OrdinalIgnoreCase) Then Return t
+            Next
             Throw New COMException("Item cannot be found in the collection corresponding to the requested name or ordinal.")
-        End Get
-    End Property
-
-    Public ReadOnly Property Count() As Integer
-        Get
-            Return m_Items.Count
         End Get
     End Property
 
@@ -87,11 +68,11 @@ Public Class Table
     End Property
 
     ''' <summary>The catalog the table was appended to (Nothing before).</summary>
-    Public Property ParentCatalog() As Catalog
+    Friend Property ParentCatalog() As Catalog
         Get
             Return m_Catalog
         End Get
-        Friend Set(ByVal value As Catalog)
+        Set(ByVal value As Catalog)
             m_Catalog = value
         End Set
     End Property
