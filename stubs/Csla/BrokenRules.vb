@@ -18,10 +18,6 @@ Public Class BrokenRules
         End If
     End Sub
 
-    Public Function IsBroken(ByVal Rule As String) As Boolean
-        Return m_Rules.Contains(Rule)
-    End Function
-
     Public ReadOnly Property Count() As Integer
         Get
             Return m_Rules.Count

@@ -43,12 +43,6 @@ Public MustInherit Class BusinessBase
         End Get
     End Property
 
-    Public ReadOnly Property IsChild() As Boolean
-        Get
-            Return m_IsChild
-        End Get
-    End Property
-
     Protected ReadOnly Property BrokenRules() As BrokenRules
         Get
             Return m_BrokenRules
@@ -95,13 +89,7 @@ Public MustInherit Class BusinessBase
 
 #Region " n-level undo "
 
-    Protected ReadOnly Property EditLevel() As Integer
-        Get
-            Return m_States.Count
-        End Get
-    End Property
-
-    Private ReadOnly Property IUndoable_EditLevel() As Integer Implements IUndoable.EditLevel
+    Private ReadOnly Property EditLevel() As Integer Implements IUndoable.EditLevel
         Get
             Return m_States.Count
         End Get
@@ -154,10 +142,10 @@ Public MustInherit Class BusinessBase
     ''' object. A child, an object in an edit, or an invalid object is refused.
     ''' </summary>
     Public Overridable Function Save() As BusinessBase
-        If IsChild Then
+        If m_IsChild Then
             Throw New NotSupportedException("A child object is saved through its parent")
         End If
-        If EditLevel > 0 Then
+        If m_States.Count > 0 Then
             Throw New ApplicationException("The object is still being edited and can not be saved")
         End If
         If Not IsValid Then

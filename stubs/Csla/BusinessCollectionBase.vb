@@ -46,12 +46,6 @@ Public MustInherit Class BusinessCollectionBase
         End Get
     End Property
 
-    Public ReadOnly Property IsChild() As Boolean
-        Get
-            Return m_IsChild
-        End Get
-    End Property
-
     Protected Sub MarkAsChild()
         m_IsChild = True
     End Sub
@@ -230,7 +224,7 @@ Public MustInherit Class BusinessCollectionBase
     ''' collection. A child collection, one in an edit, or an invalid one is refused.
     ''' </summary>
     Public Overridable Function Save() As BusinessCollectionBase
-        If IsChild Then
+        If m_IsChild Then
             Throw New NotSupportedException("A child collection is saved through its parent")
         End If
         If m_States.Count > 0 Then

@@ -49,22 +49,12 @@ Public NotInheritable Class DataPortal
     End Sub
 
     Private Shared Function NewBusinessObject(ByVal Criteria As Object) As Object
-        Dim businessType As Type = Criteria.GetType.DeclaringType
-        If businessType Is Nothing Then
-            Throw New ArgumentException("The criteria class " & Criteria.GetType.Name & " is not nested in a business class")
-        End If
-        Return Activator.CreateInstance(businessType, True)
+        Return Activator.CreateInstance(Criteria.GetType.DeclaringType, True)
     End Function
 
     Private Shared Sub CallMethod(ByVal obj As Object, ByVal MethodName As String, ByVal ParamArray args() As Object)
-        Dim argTypes(args.Length - 1) As Type
-        For i As Integer = 0 To args.Length - 1
-            argTypes(i) = GetType(Object)
-        Next
+        Dim argTypes As Type() = Array.ConvertAll(args, Function(arg) GetType(Object))
         Dim method As MethodInfo = obj.GetType.GetMethod(MethodName, MethodFlags, Nothing, argTypes, Nothing)
-        If method Is Nothing Then
-            Throw New NotSupportedException(obj.GetType.Name & " has no " & MethodName)
-        End If
         Try
             method.Invoke(obj, args)
         Catch ex As TargetInvocationException

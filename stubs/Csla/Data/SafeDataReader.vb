@@ -5,7 +5,6 @@
 Namespace Data
 
     Public Class SafeDataReader
-        Implements IDisposable
 
         Private m_Reader As IDataReader
 
@@ -20,10 +19,6 @@ Namespace Data
         Public Sub Close()
             m_Reader.Close()
         End Sub
-
-        Public Function IsDBNull(ByVal i As Integer) As Boolean
-            Return m_Reader.IsDBNull(i)
-        End Function
 
         Public Function GetString(ByVal i As Integer) As String
             If m_Reader.IsDBNull(i) Then Return String.Empty
@@ -52,10 +47,6 @@ Namespace Data
             If TypeOf value Is Guid Then Return DirectCast(value, Guid)
             Return New Guid(Convert.ToString(value))
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            m_Reader.Dispose()
-        End Sub
 
     End Class
 
