@@ -2,8 +2,9 @@ Imports Xunit
 Imports AL = ALE.Library
 
 ' 005's business objects (over the CSLA stand-in) on a client list made as CreateDatabaseWorker
-' makes it, with one transceiver holding channel 7: the defaults every pack's ALE data starts from
-' and the edit and save rules the ALE window's dialogs rest on (its jobs: AleConfigJobsTests).
+' makes it, with one transceiver holding channel 7: the defaults every pack's ALE data starts from,
+' the address, network, preset map and message saves and the edit and save rules the ALE window's
+' dialogs rest on (its jobs: AleConfigJobsTests).
 Public Class AleLibraryTests
 
     Private m_Conn As String
@@ -48,6 +49,92 @@ Public Class AleLibraryTests
         Dim map As AL.PresetMap = AL.PresetMap.GetPresetMap(DefaultMapID, m_Conn)
         Assert.Equal(1, map.Assignments.Count)
         Assert.Equal(m_Ale.ChannelPresetList(0).ID, map.Assignments(0).ID)
+    End Sub
+
+    <Fact>
+    Public Sub AddressIsAddedEditedAndDeleted()
+        Dim added As AL.Address = AL.Address.NewAddress(m_TransceiverID, m_Conn)
+        added.Alias = "DEPOT"
+        added.Address = "XYZ"
+        added.PresetMapID = DefaultMapID
+        added = CType(added.Save(), AL.Address)
+
+        Dim edited As AL.Address = AL.Address.GetAddress(added.ID, m_Conn)
+        Assert.Equal("XYZ", edited.Address)
+        Assert.False(edited.IsDirty)
+        edited.TuneTime = 500
+        edited.Save()
+        Dim list As AL.AddressList = AL.AddressList.GetAddressList(m_TransceiverID, m_Conn)
+        Assert.Equal(3, list.Count)
+        Assert.Equal("500", list(1).TuneTime)
+
+        AL.Address.DeleteAddress(added.ID, m_Conn)
+        list = AL.AddressList.GetAddressList(m_TransceiverID, m_Conn)
+        Assert.Equal(2, list.Count)
+        Assert.Equal(1, AL.AddressList.GetSelfAddressList(m_TransceiverID, m_Conn).Count)
+    End Sub
+
+    <Fact>
+    Public Sub NetworkHoldsAddressesInSlots()
+        Dim net As AL.Network = AL.Network.NewNetwork(m_TransceiverID, m_Conn)
+        net.Alias = "NETONE"
+        net.Address = "NET"
+        net.PresetMapID = DefaultMapID
+        net.Save()
+        Dim member As AL.Address = AL.Address.GetAddress(m_Ale.AddressList(1).ID, m_Conn)
+        member.Assignments.Assign(net, 3)
+        member.Save()
+
+        Dim back As AL.Network = AL.Network.GetNetwork(net.ID, m_Conn)
+        Assert.Equal(1, back.Assignments.Count)
+        Assert.Equal(member.ID, back.Assignments(0).AddressID)
+        Assert.Equal(3, back.Assignments(0).SlotPosition)
+        Assert.Equal(1, AL.NetworkList.GetNetworkList(m_TransceiverID, m_Conn).Count)
+
+        ' Removing through the network's own collection deletes the row on save.
+        back.Assignments.Remove(member.ID)
+        Assert.True(back.Assignments.ContainsDeleted(member.ID.ToString()))
+        back.Save()
+        Assert.Equal(0, AL.Address.GetAddress(member.ID, m_Conn).Assignments.Count)
+    End Sub
+
+    <Fact>
+    Public Sub PresetMapGetsChannelPresets()
+        Dim map As AL.PresetMap = AL.PresetMap.NewPresetMap(m_TransceiverID, m_Conn)
+        map.Alias = "SCANTWO"
+        map.Save()
+        Dim preset As AL.ChannelPreset = AL.ChannelPreset.GetChannelPreset(m_Ale.ChannelPresetList(0).ID, m_Conn)
+        Assert.Equal(1, AL.ChannelPresetList.GetChannelsNotInPresetMap(m_TransceiverID, map.ID, m_Conn).Count)
+
+        map.Assignments.Assign(preset)
+        Assert.True(map.IsDirty)
+        map.Save()
+
+        Dim back As AL.PresetMap = AL.PresetMap.GetPresetMap(map.ID, m_Conn)
+        Assert.Equal(1, back.Assignments.Count)
+        Assert.Equal(preset.ID, back.Assignments(0).ID)
+        Assert.Equal(7, back.Assignments(0).ChannelNumber)
+        Assert.Equal(0, AL.ChannelPresetList.GetChannelsNotInPresetMap(m_TransceiverID, map.ID, m_Conn).Count)
+        Assert.Equal(2, AL.ChannelPreset.GetChannelPreset(preset.ID, m_Conn).Assignments.Count)
+    End Sub
+
+    <Fact>
+    Public Sub PresetMessagesAreSaved()
+        Dim messages As AL.PresetMessages = AL.PresetMessages.GetPresetMessages(m_TransceiverID, m_Conn)
+        messages.Add().Message = "HELLO WORLD"
+        messages.Add().Message = "ALL STATIONS"
+        messages.Save()
+
+        Dim back As AL.PresetMessages = AL.PresetMessages.GetPresetMessages(m_TransceiverID, m_Conn)
+        Assert.Equal(2, back.Count)
+        Assert.Equal("ALL STATIONS", back(0).Message)
+        Dim removed As AL.PresetMessage = back(0)
+        back.Remove(removed)
+        Assert.True(back.ContainsDeleted(removed))
+        back.Save()
+        back = AL.PresetMessages.GetPresetMessages(m_TransceiverID, m_Conn)
+        Assert.Equal(1, back.Count)
+        Assert.Equal("HELLO WORLD", back(0).Message)
     End Sub
 
     <Fact>
