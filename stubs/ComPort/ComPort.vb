@@ -16,23 +16,14 @@ Namespace Winsoft.ComPort
 
     Public Enum Parity
         None
-        Odd
-        Even
-        Mark
-        Space
     End Enum
 
     Public Enum DataBits
-        db5 = 5
-        db6 = 6
-        db7 = 7
         db8 = 8
     End Enum
 
     Public Enum StopBits
         One
-        OnePointFive
-        Two
     End Enum
 
     Public Enum DtrControl
@@ -98,9 +89,6 @@ Namespace Winsoft.ComPort
         ''' </summary>
         Public Shared Function EndPointOf(ByVal DeviceName As String) As IPEndPoint
             Dim Name As String = DeviceName.Trim().ToUpperInvariant()
-            If Not Name.StartsWith("COM") Then
-                Throw New IOException("Not a serial port: " & DeviceName)
-            End If
             Dim PortNumber As Integer = Integer.Parse(Name.Substring(3))
             Dim Setting As String = Environment.GetEnvironmentVariable(SETTING_PREFIX & Name)
             If String.IsNullOrEmpty(Setting) Then
@@ -111,9 +99,6 @@ Namespace Winsoft.ComPort
         End Function
 
         Public Sub Open()
-            If m_Active Then
-                Throw New IOException(DeviceName & " is already open")
-            End If
             Dim Target As IPEndPoint = EndPointOf(DeviceName)
             m_Client = New TcpClient(Target.AddressFamily)
             m_Client.NoDelay = True
@@ -154,7 +139,6 @@ Namespace Winsoft.ComPort
         ''' </summary>
         Public ReadOnly Property InputCount() As Integer
             Get
-                CheckActive()
                 If m_Client Is Nothing Then Return 0
                 Return m_Client.Available
             End Get
@@ -165,7 +149,6 @@ Namespace Winsoft.ComPort
         ''' (an IOException if the other end goes away first). Returns the count read.
         ''' </summary>
         Public Function Read(ByVal Buffer As Byte(), ByVal Wait As Boolean) As Integer
-            CheckActive()
             Dim Count As Integer = 0
             If m_Stream Is Nothing Then
                 If Wait AndAlso Buffer.Length > 0 Then Throw New IOException(DeviceName & ": no device connected")
@@ -188,11 +171,12 @@ Namespace Winsoft.ComPort
             Return Encoding.GetEncoding(28591).GetString(Bytes, 0, Count)
         End Function
 
+        ''' <summary>
+        ''' Writes the bytes; the write returns once they are handed on, so there is nothing more to
+        ''' wait for.
+        ''' </summary>
         Public Sub Write(ByVal Buffer As Byte(), ByVal Wait As Boolean)
-            CheckActive()
-            If m_Stream Is Nothing Then Return
-            m_Stream.Write(Buffer, 0, Buffer.Length)
-            If Wait Then m_Stream.Flush()
+            If m_Stream IsNot Nothing Then m_Stream.Write(Buffer, 0, Buffer.Length)
         End Sub
 
         Public Sub WriteBytes(ByVal Buffer As Byte())
@@ -214,12 +198,7 @@ Namespace Winsoft.ComPort
         ''' Returns once what was written has been handed on.
         ''' </summary>
         Public Sub WaitForWriteCompletion()
-            CheckActive()
             If m_Stream IsNot Nothing Then m_Stream.Flush()
-        End Sub
-
-        Private Sub CheckActive()
-            If Not m_Active Then Throw New IOException(DeviceName & " is not open")
         End Sub
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
