@@ -1,8 +1,8 @@
 ' Stand-in for AxWBOCXLib.AxWbocx, the Windows-only ActiveX control (hosted through AxHost) with
 ' which SkinLoader skins the program's windows from a .uis skin file. There is no ActiveX under
 ' Mono, so this is a plain control holding the same state: the skin root folder, the loaded skin
-' file, the windows attached to the skin and the two display options. It draws no skin; windows
-' keep their ordinary look. Only the members SkinLoader calls are here.
+' file and the windows attached to the skin. It draws no skin, so windows keep their ordinary look
+' and the display options change nothing. Only the members SkinLoader calls are here.
 Imports System.ComponentModel
 Imports System.IO
 Imports System.Windows.Forms
@@ -16,10 +16,7 @@ Namespace AxWBOCXLib
         Private m_OcxState As AxHost.State
         Private m_RootPath As String = String.Empty
         Private m_UisFile As String = String.Empty
-        Private m_UisText As String = String.Empty
         Private m_Initialised As Boolean = False
-        Private m_UxThemeEmulation As Boolean = False
-        Private m_ForceSystemColours As Boolean = False
         Private ReadOnly m_Windows As New List(Of Integer)
 
         ''' <summary>
@@ -49,24 +46,21 @@ Namespace AxWBOCXLib
         End Sub
 
         ''' <summary>
-        ''' Reads the skin file (path relative to the root folder). Returns False when it cannot be
-        ''' read, leaving the previous skin loaded.
+        ''' Loads the skin file (path relative to the root folder). Returns False when there is no
+        ''' such file, leaving the previous skin loaded.
         ''' </summary>
         Public Function LoadUIS(ByVal path As String) As Boolean
             Dim fullPath As String = System.IO.Path.Combine(m_RootPath, path)
             If Not File.Exists(fullPath) Then Return False
-            m_UisText = File.ReadAllText(fullPath)
             m_UisFile = fullPath
             Return True
         End Function
 
         ''' <summary>
-        ''' Reads the current skin file again, so changes made to it on disk are taken up.
+        ''' Loads the current skin file again; False when it is gone.
         ''' </summary>
         Public Function ReloadUIS() As Boolean
-            If m_UisFile.Length = 0 OrElse Not File.Exists(m_UisFile) Then Return False
-            m_UisText = File.ReadAllText(m_UisFile)
-            Return True
+            Return File.Exists(m_UisFile)
         End Function
 
         ''' <summary>
@@ -85,11 +79,9 @@ Namespace AxWBOCXLib
         End Sub
 
         Public Sub UxThemeEmulation(ByVal enabled As Boolean)
-            m_UxThemeEmulation = enabled
         End Sub
 
         Public Sub ForceSystemColours(ByVal enabled As Boolean)
-            m_ForceSystemColours = enabled
         End Sub
 
         ''' <summary>
