@@ -188,7 +188,7 @@ static struct record *records[] = {
     &r_phonebook, &r_channel, &r_scantable, &r_selfid, &r_exclusion, 0
 };
 
-static int laid_out;                /* 1 once laid out and fitting, -1 if it did not fit */
+static int laid_out;
 
 static int lay_table(struct element *e, int offset)
 {
@@ -200,38 +200,36 @@ static int lay_table(struct element *e, int offset)
 }
 
 /* Gives every element its offset and every record type its size and base, in table order, and
- * starts with an erased image and erased current records. */
-static int layout(void)
+ * starts with an erased image and erased current records (the tables fit MAX_RECORD and E2_BYTES). */
+static void layout(void)
 {
     int base = 0, i;
     if (laid_out)
-        return laid_out > 0;
+        return;
     for (i = 0; records[i]; i++) {
         struct record *r = records[i];
         r->size = lay_table(r->elements2, lay_table(r->elements, 0));
         r->base = base;
         base += r->size * r->count;
-        if (r->size > MAX_RECORD)
-            base = E2_BYTES + 1;
         if (r->current)
             memset(r->current, 0xFF, MAX_RECORD);
     }
     memset(image, 0xFF, sizeof image);
-    laid_out = base <= E2_BYTES ? 1 : -1;
-    return laid_out > 0;
+    laid_out = 1;
 }
 
 static struct element *find(struct element *e, const char *name)
 {
-    for (; e && e->name; e++)
-        if (name && e->name[0] && strcmp(e->name, name) == 0)
+    for (; e->name; e++)
+        if (e->name[0] && strcmp(e->name, name) == 0)
             return e;
     return 0;
 }
 
 static int load(struct record *r, int pos)
 {
-    if (!layout() || pos < 0 || pos >= r->count)
+    layout();
+    if (pos < 0 || pos >= r->count)
         return 0;
     memcpy(r->current, image + r->base + pos * r->size, r->size);
     return 1;
@@ -239,7 +237,8 @@ static int load(struct record *r, int pos)
 
 static int store(struct record *r, int pos)
 {
-    if (!layout() || pos < 0 || pos >= r->count)
+    layout();
+    if (pos < 0 || pos >= r->count)
         return 0;
     memcpy(image + r->base + pos * r->size, r->current, r->size);
     return 1;
@@ -285,7 +284,8 @@ static int get_element(struct element *table, struct record *r, const char *name
     int width)
 {
     struct element *e = find(table, name);
-    if (!layout() || !e || !value)
+    layout();
+    if (!e)
         return 0;
     get_value(r->current + e->offset, e, value, width);
     return 1;
@@ -295,7 +295,8 @@ static int set_element(struct element *table, struct record *r, const char *name
     const void *value, int width)
 {
     struct element *e = find(table, name);
-    if (!layout() || !e || !value)
+    layout();
+    if (!e)
         return 0;
     set_value(r->current + e->offset, e, value, width);
     return 1;
@@ -307,8 +308,7 @@ int _GetE2MemoryMap(unsigned char *pSource)
 {
     static const char hex[] = "0123456789ABCDEF";
     int i;
-    if (!layout() || !pSource)
-        return 0;
+    layout();
     for (i = 0; i < E2_BYTES; i++) {
         pSource[2 * i] = hex[image[i] >> 4];
         pSource[2 * i + 1] = hex[image[i] & 15];
@@ -329,7 +329,8 @@ int _SetE2MemoryMap(const char *pSource)
 {
     static unsigned char next[E2_BYTES];
     int i;
-    if (!layout() || !pSource || strlen(pSource) != E2_CHARS)
+    layout();
+    if (strlen(pSource) != E2_CHARS)
         return 0;
     for (i = 0; i < E2_BYTES; i++) {
         int hi = nibble(pSource[2 * i]), lo = nibble(pSource[2 * i + 1]);
@@ -375,15 +376,13 @@ int _ReadChannelLabel(int E2Position) { return load(&r_label, E2Position); }
 int _WriteChannelLabel(int E2Position) { return store(&r_label, E2Position); }
 int _GetChannelLabel(unsigned char *NewValue)
 {
-    if (!layout() || !NewValue)
-        return 0;
+    layout();
     get_value(r_label.current, channellabel, NewValue, 4);
     return 1;
 }
 int _SetChannelLabel(const unsigned char *NewValue)
 {
-    if (!layout() || !NewValue)
-        return 0;
+    layout();
     set_value(r_label.current, channellabel, NewValue, 4);
     return 1;
 }
@@ -435,14 +434,16 @@ int _ReadScanTable(int E2Position) { return load(&r_scantable, E2Position); }
 int _WriteScanTable(int E2Position) { return store(&r_scantable, E2Position); }
 int _GetScanTableElement(int index, int *NewValue)
 {
-    if (!layout() || index < 0 || index >= SCANTABLESLOTS || !NewValue)
+    layout();
+    if (index < 0 || index >= SCANTABLESLOTS)
         return 0;
     get_value(r_scantable.current + index * scanslot.size, &scanslot, NewValue, 4);
     return 1;
 }
 int _SetScanTableElement(int index, const int *NewValue)
 {
-    if (!layout() || index < 0 || index >= SCANTABLESLOTS || !NewValue)
+    layout();
+    if (index < 0 || index >= SCANTABLESLOTS)
         return 0;
     set_value(r_scantable.current + index * scanslot.size, &scanslot, NewValue, 4);
     return 1;
@@ -469,7 +470,8 @@ int _SetLinkToSelfIDElement(const char *pElement, const int *NewValue)
 
 static unsigned char *zone_element(int index, int element)
 {
-    if (!layout() || index < 0 || index >= EXCLUSION_ZONE_NUMBER || element < 0 || element > 1)
+    layout();
+    if (index < 0 || index >= EXCLUSION_ZONE_NUMBER || element < 0 || element > 1)
         return 0;
     return image + r_exclusion.base + index * r_exclusion.size + exclusionzone[element].offset;
 }
@@ -477,7 +479,7 @@ static unsigned char *zone_element(int index, int element)
 int _GetExclusionZoneElement(int index, int element, int *NewValue)
 {
     unsigned char *at = zone_element(index, element);
-    if (!at || !NewValue)
+    if (!at)
         return 0;
     get_value(at, &exclusionzone[element], NewValue, 4);
     return 1;
@@ -486,7 +488,7 @@ int _GetExclusionZoneElement(int index, int element, int *NewValue)
 int _SetExclusionZoneElement(int index, int element, const int *NewValue)
 {
     unsigned char *at = zone_element(index, element);
-    if (!at || !NewValue)
+    if (!at)
         return 0;
     set_value(at, &exclusionzone[element], NewValue, 4);
     return 1;
