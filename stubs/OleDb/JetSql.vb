@@ -168,18 +168,16 @@ Namespace Global.System.Data.OleDb
             ' PARAMETERS name type [, name type] ; -- the declared names are parameters, bound in
             ' the order they are declared.
             Dim first As Integer = NextIndex(tokens, -1)
-            If first >= 0 AndAlso tokens(first).Is_("PARAMETERS") Then
+            If tokens(first).Is_("PARAMETERS") Then
                 Dim i As Integer = first + 1
                 Dim expectName As Boolean = True
                 While i < tokens.Count AndAlso Not tokens(i).IsSym(";")
                     Dim t As JetToken = tokens(i)
-                    If t.Kind <> JetTokenKind.Space Then
-                        If expectName AndAlso t.IsName Then
-                            declared.Add(t.Name)
-                            expectName = False
-                        ElseIf t.IsSym(",") Then
-                            expectName = True
-                        End If
+                    If expectName AndAlso t.IsName Then
+                        declared.Add(t.Name)
+                        expectName = False
+                    ElseIf t.IsSym(",") Then
+                        expectName = True
                     End If
                     i += 1
                 End While
@@ -193,15 +191,11 @@ Namespace Global.System.Data.OleDb
             While tokens.Count > 0 AndAlso tokens(0).Kind = JetTokenKind.Space
                 tokens.RemoveAt(0)
             End While
-            If tokens.Count = 0 Then Throw New OleDbException("Invalid SQL statement; expected 'DELETE', 'INSERT', 'PROCEDURE', 'SELECT', or 'UPDATE'.")
 
             stmt.Verb = tokens(0).Text.ToUpperInvariant()
             If stmt.Verb = "CREATE" OrElse stmt.Verb = "ALTER" Then
-                Dim second As Integer = NextIndex(tokens, 0)
-                If second >= 0 AndAlso tokens(second).Is_("TABLE") Then
-                    stmt.Ddl = tokens
-                    Return stmt
-                End If
+                stmt.Ddl = tokens
+                Return stmt
             End If
 
             If stmt.Verb = "INSERT" Then
