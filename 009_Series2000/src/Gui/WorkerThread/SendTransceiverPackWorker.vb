@@ -304,28 +304,10 @@ Namespace Gui.WorkerThread
                 ' The radio numbers scan tables from 0 and the database from 1.
                 DllDeclarations.SetTxcvrSettingsMember("ScanTable", CInt(txcvrsettings.ScanTable - 1))
 
-                ' The values the receive path maps back onto these members.
-                Dim SSLMute As Integer = 0
-                Select Case txcvrsettings.SSLMute
-                    Case TransceiverSettings.SSLMuteEnum.Low
-                        SSLMute = 0
-                    Case TransceiverSettings.SSLMuteEnum.Medium
-                        SSLMute = 1
-                    Case TransceiverSettings.SSLMuteEnum.High
-                        SSLMute = 2
-                End Select
-                DllDeclarations.SetTxcvrSettingsMember("SSLMute", SSLMute)
-
-                Dim AudioMute As Integer = 0
-                Select Case txcvrsettings.AudioMute
-                    Case TransceiverSettings.AudioMuteEnum.Low
-                        AudioMute = 0
-                    Case TransceiverSettings.AudioMuteEnum.Medium
-                        AudioMute = 1
-                    Case TransceiverSettings.AudioMuteEnum.High
-                        AudioMute = 2
-                End Select
-                DllDeclarations.SetTxcvrSettingsMember("AudioMute", AudioMute)
+                ' SSL and audio mute are sent as their members' values (0 to 2), which the receive
+                ' path maps back; the mute state's order differs from its enum.
+                DllDeclarations.SetTxcvrSettingsMember("SSLMute", CInt(txcvrsettings.SSLMute))
+                DllDeclarations.SetTxcvrSettingsMember("AudioMute", CInt(txcvrsettings.AudioMute))
 
                 Dim MuteState As Integer = 0
                 Select Case txcvrsettings.MuteState
