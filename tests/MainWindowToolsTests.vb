@@ -244,14 +244,31 @@ Public Class MainWindowToolsTests
                          Next
                          Return IO.File.ReadAllLines(log)
                      End Function
-        Dim form As NativeMainWin = ShowMainWin(ProgramDir, String.Empty)
+        Dim list As String = IO.Path.Combine(dir, "clients.brt")
+        IO.File.Copy(DefaultList, list)
+        Dim form As NativeMainWin = ShowMainWin(ProgramDir, list)
+        ' F1 sent through the X server to the window (Mono makes a help request of the key itself),
+        ' handled in a running message loop.
+        Dim pressF1 = Sub()
+                          Dim running As New ApplicationContext
+                          Dim wait As New Timer With {.Interval = 1000}
+                          AddHandler wait.Tick, Sub() running.ExitThread()
+                          wait.Start()
+                          Process.Start("xdotool", "key --window " & form.Handle.ToInt64() & " F1")
+                          Application.Run(running)
+                          wait.Stop()
+                      End Sub
         Try
             Item(form, "MenuItemHelpHelp").PerformClick()
             Assert.Equal({page}, opened(1))
-            GetType(NativeMainWin).GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, New Object() {New Message(), Keys.F1})
+            ' One request for one F1, with the window itself focused and with a pack row's grid.
+            pressF1()
             Assert.Equal({page, page}, opened(2))
+            Pick(form, "DataGridTransceiver", "Default")
+            pressF1()
+            Assert.Equal({page, page, page}, opened(3))
             Item(form, "HelpPDFToolStripMenuItem").PerformClick()
-            Assert.Equal({page, page, manual}, opened(3))
+            Assert.Equal({page, page, page, manual}, opened(4))
 
             Dim title As String = Nothing
             WhenShown(Function(f) TypeOf f Is About,

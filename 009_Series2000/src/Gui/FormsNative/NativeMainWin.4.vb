@@ -532,14 +532,15 @@ Partial Public Class NativeMainWin
     End Sub
 
     ''' <summary>
-    ''' F1 raises HelpRequested. Windows makes the help request from the F1 key itself; Mono's
-    ''' forms do not, so the key is taken here. So are the shortcut keys of the menu bar's drop-downs:
+    ''' F1 raises HelpRequested. Mono makes its own help request of the key, but only on the focused
+    ''' window, and a control hands it to no parent: so the key is taken here, and raises the request
+    ''' only where the form itself has no focus. So are the shortcut keys of the menu bar's drop-downs:
     ''' Windows runs them from the form's keys, Mono knows no item of a strip filled before its
     ''' ShortcutKeys were set, nor whose form a context strip given to a menu button belongs to.
     ''' </summary>
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
         If keyData = Keys.F1 Then
-            OnHelpRequested(New HelpEventArgs(Control.MousePosition))
+            If Not Me.Focused Then OnHelpRequested(New HelpEventArgs(Control.MousePosition))
             Return True
         End If
         For Each menu As ToolStripDropDownItem In MainMenu.Items.OfType(Of ToolStripDropDownItem)()
