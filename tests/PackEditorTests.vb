@@ -298,13 +298,14 @@ Public Class PackEditorTests
         Assert.Equal(7000000, t.ExclusionZoneEntries(0).High)
     End Sub
 
-    ' Settings and locks: antenna type, mute state and a lock group's Select All are saved on OK;
-    ' changes closed without OK (as Cancel closes) leave the stored values.
+    ' Settings and locks: antenna type, mute state and a lock group's Select All are saved on OK,
+    ' which closes the editor with the Settings tab shown (a new pack's default table is 0, no
+    ' table's number); changes closed without OK (as Cancel closes) leave the stored values.
     <Fact>
     Public Sub SettingsAndLockGroupSavedOnOKOnly()
         Dim conn As String = NewPack()
         For Each ok As Boolean In New Boolean() {True, False}
-            Dim form As TransceiverConfiguration = OpenEditor(conn)
+            Dim form As TransceiverConfiguration = OpenEditor(conn, "TabPageSettings2")
             Find(Of ComboBox)(form, "cboAntennaType").SelectedIndex = If(ok, 6, 0)
             Find(Of RadioButton)(form, If(ok, "radMuteStateSelcallMute", "radMuteStateNone")).Checked = True
             Dim group As GroupBox = Find(Of GroupBox)(form, "GroupBoxProtectedScanTableMenuLocks")
@@ -314,6 +315,7 @@ Public Class PackEditorTests
             group.ContextMenu.MenuItems(If(ok, 0, 1)).PerformClick()
             Assert.Equal(ok, Find(Of CheckBox)(form, "chkScanTableLockScanTable8").Checked)
             If ok Then Click(form, "btnOK") Else form.Close()
+            Assert.True(form.IsDisposed)
             Dim t As TransceiverInfo = Reload(conn)
             t.GetTransceiverSettings()
             t.GetMenuLockSettings()

@@ -242,10 +242,12 @@ Namespace Gui.FormsNative
                 cboDefaultScanTable.DisplayMember = "ScanTableLabel"
                 cboDefaultScanTable.ValueMember = "ScanTableNumber"
                 ' This is a two-way binding, so choosing a table in the list writes its
-                ' ScanTableNumber back into ScanTable on settings entry 0. A stored ScanTable that
-                ' matches no ScanTableNumber leaves no table selected. Adding a second binding to
+                ' ScanTableNumber back into ScanTable on settings entry 0. It is written as the pick
+                ' is made (as .NET writes back only a changed value), so an empty box never fails
+                ' validation and the form can close. A stored ScanTable that matches no
+                ' ScanTableNumber leaves no table selected. Adding a second binding to
                 ' SelectedValue throws, so this method must run only once per form.
-                cboDefaultScanTable.DataBindings.Add("SelectedValue", m_Transceiver.TransceiverSettings(0), "ScanTable")
+                cboDefaultScanTable.DataBindings.Add("SelectedValue", m_Transceiver.TransceiverSettings(0), "ScanTable", True, DataSourceUpdateMode.OnPropertyChanged)
 
                 TrkBrScanRate.Minimum = 0
                 ' Seven positions, from 200ms at 0 to 5000ms at 6. The positions are evenly
