@@ -247,6 +247,35 @@ Public Class AleConfigJobsTests
         End Sub)
     End Sub
 
+    ' Keys typed into a dialog's box as a user types them: the box takes the focus, the keys go
+    ' through the X server (xdotool) and the dialog's messages are handled.
+    Private Shared Sub TypeKeys(ByVal f As Form, ByVal box As Control, ByVal keys As String)
+        f.ActiveControl = box
+        Process.Start("xdotool", "key --window " & f.Handle.ToInt64() & " " & keys).WaitForExit()
+        Dim until As Date = Date.Now.AddMilliseconds(300)
+        While Date.Now < until
+            Application.DoEvents()
+        End While
+    End Sub
+
+    ' A padding typed into the Network dialog is saved, on Add and on Edit (moved on with Tab).
+    <Fact>
+    Public Sub NetworkPaddingTypedIsSaved()
+        Run(Sub(form As Form)
+            Tab(form, "TabNetwork")
+            WhenShown("FormNetwork", Sub(f)
+                TypeKeys(f, Find(Of NumericUpDown)(f, "numPadding"), "End 3")
+                FillNetwork(f, "NETA", "BASESTATION", "FIELDBASE")
+            End Sub)
+            Press(form, "btnAddNetwork")
+            Assert.Equal(3, Network("NETA").NetworkSlotPad)
+            WhenShown("FormNetwork", Sub(f) TypeKeys(f, Find(Of NumericUpDown)(f, "numPadding"), "ctrl+a 4 Tab"))
+            Pick(form, "dgNetwork", "NETA")
+            Press(form, "btnEditNetwork")
+            Assert.Equal(4, Network("NETA").NetworkSlotPad)
+        End Sub)
+    End Sub
+
     ' Presets edited together close on OK although their channels differ (the channel combo stays
     ' empty); each keeps its channel.
     <Fact>

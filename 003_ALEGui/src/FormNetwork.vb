@@ -716,7 +716,10 @@ Public Class FormNetwork
             If TypeOf numPadding.Controls(i_val) Is TextBox Then
 
                 ' This restores the text of the inner edit box, which DeactivatePadding blanked to
-                ' show that the value is not shared.
+                ' show that the value is not shared. It is blanked first: Mono's box takes the first
+                ' change of its text after its EndInit as its own, so a number then typed would not
+                ' become its Value.
+                numPadding.Controls(i_val).Text = String.Empty
                 numPadding.Controls(i_val).Text = CType(numPadding.Value, String)
 
             End If
