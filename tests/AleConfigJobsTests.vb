@@ -221,7 +221,7 @@ Public Class AleConfigJobsTests
             Press(form, "btnAddNetwork")
             Assert.Equal({"Duplicate Address FIELDBASE found in Network slots 1 and 2", "Must have a self address in the Network"}, m_Messages.Single().Split({" - ", vbCrLf}, StringSplitOptions.RemoveEmptyEntries))
 
-            WhenShown("FormNetwork", Sub(f) Find(Of NumericUpDown)(f, "numPadding").Value = 3)
+            WhenShown("FormNetwork", Sub(f) TypeKeys(f, Find(Of NumericUpDown)(f, "numPadding"), "ctrl+a 3"))
             Pick(form, "dgNetwork", "NETA", "NETB")
             Press(form, "btnEditNetwork")
             Assert.All({Network("NETA"), Network("NETB")}, Sub(n) Assert.Equal({3, 2}, {n.NetworkSlotPad, n.Assignments.Count}))
