@@ -716,9 +716,9 @@ Public Class FormNetwork
             If TypeOf numPadding.Controls(i_val) Is TextBox Then
 
                 ' This restores the text of the inner edit box, which DeactivatePadding blanked to
-                ' show that the value is not shared. It is blanked first: Mono's box takes the first
-                ' change of its text after its EndInit as its own, so a number then typed would not
-                ' become its Value.
+                ' show that the value is not shared. It is blanked first: once Mono's box has written
+                ' its own text unchanged (as at its EndInit, or on losing the focus), it takes the
+                ' next change of its text as its own, so a number then typed would not become its Value.
                 numPadding.Controls(i_val).Text = String.Empty
                 numPadding.Controls(i_val).Text = CType(numPadding.Value, String)
 
