@@ -139,7 +139,7 @@ Public Class AleConfigJobsTests
     End Sub
 
     ' FormAddress refuses a blank alias, a character outside the set and an alias in use; two
-    ' addresses are edited at once; one is deleted.
+    ' addresses are edited at once; a tune time typed with one key is saved; one is deleted.
     <Fact>
     Public Sub AddressesAreAddedMultiEditedAndDeleted()
         Run(Sub(form As Form)
@@ -160,10 +160,15 @@ Public Class AleConfigJobsTests
             Press(form, "btnEditAddress")
             Assert.Equal({7000, 7000, 0}, Addresses().Select(Function(a) CInt(a.WaitForReplyTime)).OrderBy(Function(t) -t).ToArray())
 
+            WhenShown("FormAddress", Sub(f) TypeKeys(f, Find(Of NumericUpDown)(f, "numTuneTime"), "ctrl+a 7"))
+            Pick(form, "dgAddress", "FIELDBASE")
+            Press(form, "btnEditAddress")
+            Assert.Equal(7, CInt(Address("FIELDBASE").TuneTime))
+
             Pick(form, "dgAddress", "ALPHA")
             Press(form, "btnDeleteAddress")
             Assert.Equal(2, Addresses().Count)
-            Assert.Equal(4, m_Changes)
+            Assert.Equal(5, m_Changes)
         End Sub)
     End Sub
 
@@ -357,17 +362,25 @@ Public Class AleConfigJobsTests
         End Sub)
     End Sub
 
-    ' System settings are saved as their tab is left, sounding settings on OK, which also writes
-    ' the grids' column widths to ALEConfig.ini.
+    ' System settings are saved as their tab is left (numbers typed with one key, in a new box and
+    ' in one left before), sounding settings on OK, which also writes the grids' column widths to
+    ' ALEConfig.ini.
     <Fact>
     Public Sub SettingsAreSavedOnLeavingTheTabAndOnOK()
         Run(Sub(form As Form)
             Tab(form, "TabSystemSettings")
             form.ActiveControl = Find(Of ComboBox)(form, "cboScanRate")
             Choose(form, "cboScanRate", 1)
+            Dim limit As NumericUpDown = Find(Of NumericUpDown)(form, "numCallRetryLimit")
+            TypeKeys(form, limit, "ctrl+a 5")
+            TypeKeys(form, Find(Of NumericUpDown)(form, "numRetriesPerScanField"), "ctrl+a 3")
+            TypeKeys(form, limit, "ctrl+a 7")
+            form.ActiveControl = Find(Of ComboBox)(form, "cboScanRate")
             Tab(form, "TabAddress")
             form.ActiveControl = Find(Of DataGrid)(form, "dgAddress")
-            Assert.Equal(AL.SystemSettings.AleScanRateEnum._5_ScansPerSecond, AL.SystemSettings.GetSystemSettings(m_ID, m_Conn).ScanRate)
+            Dim settings As AL.SystemSettings = AL.SystemSettings.GetSystemSettings(m_ID, m_Conn)
+            Assert.Equal(AL.SystemSettings.AleScanRateEnum._5_ScansPerSecond, settings.ScanRate)
+            Assert.Equal({3, 7}, {CInt(settings.RetriesPerScanField), CInt(settings.CallRetryLimit)})
 
             Choose(form, "cboSoundingControl", 0)
             Press(form, "btnOK")

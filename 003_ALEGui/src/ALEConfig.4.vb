@@ -242,6 +242,22 @@ Partial Public Class ALEConfig
         m_SystemSettings.ActivityTimeout = numActivityTimeout.Value
     End Sub
 
+    Private Sub SystemSettingsNumber_Enter(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Handles numActivityTimeout.Enter, numRetriesPerScanField.Enter, numCallRetryLimit.Enter, numListenTime.Enter, _
+    numScanningCallLength.Enter, numBERThreshold.Enter, numSinadThreshold.Enter
+        ' The text of the box's inner edit box is blanked and restored: once Mono's box has written
+        ' its own text unchanged (as at its EndInit, or on losing the focus), it takes the next
+        ' change of its text as its own, so a number then typed would not become its Value.
+        Dim box As NumericUpDown = CType(sender, NumericUpDown)
+        Dim i_val As Integer
+        For i_val = 0 To box.Controls.Count - 1
+            If TypeOf box.Controls(i_val) Is TextBox Then
+                box.Controls(i_val).Text = String.Empty
+                box.Controls(i_val).Text = CType(box.Value, String)
+            End If
+        Next
+    End Sub
+
     Private Sub numRetriesPerScanField_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) _
     Handles numRetriesPerScanField.Validating
         If Not m_finishLoading Then Return

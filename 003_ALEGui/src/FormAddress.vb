@@ -510,9 +510,13 @@ Transition2:
         If Not m_TuneTime_FieldActive Then
             numTuneTime.Value = m_Address.TuneTime
         End If
-        ' Restores the text that DeactivateTuneTime blanked in the inner TextBox.
+        ' Restores the text that DeactivateTuneTime blanked in the inner TextBox. It is blanked first:
+        ' once Mono's box has written its own text unchanged (as at its EndInit, or on losing the
+        ' focus), it takes the next change of its text as its own, so a number then typed would
+        ' not become its Value.
         For x As Integer = 0 To numTuneTime.Controls.Count - 1
             If TypeOf numTuneTime.Controls(x) Is System.Windows.Forms.TextBox Then
+                numTuneTime.Controls(x).Text = System.String.Empty
                 numTuneTime.Controls(x).Text = numTuneTime.Value
             End If
         Next
@@ -539,6 +543,7 @@ Transition2:
         End If
         For x As Integer = 0 To numWaitForReplyTime.Controls.Count - 1
             If TypeOf numWaitForReplyTime.Controls(x) Is System.Windows.Forms.TextBox Then
+                numWaitForReplyTime.Controls(x).Text = System.String.Empty
                 numWaitForReplyTime.Controls(x).Text = numWaitForReplyTime.Value
             End If
         Next
