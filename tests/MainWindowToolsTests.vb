@@ -248,9 +248,11 @@ Public Class MainWindowToolsTests
         IO.File.Copy(DefaultList, list)
         Dim form As NativeMainWin = ShowMainWin(ProgramDir, list)
         ' F1 sent through the X server to the window (Mono makes a help request of the key itself),
-        ' handled in a running message loop.
+        ' handled in a running message loop for a second. The window is the loop's main form, so its
+        ' end goes to the window's queue, which is this thread's; with none, Mono sends it to the
+        ' thread that first started Windows Forms in the process, and the loop would never end.
         Dim pressF1 = Sub()
-                          Dim running As New ApplicationContext
+                          Dim running As New ApplicationContext(form)
                           Dim wait As New Timer With {.Interval = 1000}
                           AddHandler wait.Tick, Sub() running.ExitThread()
                           wait.Start()
