@@ -75,11 +75,6 @@ Public Class PackEditorTests
         button.PerformClick()
     End Sub
 
-    Private Shared Sub Type(ByVal form As Control, ByVal name As String, ByVal value As Object)
-        Dim box As Control = Find(Of Control)(form, name)
-        If TypeOf box Is NumericUpDown Then CType(box, NumericUpDown).Value = CDec(value) Else box.Text = CStr(value)
-    End Sub
-
     Private Shared Function Reload(ByVal conn As String) As TransceiverInfo
         Dim transceivers As New TransceiverInfoCollection(conn)
         transceivers.GetAllTransceivers()

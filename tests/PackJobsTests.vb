@@ -44,10 +44,6 @@ Public Class PackJobsTests
         Return texts
     End Function
 
-    Private Shared Sub Type(ByVal f As Form, ByVal name As String, ByVal text As String)
-        f.Controls.Find(name, True)(0).Text = text
-    End Sub
-
     <Fact>
     Public Sub AddPackCopiesTheTemplateAndWritesTheFormOverIt()
         Dim list As String = NewList("Alpha")

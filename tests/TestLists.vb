@@ -116,6 +116,12 @@ Public Module TestLists
         Find(Of Button)(parent, name).PerformClick()
     End Sub
 
+    ' Types into the named box (a number box takes the value).
+    Public Sub Type(ByVal form As Control, ByVal name As String, ByVal value As Object)
+        Dim box As Control = Find(Of Control)(form, name)
+        If TypeOf box Is NumericUpDown Then CType(box, NumericUpDown).Value = CDec(value) Else box.Text = CStr(value)
+    End Sub
+
     Public Function Grid(ByVal form As Form) As DataGrid
         Return Find(Of DataGrid)(form, "DataGridTransceiver")
     End Function
