@@ -256,7 +256,18 @@ Public Class AleConfigJobsTests
     ' through the X server (xdotool) and the dialog's messages are handled.
     Private Shared Sub TypeKeys(ByVal f As Form, ByVal box As Control, ByVal keys As String)
         f.ActiveControl = box
-        Process.Start("xdotool", "key --window " & f.Handle.ToInt64() & " " & keys).WaitForExit()
+        Xdotool("key --window " & f.Handle.ToInt64() & " " & keys)
+    End Sub
+
+    ' Clicks a number box's up arrow through the X server; the focus is left where it is.
+    Private Shared Sub ClickUp(ByVal box As Control, ByVal times As Integer)
+        Dim arrow As Drawing.Point = box.PointToScreen(New Drawing.Point(box.Width - 6, box.Height \ 4))
+        Xdotool("mousemove " & arrow.X & " " & arrow.Y & " click --repeat " & times & " --delay 150 1")
+    End Sub
+
+    ' Runs one xdotool command, then handles the dialog's messages for 300 ms.
+    Private Shared Sub Xdotool(ByVal command As String)
+        Process.Start("xdotool", command).WaitForExit()
         Dim until As Date = Date.Now.AddMilliseconds(300)
         While Date.Now < until
             Application.DoEvents()
@@ -363,8 +374,10 @@ Public Class AleConfigJobsTests
     End Sub
 
     ' System settings are saved as their tab is left (numbers typed with one key, in a new box and
-    ' in one left before), sounding settings on OK, which also writes the grids' column widths to
-    ' ALEConfig.ini.
+    ' in one left before, and raised with the arrows while the focus is in another box or
+    ' elsewhere), sounding settings on OK (the Tx Sound Length raised with its arrows), which also
+    ' writes the grids' column widths to ALEConfig.ini. Before a tab or OK is pressed, the focus
+    ' moves as a click moves it.
     <Fact>
     Public Sub SettingsAreSavedOnLeavingTheTabAndOnOK()
         Run(Sub(form As Form)
@@ -375,16 +388,24 @@ Public Class AleConfigJobsTests
             TypeKeys(form, limit, "ctrl+a 5")
             TypeKeys(form, Find(Of NumericUpDown)(form, "numRetriesPerScanField"), "ctrl+a 3")
             TypeKeys(form, limit, "ctrl+a 7")
+            ClickUp(Find(Of NumericUpDown)(form, "numRetriesPerScanField"), 1)
             form.ActiveControl = Find(Of ComboBox)(form, "cboScanRate")
+            ClickUp(limit, 2)
+            form.ActiveControl = Find(Of TabControl)(form, "TabControl1")
             Tab(form, "TabAddress")
             form.ActiveControl = Find(Of DataGrid)(form, "dgAddress")
             Dim settings As AL.SystemSettings = AL.SystemSettings.GetSystemSettings(m_ID, m_Conn)
             Assert.Equal(AL.SystemSettings.AleScanRateEnum._5_ScansPerSecond, settings.ScanRate)
-            Assert.Equal({3, 7}, {CInt(settings.RetriesPerScanField), CInt(settings.CallRetryLimit)})
+            Assert.Equal({4, 9}, {CInt(settings.RetriesPerScanField), CInt(settings.CallRetryLimit)})
 
             Choose(form, "cboSoundingControl", 0)
+            Tab(form, "TabSoundingSettings")
+            Find(Of RadioButton)(form, "radTxSoundLengthSelectLength").Checked = True
+            ClickUp(Find(Of NumericUpDown)(form, "numTxSoundLength"), 3)
+            form.ActiveControl = Find(Of Button)(form, "btnOK")
             Press(form, "btnOK")
             Assert.Equal(AL.SoundingSettings.SoundingControlEnum.Disable, AL.SoundingSettings.GetSoundingSettings(m_ID, m_Conn).SoundingControl)
+            Assert.Equal(8, CInt(AL.SoundingSettings.GetSoundingSettings(m_ID, m_Conn).TxSoundLength))
             Assert.Contains("[dgAddress]", IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, "ALEConfig.ini")))
             Assert.True(m_Changes > 0)
         End Sub)

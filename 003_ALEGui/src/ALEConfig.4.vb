@@ -258,6 +258,20 @@ Partial Public Class ALEConfig
         Next
     End Sub
 
+    Private Sub SettingsNumber_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Handles numActivityTimeout.ValueChanged, numRetriesPerScanField.ValueChanged, numCallRetryLimit.ValueChanged, _
+    numListenTime.ValueChanged, numScanningCallLength.ValueChanged, numBERThreshold.ValueChanged, _
+    numSinadThreshold.ValueChanged, numTxSoundLength.ValueChanged
+        If Not m_finishLoading Then Return
+
+        ' A click on the arrows of Mono's box does not give it the focus, as it does on Windows, so
+        ' the box would never be validated. The focus is brought to it, so its Validating saves it.
+        ' A box that holds the focus or is the active control (typed, arrow keys, or being validated
+        ' as the focus leaves it) is left as it is.
+        Dim box As NumericUpDown = CType(sender, NumericUpDown)
+        If Not box.ContainsFocus AndAlso Me.ActiveControl IsNot box Then box.Focus()
+    End Sub
+
     Private Sub numRetriesPerScanField_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) _
     Handles numRetriesPerScanField.Validating
         If Not m_finishLoading Then Return
