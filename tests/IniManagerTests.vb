@@ -35,6 +35,14 @@ Public Class IniManagerTests
         Assert.Equal(40, width)
         Assert.True(reread.GetValue("DatagridChannel", "Frequency", width))
         Assert.Equal(110, width)
+
+        ' A hand-edited file whose last line has no line break: the new key gets its own line.
+        ini = New Tools.IniManager(NewIni("[dgAddress]" & vbCrLf & "Name = 120"))
+        ini.SetValue("dgAddress", "Address", 80)
+        Assert.True(ini.GetValue("dgAddress", "Name", width))
+        Assert.Equal(120, width)
+        Assert.True(ini.GetValue("dgAddress", "Address", width))
+        Assert.Equal(80, width)
     End Sub
 
     <Fact>

@@ -209,6 +209,11 @@ namespace Tools
                 }
                 else
                 {
+                    if (startMemberIndex == IniData.Length && !IniData.EndsWith(LINESEPARATOR, StringComparison.Ordinal))
+                    {
+                        IniData += LINESEPARATOR;
+                        startMemberIndex = IniData.Length;
+                    }
                     NewMember(Member, startMemberIndex, Value);
                 }
             }
