@@ -363,9 +363,9 @@ namespace DormeRix
 			Notify             = (0x10),
 			CreateLink         = (0x20),
 
-			Read = (0x200019),
-			Write = (0x200006),
-			All = (0x20003f)
+			Read = (0x20019),
+			Write = (0x20006),
+			All = (0xF003f)
 		}
 
 		[DllImport("Winmm.dll", CharSet=CharSet.Auto)]
