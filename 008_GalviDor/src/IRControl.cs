@@ -826,9 +826,16 @@ namespace GalviDor
 						break;
 					}
 				}
-				FileBuffer[nTmp + 1] = (byte)(((nTmp + 3) >> 8) & 0xFF);
-				FileBuffer[nTmp + 2] = (byte)((nTmp + 3) & 0xFF);
-				int nRecv = dvcConn.m_IRSocket.Send(FileBuffer, 0, nTmp + 3, SocketFlags.None);
+				// Only text and byte sequences carry a length; one and four byte values follow the id
+				int nHdrLen = nTmp + 1;
+				if((eDataType == DataEncode.UnicodeText) || (eDataType == DataEncode.ByteSequence))
+				{
+					Array.Copy(FileBuffer, 1, FileBuffer, 3, nTmp);
+					FileBuffer[1] = (byte)(((nTmp + 3) >> 8) & 0xFF);
+					FileBuffer[2] = (byte)((nTmp + 3) & 0xFF);
+					nHdrLen = nTmp + 3;
+				}
+				int nRecv = dvcConn.m_IRSocket.Send(FileBuffer, 0, nHdrLen, SocketFlags.None);
 				nRecv = dvcConn.m_IRSocket.Receive(Response);
 				if((Response[0] == 0xA0) || (Response[0] == 0x90))
 				{
@@ -848,7 +855,9 @@ namespace GalviDor
 					IRErrorInfoArgs args = new IRErrorInfoArgs("Socket exception:" + SockExcept.Message);
 					m_evCommError(this, args);
 				}
+				dvcConn.m_IRSocket.Close();
 				m_htActiveConnections.Remove(nDeviceID);
+				m_SocketMutex.ReleaseMutex();
 				b = false;
 			}
 			catch(Exception exc)
@@ -1092,7 +1101,8 @@ namespace GalviDor
 					+ "\tStart body download");
 				byte[] outData = new  byte[4160];
 				int nReadSz = fsFile.Read(outData, 0, nPacketAval);
-				while(nReadSz > 0)
+				int nPrevSz = nPacketAval;
+				while(nReadSz > 0 || nPrevSz == nPacketAval)
 				{
 					sendCnt = 0;
 					if(nReadSz < nPacketAval)
@@ -1182,6 +1192,7 @@ namespace GalviDor
 							return b;
 						}
 					}
+					nPrevSz = nReadSz;
 					try
 					{
 						nReadSz = fsFile.Read(outData, 0, nPacketAval);
@@ -1236,7 +1247,7 @@ namespace GalviDor
 				{
 					fsFile.Close();
 				}
-				if(bConnected)
+				if(bConnected && m_htActiveConnections.ContainsKey(nDeviceID))
 				{
 					DisconnectDevice(nDeviceID);
 				}
@@ -1334,7 +1345,7 @@ namespace GalviDor
 					m_thdIrDAClientThread.Abort();
 					for(int j = 0; j < 50; j++)
 					{
-						while(m_thdIrDAClientThread.ThreadState != System.Threading.ThreadState.Stopped)
+						if((m_thdIrDAClientThread.ThreadState & (System.Threading.ThreadState.Stopped | System.Threading.ThreadState.Aborted)) == 0)
 						{
 							Thread.Sleep(100);
 						}
@@ -1525,7 +1536,7 @@ namespace GalviDor
 			}
 			finally
 			{
-				if(bConnected)
+				if(bConnected && m_htActiveConnections.ContainsKey(nDeviceID))
 				{
 					DisconnectDevice(nDeviceID);
 				}
@@ -1900,7 +1911,7 @@ namespace GalviDor
 										// Send the first header with total length
 										Msg[0] = 0x90;
 										Msg[1] = 0x00;
-										Msg[2] = 0x06;
+										Msg[2] = 0x08;
 										long lFileLen = fsFile.Length;
 										Msg[3] = 0xC3;
 										Msg[4] = (byte)((lFileLen >> 24) & 0xFF);
@@ -1940,6 +1951,13 @@ namespace GalviDor
 											Msg, 6, nCurrPos);
 										nBytesSend = (nCurrPos + 6);
 									}
+								}
+								else if(nRet < 0)
+								{
+									Msg[0] = (byte)(0 - nRet);
+									Msg[1] = 0x00;
+									Msg[2] = 0x03;
+									nBytesSend = 3;
 								}
 							}
 							else if((ActualBuffer[0] == 0x81) || 
