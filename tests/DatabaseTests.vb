@@ -1,7 +1,7 @@
 Imports Xunit
 Imports BLL.Transceiver
 
-' The client-list database (010_DAL, 011_BLL, 002_DatabaseCreation) on the Jet stand-in, driven
+' The client-list database (DAL, BLL, DatabaseCreation) on the Jet stand-in, driven
 ' the way the program's workers drive it.
 Public Class DatabaseTests
 

@@ -1,4 +1,4 @@
-' Stand-in for CSLA 1.x, written from its callers in 003_ALEGui and 005_ALELibrary.
+' Stand-in for CSLA 1.x, written from its callers in ALEGui and ALELibrary.
 ' The validation rules an object currently breaks: a business object is valid while none is broken.
 
 <Serializable()> _

@@ -1,4 +1,4 @@
-' Stand-in for CSLA 1.x, written from its callers in 003_ALEGui and 005_ALELibrary.
+' Stand-in for CSLA 1.x, written from its callers in ALEGui and ALELibrary.
 ' Base of an editable business object: its state (new, dirty, deleted, child), its broken rules,
 ' n-level undo and Save through the DataPortal.
 

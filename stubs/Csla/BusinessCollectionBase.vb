@@ -1,4 +1,4 @@
-' Stand-in for CSLA 1.x, written from its callers in 003_ALEGui and 005_ALELibrary.
+' Stand-in for CSLA 1.x, written from its callers in ALEGui and ALELibrary.
 ' Base of a collection of business objects (or, for the read-only lists, of plain values added
 ' through InnerList). A child removed through List is marked deleted and kept in deletedList
 ' until the collection's save writes the delete. Bound grids learn of each added, removed or

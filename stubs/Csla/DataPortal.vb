@@ -1,4 +1,4 @@
-' Stand-in for CSLA 1.x, written from its callers in 003_ALEGui and 005_ALELibrary.
+' Stand-in for CSLA 1.x, written from its callers in ALEGui and ALELibrary.
 ' The data portal, in process: the business class is the class the Criteria class is nested in;
 ' the portal makes an instance of it (through its private constructor) and calls its
 ' DataPortal_Create, _Fetch, _Update or _Delete method.

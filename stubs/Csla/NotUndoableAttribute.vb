@@ -1,4 +1,4 @@
-' Stand-in for CSLA 1.x, written from its callers in 003_ALEGui and 005_ALELibrary.
+' Stand-in for CSLA 1.x, written from its callers in ALEGui and ALELibrary.
 ' Marks a field that BeginEdit/CancelEdit leave alone.
 
 <AttributeUsage(AttributeTargets.Field)> _

@@ -1,4 +1,4 @@
-' Stand-in for CSLA 1.x, written from its callers in 003_ALEGui and 005_ALELibrary.
+' Stand-in for CSLA 1.x, written from its callers in ALEGui and ALELibrary.
 ' n-level undo: BeginEdit takes a snapshot of an object's fields, CancelEdit puts the last one
 ' back and ApplyEdit drops it. Child objects and collections held in fields take their own
 ' snapshot at the same time, so an edit of a parent reaches everything it holds.

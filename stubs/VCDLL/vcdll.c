@@ -1,7 +1,7 @@
 /*
  * Stand-in for VCDLL.dll, the transceiver's native codec library between its E2 memory image and
  * element values. The real library cannot be had here; this one is written from its callers
- * (001_Comms/src/DllDeclarations.vb and the workers of 009_Series2000) and built by
+ * (Comms/src/DllDeclarations.vb and the workers of Series2000) and built by
  * stubs/VCDLL/VCDLL.targets into libVCDLL.so, which Mono loads for "VCDLL.dll".
  *
  * It keeps one image and one current record per record type. Read*(pos) copies record pos of the
@@ -17,7 +17,7 @@
  * reads back unsigned, so an erased one gives 255 or 65535; one of 4 bytes gives -1. Strings are
  * stored in a fixed number of bytes: setting copies up to the terminating zero and fills the rest
  * with zeros, getting copies all of them (an unused one starts with 0xFF).
- * Counts and sizes agree with 012_Shared/src/Constants.vb (SharedConstants.Constants).
+ * Counts and sizes agree with Shared/src/Constants.vb (SharedConstants.Constants).
  */
 #include <string.h>
 

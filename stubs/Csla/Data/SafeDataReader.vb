@@ -1,4 +1,4 @@
-' Stand-in for CSLA 1.x, written from its callers in 003_ALEGui and 005_ALELibrary.
+' Stand-in for CSLA 1.x, written from its callers in ALEGui and ALELibrary.
 ' A data reader whose getters give an empty value (empty string, 0, False, Guid.Empty) for a
 ' NULL column instead of throwing.
 
