@@ -301,8 +301,8 @@ Public Class SerialTransceiverTransport
             PercentComplete = 0 : PrevPercentComplete = -1
 
             For i = 0 To DataString.Length / 1000 - 1
-                Dim byte_011_Buffer As Byte() = StringToByteArray(Mid(DataString, i * 1000 + 1, 1000))
-                m_WinSoftSerial.Write(byte_011_Buffer, True)
+                Dim byteBuffer As Byte() = StringToByteArray(Mid(DataString, i * 1000 + 1, 1000))
+                m_WinSoftSerial.Write(byteBuffer, True)
                 PercentComplete = 100 * (i * 1000 + 1) / DataString.Length
                 If PrevPercentComplete <> PercentComplete Then
                     PrevPercentComplete = PercentComplete
@@ -310,8 +310,8 @@ Public Class SerialTransceiverTransport
                 End If
             Next
             If i * 1000 < DataString.Length Then
-                Dim byte_011_Buffer As Byte() = StringToByteArray(Mid(DataString, i * 1000 + 1, DataString.Length - i * 1000))
-                m_WinSoftSerial.Write(byte_011_Buffer, True)
+                Dim byteBuffer As Byte() = StringToByteArray(Mid(DataString, i * 1000 + 1, DataString.Length - i * 1000))
+                m_WinSoftSerial.Write(byteBuffer, True)
             End If
             RaiseEvent PercentCompleted(100)
 
@@ -582,8 +582,8 @@ Public Class SerialTransceiverTransport
             PercentComplete = -1
 
             For Index = 0 To SAWPayload.Length / 1000 - 1
-                Dim byte_011_Buffer As Byte() = StringToByteArray(Mid(SAWPayload, Index * 1000 + 1, 1000))
-                m_WinSoftSerial.Write(byte_011_Buffer, True)
+                Dim byteBuffer As Byte() = StringToByteArray(Mid(SAWPayload, Index * 1000 + 1, 1000))
+                m_WinSoftSerial.Write(byteBuffer, True)
                 UpToDatePercentComplete = 100 * (Index * 1000 + 1) / SAWPayload.Length
                 If UpToDatePercentComplete <> PercentComplete Then
                     PercentComplete = UpToDatePercentComplete
@@ -592,8 +592,8 @@ Public Class SerialTransceiverTransport
             Next Index
 
             If Index * 1000 < SAWPayload.Length Then
-                Dim byte_011_Buffer As Byte() = StringToByteArray(Mid(SAWPayload, Index * 1000 + 1, SAWPayload.Length - Index * 1000))
-                m_WinSoftSerial.Write(byte_011_Buffer, True)
+                Dim byteBuffer As Byte() = StringToByteArray(Mid(SAWPayload, Index * 1000 + 1, SAWPayload.Length - Index * 1000))
+                m_WinSoftSerial.Write(byteBuffer, True)
             End If
             RaiseEvent PercentCompleted(100)
 
