@@ -236,21 +236,30 @@ Public Class InfraredTransceiverTransport
 
         data = StVal
 
-        ' This pack uses a fixed path on drive C rather than the application data folder. The file
+        ' This pack is written to the local application data folder. The file
         ' is deleted once PushFile returns.
-        If File.Exists("c:\SetTTPack.dat") Then
-            File.Delete("c:\SetTTPack.dat")
+        Dim path As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData)
+        If path = String.Empty Then
+            path = "C:"
         End If
-        SetTTPack = File.Create("c:\SetTTPack.dat")
+        Dim fileName As String = String.Format("{0}\{1}", path, "SetTTPack.dat")
+        If File.Exists(fileName) Then
+            File.Delete(fileName)
+        End If
+        SetTTPack = File.Create(fileName)
         Bytes = StringToByteArray(data)
         SetTTPack.Write(Bytes, 0, Bytes.Length)
         SetTTPack.Flush()
         SetTTPack.Close()
 
-        ComDevice.GetInstance.IRControl.PushFile("c:\SetTTPack.dat")
+        Dim pushResult As Boolean = ComDevice.GetInstance.IRControl.PushFile(fileName)
 
-        If File.Exists("c:\SetTTPack.dat") Then
-            File.Delete("c:\SetTTPack.dat")
+        If File.Exists(fileName) Then
+            File.Delete(fileName)
+        End If
+
+        If Not pushResult Then
+            Throw New TransceiverNotFoundThroughIRException("Could Not Set Time")
         End If
 
     End Sub
@@ -263,21 +272,30 @@ Public Class InfraredTransceiverTransport
         Dim ErasePack As FileStream
         Dim Bytes() As Byte
 
-        If File.Exists("c:\ErasePack.dat") Then
-            File.Delete("c:\ErasePack.dat")
+        Dim path As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData)
+        If path = String.Empty Then
+            path = "C:"
+        End If
+        Dim fileName As String = String.Format("{0}\{1}", path, "ErasePack.dat")
+        If File.Exists(fileName) Then
+            File.Delete(fileName)
         End If
 
-        ErasePack = File.Create("c:\ErasePack.dat")
+        ErasePack = File.Create(fileName)
         ' The erase command is framed by a carriage return on both sides.
         Bytes = StringToByteArray(vbCr & "SERASEE2" & vbCr)
         ErasePack.Write(Bytes, 0, Bytes.Length)
         ErasePack.Flush()
         ErasePack.Close()
 
-        ComDevice.GetInstance.IRControl.PushFile("c:\ErasePack.dat")
+        Dim pushResult As Boolean = ComDevice.GetInstance.IRControl.PushFile(fileName)
 
-        If File.Exists("c:\ErasePack.dat") Then
-            File.Delete("c:\ErasePack.dat")
+        If File.Exists(fileName) Then
+            File.Delete(fileName)
+        End If
+
+        If Not pushResult Then
+            Throw New TransceiverNotFoundThroughIRException("Could Not Erase")
         End If
 
     End Sub
