@@ -70,18 +70,18 @@ Public Class TransceiverIRControl
 
     Private Sub m_IrControl_DeviceDetected(ByVal sender As Object, ByVal e As GalviDor.DeviceInfoArgs) Handles m_IrControl.DeviceDetected
         ' Only the first matching device is adopted, and later devices are ignored until that one
-        ' disconnects. The ID is stored after the event is raised, so a handler that reads
-        ' DeviceID during TransceiverDetected still sees the previous value.
+        ' disconnects. The ID is stored before the event is raised, so a handler that reads
+        ' DeviceID during TransceiverDetected sees the new device.
         If e.Name.Equals(IR_ELTALOR_TRANSCEIVER_ID) AndAlso Not m_IsTransceiverDetected Then
             m_IsTransceiverDetected = True
             m_IsALEInstalled = False
-            RaiseEvent TransceiverDetected(Me, True, False)
             m_DeviceID = e.DeviceID
+            RaiseEvent TransceiverDetected(Me, True, False)
         ElseIf e.Name.Equals(IR_ELTALOR_TRANSCEIVER_ID_ALE) AndAlso Not m_IsTransceiverDetected Then
             m_IsTransceiverDetected = True
             m_IsALEInstalled = True
-            RaiseEvent TransceiverDetected(Me, True, m_IsALEInstalled)
             m_DeviceID = e.DeviceID
+            RaiseEvent TransceiverDetected(Me, True, m_IsALEInstalled)
         End If
     End Sub
 
@@ -183,8 +183,7 @@ Public Class TransceiverIRControl
 
     ''' <summary>
     ''' Example: 512 of 2048 bytes sent after 2 seconds gives 25 percent and returns 0.25 KB per
-    ''' second. A totalBytes of zero makes the percent NaN or infinite, and converting that to
-    ''' Integer throws OverflowException.
+    ''' second. A totalBytes of zero reports 100 percent, as there is nothing left to send.
     ''' </summary>
     Private Function CalculateThroughput(ByVal bytesSent As Integer, ByVal totalBytes As Integer, ByVal filename As String) As Double
         Static recordCount As Integer = 0
@@ -192,7 +191,7 @@ Public Class TransceiverIRControl
         Dim currTime As DateTime = DateTime.Now
         Dim dueTime As TimeSpan = currTime.Subtract(m_StartTime)
         Dim kbytes As Double = (bytesSent) / 1024.0
-        Dim percent As Integer = (bytesSent / totalBytes) * 100
+        Dim percent As Integer = If(totalBytes = 0, 100, CInt((bytesSent / totalBytes) * 100))
 
         RaiseEvent PercentDone(percent)
         Return kbytes / dueTime.TotalSeconds
