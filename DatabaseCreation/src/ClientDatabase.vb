@@ -70,8 +70,8 @@ Public Class ClientDatabase
         'Populate Transceiver
         For lCnt = 1 To 50
             oRowMain = oDs.Tables("Transceiver").NewRow
-            ' The index for each name array runs from 0 to Length - 2.
-            oRowMain("ClientName") = m_Name(RandomNumber(0, m_Name.Length - 1)) & " " & m_LastName(RandomNumber(0, m_LastName.Length - 1))
+            ' The index for each name array runs from 0 to Length - 1.
+            oRowMain("ClientName") = m_Name(RandomNumber(0, m_Name.Length)) & " " & m_LastName(RandomNumber(0, m_LastName.Length))
             ' Each Selcall ID falls from 1000 to 9998.
             oRowMain("Selcall_ID1") = RandomNumber(1000, 9999)
             oRowMain("Selcall_ID2") = RandomNumber(1000, 9999)
@@ -85,9 +85,10 @@ Public Class ClientDatabase
         Next
 
         Try
-            ' A failed save is swallowed, and the next table is still populated.
+            ' A failed save is passed on to the caller.
             oDa.Update(oDs, "Transceiver")
         Catch
+            Throw
         End Try
 
         oDs = Nothing
@@ -127,6 +128,7 @@ Public Class ClientDatabase
         Try
             oDa.Update(oDs_Channel, "Channel")
         Catch
+            Throw
         End Try
 
         oDs = Nothing
@@ -157,6 +159,7 @@ Public Class ClientDatabase
         Try
             oDa.Update(oDs_Settings, "TransceiverSettings")
         Catch
+            Throw
         End Try
 
         oDs_Settings = Nothing
@@ -181,6 +184,7 @@ Public Class ClientDatabase
         Try
             oDa.Update(oDs_ALE, "ALESettings")
         Catch
+            Throw
         End Try
 
         oDs_ALE = Nothing
@@ -220,7 +224,7 @@ Public Class ClientDatabase
         Try
             oDa.Update(oDs, "ScanTable")
         Catch
-
+            Throw
         End Try
 
         strSql = "SELECT * FROM ScanTableLabel"
@@ -241,8 +245,8 @@ Public Class ClientDatabase
                     oRowMain("TransceiverID") = lCnt
                     oRowMain("ScanTableNumber") = i
 
-                    ' The label index runs from 0 to Length - 2.
-                    oRowMain("ScanTableLabel") = m_ScanTableLabel(RandomNumber(0, m_ScanTableLabel.Length - 1))
+                    ' The label index runs from 0 to Length - 1.
+                    oRowMain("ScanTableLabel") = m_ScanTableLabel(RandomNumber(0, m_ScanTableLabel.Length))
 
 
                     oDs.Tables("ScanTableLabel").Rows.Add(oRowMain)
@@ -257,7 +261,7 @@ Public Class ClientDatabase
         Try
             oDa.Update(oDs, "ScanTableLabel")
         Catch
-
+            Throw
         End Try
 
 
