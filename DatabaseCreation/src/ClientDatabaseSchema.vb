@@ -107,6 +107,7 @@ Public Class ClientDatabaseSchema
             ' caller gets no exception for the failed file and must not assume the schema exists.
             Exit Sub
         End Try
+        Try
         'create the new tables
         CreatePropertiesTable()
         CreateTransceiverTable()
@@ -136,6 +137,10 @@ Public Class ClientDatabaseSchema
         ' makes that lookup or append fail.
         CreateRelationships()
         CreateALERelationships()
+        Finally
+            ' Closing the connection that Catalog.Create opened releases the new file.
+            CallByName(m_catalog.ActiveConnection, "Close", CallType.Method)
+        End Try
         ' The next call to CreateNewDatabase builds a fresh catalog, so one instance can create
         ' several files one after another.
         m_catalog = Nothing

@@ -20,6 +20,7 @@ Public Class Catalog
 
     Private ReadOnly m_Tables As Tables
     Private m_Path As String
+    Private m_Connection As SqliteConnection
 
     Public Sub New()
         m_Tables = New Tables(Me)
@@ -43,11 +44,19 @@ Public Class Catalog
         path = IO.Path.GetFullPath(path)
         If File.Exists(path) Then Throw New COMException("Database already exists.")
         m_Path = path
-        Using conn As SqliteConnection = Open()
-            ' Writes the file header, so the new file is a database even before its first table.
-            Exec(conn, "PRAGMA user_version = 0")
-        End Using
+        m_Connection = Open()
+        ' Writes the file header, so the new file is a database even before its first table.
+        Exec(m_Connection, "PRAGMA user_version = 0")
     End Sub
+
+    ''' <summary>
+    ''' The connection Create opened. As with ADOX, it stays open until its Close is called.
+    ''' </summary>
+    Public ReadOnly Property ActiveConnection() As Object
+        Get
+            Return m_Connection
+        End Get
+    End Property
 
     Private Function Open() As SqliteConnection
         Dim builder As New SqliteConnectionStringBuilder
