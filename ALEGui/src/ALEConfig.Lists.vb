@@ -64,7 +64,7 @@ Partial Public Class ALEConfig
 
         ' Only an OK result from the pack form continues. Any other result disposes this form
         ' without a message.
-        If OpenALEPackForm.DialogResult <> DialogResult.OK Then
+        If OpenALEPackForm Is Nothing OrElse OpenALEPackForm.DialogResult <> DialogResult.OK Then
             Me.Dispose()
             Return
         End If
