@@ -613,12 +613,12 @@ Partial Public Class ALEConfig
         If radTxSoundLengthSelectLength.Checked Then
             ' The typed text is clamped to 5 to 99. For example, 150 is stored as 99 and 2 is
             ' stored as 5.
-            If CDbl(numTxSoundLength.Text) > 99 Then
+            If numTxSoundLength.Value > 99 Then
                 m_SoundingSettings.TxSoundLength = 99
-            ElseIf CDbl(numTxSoundLength.Text) < 5 Then
+            ElseIf numTxSoundLength.Value < 5 Then
                 m_SoundingSettings.TxSoundLength = 5
             Else
-                m_SoundingSettings.TxSoundLength = numTxSoundLength.Text
+                m_SoundingSettings.TxSoundLength = numTxSoundLength.Value
             End If
 
         End If
