@@ -55,6 +55,8 @@ Partial Public Class ALEConfig
             End If
         Next
 
+        If networks.Count = 0 Then Exit Sub
+
         Dim netArray() As Network
 
         Try
@@ -198,6 +200,7 @@ Partial Public Class ALEConfig
         Dim channelPresets As ArrayList
         Dim channelPresetArray As ChannelPreset()
         Dim preset As ChannelPreset
+        Dim currentPreset As ChannelPreset
         Dim selectedAddress, currentAddress As Address
         Dim x As Int32
 
@@ -235,7 +238,7 @@ Partial Public Class ALEConfig
                 channelPresets.Add(preset)
 
                 If x = dgChannelPresets.CurrentRowIndex Then
-                    preset = preset
+                    currentPreset = preset
                 End If
 
             End If
@@ -255,7 +258,7 @@ Partial Public Class ALEConfig
             ' Presets are reloaded along with addresses, and the earlier preset selection is
             ' passed back in.
             m_ChannelPresetList = ChannelPresetList.GetChannelPresetList(m_TransceiverID, m_ConnectionString)
-            PopulateChannelPresetListGUI(m_ChannelPresetList, Nothing, channelPresetArray)
+            PopulateChannelPresetListGUI(m_ChannelPresetList, currentPreset, channelPresetArray)
             PopulateAddressListGUI(m_AddressList, currentAddress, frmAddress.AddressCollection)
             RemoveHandler frmAddress.ALEAddressChanged, AddressOf ConfigChanged
             frmAddress.Dispose()
