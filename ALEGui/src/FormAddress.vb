@@ -313,7 +313,7 @@ Transition0:
                     'containing another self address
                     Dim CurrentAddress As ALE.Library.Address
                     ' For every edited entry and every network that assigns it, any other member
-                    ' already stored as Self blocks the change. This loads each network, and each
+                    ' already stored as Self, or also being edited, blocks the change. This loads each network, and each
                     ' member address, from the database once per edited entry. Only the last Self
                     ' member found is named.
                     For Each CurrentAddress In m_AddressItems
@@ -337,6 +337,12 @@ Transition0:
                                     If AddressObj.AddressType = ALE.Library.AddressTypeEnum.Self Then
                                         SelfAddress = AddressObj
                                     End If
+                                    ' Another entry edited here becomes Self as well.
+                                    For Each OtherItem As ALE.Library.Address In m_AddressItems
+                                        If OtherItem.ID.Equals(TempNetwork.Assignments(Count).AddressID) Then
+                                            SelfAddress = OtherItem
+                                        End If
+                                    Next
                                 End If
                             Next
                             'The network contains this address and another self address
@@ -393,8 +399,7 @@ Transition2:
         End If
 
         ' Entries are written and saved one at a time. An exception stops the remaining entries,
-        ' but earlier ones stay saved, and the form closes either way because Close follows the
-        ' Try.
+        ' but earlier ones stay saved, and the form then stays open instead of closing.
         Try
             For Each CurAddress In Me.m_AddressItems
                 If m_Alias_FieldActive Then
@@ -438,12 +443,13 @@ Transition2:
                 End If
 
                 ' Only changed entries are saved, and each save raises one event. Save's result
-                ' reaches only the loop variable: m_AddressItems keeps the reference it held
-                ' before.
+                ' replaces the entry in m_AddressItems.
                 If CurAddress.IsDirty Then
                     System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+                    Dim ItemIndex As Integer = Array.IndexOf(m_AddressItems, CurAddress)
                     CurAddress.ApplyEdit()
                     CurAddress = CurAddress.Save()
+                    m_AddressItems(ItemIndex) = CurAddress
                     RaiseEvent ALEAddressChanged(CurAddress.TransceiverID)
                     System.Windows.Forms.Cursor.Current = Cursors.Default
                 End If
@@ -452,6 +458,7 @@ Transition2:
         Catch ex As Exception
             System.Windows.Forms.Cursor.Current = Cursors.Default
             MsgBox(ex.ToString)
+            Exit Sub
         End Try
 
         Me.Close()
