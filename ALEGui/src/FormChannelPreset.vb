@@ -185,6 +185,11 @@ Partial Public Class FormChannelPreset
 
     End Function
 
+    Private Function IsValidTimePart(ByVal Text As String) As Boolean
+        Dim Value As Integer
+        Return Integer.TryParse(Text, Value)
+    End Function
+
     ''' <summary>
     ''' Inactive fields are shown only by background colour. The controls stay enabled so a value
     ''' can still be picked, and picking one activates the field.
@@ -538,6 +543,16 @@ Partial Public Class FormChannelPreset
         'sounding address
         If m_SoundingAddress_FieldActive AndAlso (cboSoundingAddress.SelectedIndex = -1) Then
             ErrorMessage &= " - Select a Sounding Address" & Chr(13) & Chr(10)
+        End If
+
+        'sounding interval
+        If m_SoundingInterval_FieldActive AndAlso Not (IsValidTimePart(cboSoundingInterval_hours.Text) AndAlso IsValidTimePart(cboSoundingInterval_minutes.Text) AndAlso IsValidTimePart(cboSoundingInterval_seconds.Text)) Then
+            ErrorMessage &= " - Enter a valid Sounding Interval" & Chr(13) & Chr(10)
+        End If
+
+        'next sound
+        If m_NextSound_FieldActive AndAlso Not (IsValidTimePart(cboNextSound_hours.Text) AndAlso IsValidTimePart(cboNextSound_minutes.Text) AndAlso IsValidTimePart(cboNextSound_seconds.Text)) Then
+            ErrorMessage &= " - Enter a valid Next Sound" & Chr(13) & Chr(10)
         End If
 
         If ErrorMessage <> String.Empty Then
