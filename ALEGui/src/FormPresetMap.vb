@@ -65,6 +65,7 @@ Public Class FormPresetMap
             For Index As Integer = 1 To strAlias.Length
                 If Not ALE.Library.DataConstraintsUtility.MemberOfBasic38ASCIISubset(Mid(strAlias, Index, 1)) Then
                     ErrorMessage &= " - Invalid Alias characters. " & ErrorCharacterSetMessage & vbCrLf
+                    Exit For
                 End If
             Next
 
