@@ -83,6 +83,7 @@ Public Class FormPresetMessage
             For Index = 1 To strMessage.Length
                 If Not ALE.Library.DataConstraintsUtility.MemberOfExpanded64ASCIISubset(Mid(strMessage, Index, 1)) Then
                     ErrorMessage &= "Invalid Message characters. " & ErrorCharacterSetMessage & SB.ToString & vbCrLf
+                    Exit For
                 End If
             Next
 
@@ -129,7 +130,9 @@ Public Class FormPresetMessage
 #End Region
 
     Private Sub FormPresetMessage_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Call m_PresetMessage.CancelEdit()
+        If m_FormCloseResult = 0 Then
+            Call m_PresetMessage.CancelEdit()
+        End If
     End Sub
 
     Private Sub FormPresetMessage_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) _
