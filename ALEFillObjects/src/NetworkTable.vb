@@ -79,7 +79,7 @@ Public Class NetworkTable
     Public Sub populateWithData(ByRef Source() As Byte) Implements IFillData.populateWithData
 
         'header manipulation not necessary
-        Index = Source(0)
+        Index = CByte(Source(0) - 100)
         'Strings need special treatment, since they need to be null terminated because VB.NET doesn't allow fixed length strings
         Dim tmpString As StringBuilder
         Dim i As Integer

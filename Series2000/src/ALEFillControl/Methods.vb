@@ -22,9 +22,8 @@ Namespace ALEFillControl
     '''   sounding settings one slot of 11 bytes
     ''' then 0xFF to the end. A record shorter than its slot is followed by zero bytes. A slot
     ''' never written holds 0xFF in every byte, as an erased pack does: extracting it raises
-    ''' ExtractDataException. A network's first byte is 100 + its index, as NetworkTable.extractData
-    ''' numbers networks after the addresses; extractNetworkTable hands back the index itself,
-    ''' which NetworkTable.populateWithData takes.
+    ''' ExtractDataException. A network's first byte is 100 + its index, as NetworkTable writes
+    ''' and reads it.
     ''' The module keeps one pack: SetMemoryMap loads it (an empty text gives an erased pack), the
     ''' extract functions read its records, the put functions write them and GetMemoryMap gives
     ''' the text back.
@@ -34,8 +33,6 @@ Namespace ALEFillControl
         Private Const ERASED As Byte = &HFF
         ' PresetMessage.Text takes at most 90 characters, after the index and length bytes.
         Private Const PRESETMESSAGE_SIZE As Integer = 2 + 90
-        ' NetworkTable.extractData writes 100 + Index as the first byte.
-        Private Const NETWORK_NUMBER_BASE As Integer = 100
 
         ''' <summary>
         ''' One record type's slots in the pack.
@@ -126,9 +123,7 @@ Namespace ALEFillControl
         End Function
 
         Public Function extractNetworkTable(ByVal Index As Integer) As Byte()
-            Dim Data() As Byte = ReadSlot(m_Networks, Index)
-            If Data(0) >= NETWORK_NUMBER_BASE Then Data(0) = CByte(Data(0) - NETWORK_NUMBER_BASE)
-            Return Data
+            Return ReadSlot(m_Networks, Index)
         End Function
 
         Public Function extractAddressTable(ByVal Index As Integer) As Byte()
