@@ -428,11 +428,11 @@ Public Class SystemSettings
             Return Me.m_GlobalAutomaticResponse
         End Get
         Set(ByVal value As e_GlobalAutomaticResponse)
-            ' Unlike the other setters, an invalid value keeps the current field value instead of
-            ' a fixed default. The event reports that current value as the default.
+            ' An invalid value becomes m_DefaultGlobalAutomaticResponse, which the event reports
+            ' as the default.
             If Not (value = e_GlobalAutomaticResponse.Disable Or value = e_GlobalAutomaticResponse.Enable Or value = e_GlobalAutomaticResponse.IndividuallyPreset) Then
-                RaiseEvent DataConstraintError("SystemSettings.GlobalAutomaticResponse", value, Me.m_GlobalAutomaticResponse)
-                value = Me.m_GlobalAutomaticResponse
+                RaiseEvent DataConstraintError("SystemSettings.GlobalAutomaticResponse", value, CStr(m_DefaultGlobalAutomaticResponse))
+                value = m_DefaultGlobalAutomaticResponse
             End If
             Me.m_GlobalAutomaticResponse = value
 
