@@ -133,6 +133,9 @@ Imports CSLA.Data
 
                     End With
 
+                Else
+                    BrokenRules.Assert("NetworkSlotPad", String.Format("Network Slot Padding must be between {0} and {1} inclusive", Network.MIN_PADDING, Network.MAX_PADDING), False)
+
                 End If
 
                 m_NetworkSlotPad = Value
@@ -488,7 +491,7 @@ Imports CSLA.Data
 
                     If Not Me.IsNew Then
                         .CommandText = SQL_DELETE_NETWORK
-                        .Parameters.Add("[NetworkID]", m_ID.ToString)
+                        .Parameters.Add("[NetworkID]", m_ID)
 
                         .ExecuteNonQuery()
 
