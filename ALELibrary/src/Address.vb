@@ -90,6 +90,8 @@ Public Class Address
             If m_AddressType <> Value Then
                 If Value = AddressTypeEnum.Unknown Then
                     BrokenRules.Assert("AddressType", "Address Type must be Self or Other", Value <= 0)
+                Else
+                    BrokenRules.Assert("AddressType", "Address Type must be Self or Other", False)
                 End If
                 m_AddressType = Value
                 MarkDirty()
@@ -108,6 +110,8 @@ Public Class Address
                     BrokenRules.Assert("TuneTime", "Tune Time must be between 0 and 10000 inclusive", Value > MAX_TUNE_TIME)
                 ElseIf Value < 0 Then
                     BrokenRules.Assert("TuneTime", "Tune Time must be between 0 and 10000 inclusive", Value < 0)
+                Else
+                    BrokenRules.Assert("TuneTime", "Tune Time must be between 0 and 10000 inclusive", False)
                 End If
                 m_TuneTime = Value
                 MarkDirty()
@@ -125,6 +129,8 @@ Public Class Address
                     BrokenRules.Assert("WaitForReplyTime", "Wait For Reply Time must be between 0 and 20000 inclusive", Value > MAX_WAIT_FOR_REPLY_TIME)
                 ElseIf Value < 0 Then
                     BrokenRules.Assert("WaitForReplyTime", "Wait For Reply Time must be between 0 and 20000 inclusive", Value < 0)
+                Else
+                    BrokenRules.Assert("WaitForReplyTime", "Wait For Reply Time must be between 0 and 20000 inclusive", False)
                 End If
                 m_WaitForReplyTime = Value
                 MarkDirty()
@@ -405,7 +411,7 @@ Public Class Address
                 If IsDeleted Then
                     If Not IsNew Then
                         .CommandText = SQL_DELETE_ADDRESS
-                        .Parameters.Add("[AddressID]", m_ID.ToString)
+                        .Parameters.Add("[AddressID]", m_ID)
                         .ExecuteNonQuery()
                     End If
                     ' After the row is gone, the object is marked new so a later save inserts
