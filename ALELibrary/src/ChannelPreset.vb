@@ -50,6 +50,7 @@ Imports CSLA.data
             ' An unchanged value is ignored without any check. A value other than the two enum
             ' members leaves the field as it was and records a broken rule, which makes IsValid
             ' false.
+            BrokenRules.Assert("Sounding", "Preset Map - Sounding Setting Invalid", False)
             If m_Sounding <> Value Then
                 Select Case Value
                     Case SoundingEnum.Disable, SoundingEnum.Enable
@@ -67,6 +68,7 @@ Imports CSLA.data
             Return m_SoundingInterval
         End Get
         Set(ByVal Value As Integer)
+            BrokenRules.Assert("SoundingInterval", String.Format("Sounding Interval must be between {0} and {1} inclusive", SOUNDING_INTERVAL_MIN, SOUNDING_INTERVAL_MAX), False)
             If m_SoundingInterval <> Value Then
                 ' Both bounds are inclusive: 1 through 86400 are stored, while 0 or 86401 keep the
                 ' old value and record a broken rule.
@@ -85,6 +87,7 @@ Imports CSLA.data
             Return m_NextSound
         End Get
         Set(ByVal Value As Integer)
+            BrokenRules.Assert("NextSound", String.Format("Next Sound must be between {0} and {1} inclusive", NEXT_SOUND_MIN, NEXT_SOUND_MAX), False)
             If m_NextSound <> Value Then
                 ' Accepted range is 0 through 86399 inclusive, one less at the top than the
                 ' sounding interval maximum.
@@ -104,6 +107,7 @@ Imports CSLA.data
         End Get
         Set(ByVal Value As AutomaticResponseEnum)
             ' Same rule as Sounding: only the two defined enum values are stored.
+            BrokenRules.Assert("AutomaticResponse", "Preset Map - Automatic Response Invalid", False)
             If m_AutomaticResponse <> Value Then
                 Select Case Value
                     Case AutomaticResponseEnum.NormalRxTxMode, AutomaticResponseEnum.BlockAutomaticTransmissions
@@ -686,6 +690,7 @@ End Class
 ''' <summary>
 ''' Child list of a preset's map links, saved only through ChannelPreset.DataPortal_Update.
 ''' </summary>
+<Serializable()> _
 Public Class ChannelPresetAssignments
     Inherits CSLA.BusinessCollectionBase
 
