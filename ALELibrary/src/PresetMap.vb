@@ -340,9 +340,9 @@ Public Class PresetMapChannels : Inherits Csla.BusinessCollectionBase
 
     Public Function Contains(ByVal Assignment As ChannelPreset) As Boolean
 
-        Dim ChannelPreset As ChannelPreset
+        Dim ChannelPreset As PresetMapChannel
         For Each ChannelPreset In List
-            If ChannelPreset.Equals(Assignment) Then
+            If ChannelPreset.ID.Equals(Assignment.ID) Then
                 Return True
             End If
         Next
@@ -352,9 +352,9 @@ Public Class PresetMapChannels : Inherits Csla.BusinessCollectionBase
 
     Public Function ContainsDeleted(ByVal Assignment As ChannelPreset) As Boolean
 
-        Dim ChannelPreset As ChannelPreset
+        Dim ChannelPreset As PresetMapChannel
         For Each ChannelPreset In deletedList
-            If ChannelPreset.Equals(Assignment) Then
+            If ChannelPreset.ID.Equals(Assignment.ID) Then
                 Return True
             End If
         Next
@@ -364,7 +364,7 @@ Public Class PresetMapChannels : Inherits Csla.BusinessCollectionBase
 
     Public Function Contains(ByVal ChannelPresetID As Guid) As Boolean
 
-        Dim ChannelPreset As ChannelPreset
+        Dim ChannelPreset As PresetMapChannel
         For Each ChannelPreset In List
             If ChannelPreset.ID.Equals(ChannelPresetID) Then
                 Return True
@@ -376,7 +376,7 @@ Public Class PresetMapChannels : Inherits Csla.BusinessCollectionBase
 
     Public Function ContainsDeleted(ByVal ChannelPresetID As Guid) As Boolean
 
-        Dim ChannelPreset As ChannelPreset
+        Dim ChannelPreset As PresetMapChannel
         For Each ChannelPreset In deletedList
             If ChannelPreset.ID.Equals(ChannelPresetID) Then
                 Return True
@@ -863,8 +863,8 @@ Public Class PresetMessages : Inherits BusinessCollectionBase
         "UPDATE PresetMessages AS p SET p.Message = ? WHERE p.ID = ? ;"
 
     Private Const SQL_DELETE_PRESET_MSGS As String = _
-        "PARAMETERS [ID] number; " & _
-        "DELETE FROM PresetMessages AS p WHERE p.ID = [ID]; "
+        "PARAMETERS [TransceiverID] Long; " & _
+        "DELETE FROM PresetMessages AS p WHERE p.TransceiverID = [TransceiverID]; "
 
 #End Region
 
@@ -969,7 +969,7 @@ Public Class PresetMessages : Inherits BusinessCollectionBase
                     .Transaction = tr
                     .CommandType = CommandType.Text
                     .CommandText = SQL_DELETE_PRESET_MSGS
-                    .Parameters.Add("[ID]", crit.MessageID)
+                    .Parameters.Add("[TransceiverID]", crit.TransceiverID)
                     .ExecuteNonQuery()
                 End With
                 tr.Commit()
