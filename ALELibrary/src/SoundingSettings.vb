@@ -229,6 +229,7 @@ Public Class SoundingSettings
                     SoundingControlEnum.IndividualPreset
                         m_SoundingControl = value
                         MarkDirty()
+                        BrokenRules.Assert("SoundingControlInvalid", String.Empty, False)
                     Case Else
                         BrokenRules.Assert("SoundingControlInvalid", _
                          "SoundingControl - Invalid Value", True)
@@ -255,6 +256,7 @@ Public Class SoundingSettings
                 If (value >= TX_SOUND_LENGTH_MIN And value <= TX_SOUND_LENGTH_MAX) Or value = TX_SOUND_LENGTH_AUTO Then
                     m_TxSoundLength = value
                     MarkDirty()
+                    BrokenRules.Assert("TxSoundLength", String.Empty, False)
                 Else
                     ' A rejected value leaves m_TxSoundLength unchanged. The broken rule is
                     ' recorded under the name "TxSoundLength".
@@ -293,6 +295,7 @@ Public Class SoundingSettings
                 If value >= SOUNDING_INTERVAL_MIN And value <= SOUNDING_INTERVAL_MAX Then
                     m_SoundingInterval = value
                     MarkDirty()
+                    BrokenRules.Assert("SoundingInterval", String.Empty, False)
                 Else
                     BrokenRules.Assert("SoundingInterval", _
                      String.Format("Sounding Interval Invalid - Must be between {0} and {1} minutes", _
@@ -315,6 +318,7 @@ Public Class SoundingSettings
                 If value >= NEXT_SOUND_MIN And value <= NEXT_SOUND_MAX Then
                     m_NextSound = value
                     MarkDirty()
+                    BrokenRules.Assert("NextSound", String.Empty, False)
                 Else
                     BrokenRules.Assert("NextSound", _
                      String.Format("Next Sound Invalid - Must be between {0} and {1} minutes", _
@@ -452,7 +456,9 @@ Public Class SoundingSettings
 
                 Dim dr As New SafeDataReader(.ExecuteReader)
                 Try
-                    dr.Read()
+                    If Not dr.Read() Then
+                        Throw New ApplicationException(String.Format("No sounding settings stored for transceiver {0}", crit.TransceiverID))
+                    End If
                     With dr
                         m_TransceiverID = .GetInt32(0)
                         ' Stored values are assigned straight to the fields. They are not
@@ -562,7 +568,7 @@ Public Class SoundingSettings
                 .ExecuteNonQuery()
             End With
             tx.Commit()
-            RaiseEvent ALESoundingSettingsChanged(m_TransceiverID)
+            RaiseEvent ALESoundingSettingsChanged(crit.TransceiverID)
         Catch ex As Exception
             ' temp - rethrow errors instead of hiding them
             tx.Rollback()
