@@ -215,6 +215,7 @@ Public Class SystemSettings
                     Case AleScanRateEnum._2_ScansPerSecond, _
                         AleScanRateEnum._5_ScansPerSecond
                         m_ScanRate = Value
+                        BrokenRules.Assert("ScanRateInvalid", "Invalid Value", False)
                         MarkDirty()
                     Case Else
                         BrokenRules.Assert("ScanRateInvalid", "Invalid Value", True)
@@ -874,7 +875,9 @@ Public Class SystemSettings
                     Try
                         ' read reader
 
-                        reader.Read()
+                        If Not reader.Read() Then
+                            Throw New System.Data.DataException("No system settings found for transceiver " & SystemSettingsCriteria.TransceiverID.ToString())
+                        End If
 
                         With reader
 
@@ -1147,7 +1150,7 @@ Public Class SystemSettings
                 transaction.Commit()
                 ' signal anyone who cares that the settings have changed
                 '
-                RaiseEvent ALESystemSettingsChanged(m_TransceiverID)
+                RaiseEvent ALESystemSettingsChanged(SystemSettingsCriteria.TransceiverID)
             Catch ex As Exception
                 '
                 ' an error occured, rollback transaction
