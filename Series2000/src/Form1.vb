@@ -380,7 +380,7 @@ Public Class ApplicationSettings
     Private Sub InitInfraredMonitorService()
 
         Try
-            Dim sc As New ServiceController(INFRARED_MONITOR_SERVICE)
+            Using sc As New ServiceController(INFRARED_MONITOR_SERVICE)
             ' Status throws InvalidOperationException when no such service exists. The Catch
             ' then marks the service absent, and the running flag stays False.
             ' IsInfraredMonitorService starts True, and only that Catch lowers it.
@@ -389,6 +389,7 @@ Public Class ApplicationSettings
             If CType(sc.Status, ServiceControllerStatus).Equals(ServiceControllerStatus.Running) Then
                 m_IsInfraredMonitorServiceOnStartupRunning = True
             End If
+            End Using
 
         Catch ex As Exception
             'If there is no such service 
