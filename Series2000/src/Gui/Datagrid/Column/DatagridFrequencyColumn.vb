@@ -47,9 +47,7 @@ Public Class DatagridFrequencyColumn
     End Function
 
     Protected Overrides Function Commit(ByVal cm As System.Windows.Forms.CurrencyManager, ByVal RowNum As Integer) As Boolean
-        MyBase.Commit(cm, RowNum)
-
-        Return Nothing
+        Return MyBase.Commit(cm, RowNum)
     End Function
 
 
