@@ -330,6 +330,10 @@ Namespace Gui.FormsNative
                 ' this form with DialogResult OK while this method is still running, and the lines
                 ' below still run after ShowDialog returns.
                 CreateTransceiverDialog.ShowDialog(Me)
+                CreateTransceiverDialog.Dispose()
+                If Me.DialogResult <> Windows.Forms.DialogResult.OK Then
+                    Throw New CreateTransceiverProgressForm.CreateTransceiverException("The client could not be created from the selected pack.")
+                End If
 
 
                 'Copy Details Info
