@@ -63,8 +63,8 @@ Public Class ChannelConfigurationEdit
 
     Private m_chkScanTable As New ArrayList
     ''' <summary>
-    ''' Set by every checkbox CheckedChanged, including those raised while PopulateGUI assigns the
-    ''' initial check states, because the handlers do not test m_DataLoading.
+    ''' Set by every checkbox CheckedChanged, except those raised while PopulateGUI assigns the
+    ''' initial check states, because the handlers test m_DataLoading.
     ''' </summary>
     Private m_ScanTable_FieldModified() As Boolean
     Private m_radMode As New ArrayList
@@ -252,7 +252,6 @@ Public Class ChannelConfigurationEdit
     End Function
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal err As System.EventArgs) Handles btnOK.Click
-        m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
         Dim ValidationSummaryCaption As String = "Invalid data"
         Dim ValidationSummaryMsg As String = String.Empty
 
@@ -557,6 +556,7 @@ Public Class ChannelConfigurationEdit
             Exit Sub
         End Try
 
+        m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
         ' m_WindowCloseState is OkPressed here, so Closing keeps the edits.
         Me.Close()
     End Sub
@@ -767,42 +767,42 @@ Public Class ChannelConfigurationEdit
 
     Private Sub chkScanTable1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkScanTable1.CheckedChanged
         ActivateScanTable(0)
-        m_ScanTable_FieldModified(0) = True
+        If Not m_DataLoading Then m_ScanTable_FieldModified(0) = True
     End Sub
 
     Private Sub chkScanTable2_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkScanTable2.CheckedChanged
         ActivateScanTable(1)
-        m_ScanTable_FieldModified(1) = True
+        If Not m_DataLoading Then m_ScanTable_FieldModified(1) = True
     End Sub
 
     Private Sub chkScanTable3_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkScanTable3.CheckedChanged
         ActivateScanTable(2)
-        m_ScanTable_FieldModified(2) = True
+        If Not m_DataLoading Then m_ScanTable_FieldModified(2) = True
     End Sub
 
     Private Sub chkScanTable4_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkScanTable4.CheckedChanged
         ActivateScanTable(3)
-        m_ScanTable_FieldModified(3) = True
+        If Not m_DataLoading Then m_ScanTable_FieldModified(3) = True
     End Sub
 
     Private Sub chkScanTable5_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkScanTable5.CheckedChanged
         ActivateScanTable(4)
-        m_ScanTable_FieldModified(4) = True
+        If Not m_DataLoading Then m_ScanTable_FieldModified(4) = True
     End Sub
 
     Private Sub chkScanTable6_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkScanTable6.CheckedChanged
         ActivateScanTable(5)
-        m_ScanTable_FieldModified(5) = True
+        If Not m_DataLoading Then m_ScanTable_FieldModified(5) = True
     End Sub
 
     Private Sub chkScanTable7_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkScanTable7.CheckedChanged
         ActivateScanTable(6)
-        m_ScanTable_FieldModified(6) = True
+        If Not m_DataLoading Then m_ScanTable_FieldModified(6) = True
     End Sub
 
     Private Sub chkScanTable8_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkScanTable8.CheckedChanged
         ActivateScanTable(7)
-        m_ScanTable_FieldModified(7) = True
+        If Not m_DataLoading Then m_ScanTable_FieldModified(7) = True
     End Sub
 
     Private Sub radModeLSB_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radModeLSB.CheckedChanged
@@ -932,7 +932,7 @@ Public Class ChannelConfigurationEdit
                 DeactivateScanTable(index)
             Else
                 ' Activated before the state is set. Setting Checked raises CheckedChanged, which
-                ' activates the table again and marks it modified.
+                ' activates the table again.
                 ActivateScanTable(index)
                 If Not m_refScanTable(index) Is Nothing Then
                     state = CheckState.Checked
