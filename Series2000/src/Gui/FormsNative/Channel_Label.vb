@@ -95,7 +95,9 @@ Namespace Gui.FormsNative
 
         Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
             OnOkPress()
-            m_WindowCloseState = WindowCloseState.OkPressed
+            If m_ChannelLabel IsNot Nothing Then
+                m_WindowCloseState = WindowCloseState.OkPressed
+            End If
         End Sub
 
         Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
@@ -160,9 +162,9 @@ Namespace Gui.FormsNative
 
             Dim objChannelLabelInfo As ChannelLabelInfo
             For Each objChannelLabelInfo In m_ChannelLabelInfoCollection
-                ' Every entry is scanned, including the one being edited, so text equal to its
-                ' current label, ignoring case, is reported as a duplicate.
-                If strChannelLabelText.ToUpper = objChannelLabelInfo.ChannelLabel.ToUpper Then
+                ' Every entry except the one being edited is scanned; the comparison ignores case.
+                If objChannelLabelInfo IsNot m_ChannelLabelInfo AndAlso _
+                   strChannelLabelText.ToUpper = objChannelLabelInfo.ChannelLabel.ToUpper Then
                     ' User has entered a duplicate entry
                     strMessage = String.Format("Cannot have duplicate Label entries. Label {0}{1}{0} already exists", _
                                         """", strChannelLabelText)
@@ -178,12 +180,12 @@ Namespace Gui.FormsNative
             m_ChannelLabelInfo.ChannelLabel = strChannelLabelText
             ' mark the Parent as dirty
             m_ChannelLabelInfo.Parent.Update()
+            m_WindowCloseState = WindowCloseState.OkPressed
             Me.Close()
         End Sub
 
         Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
             OnOkPress()
-            m_WindowCloseState = WindowCloseState.OkPressed
         End Sub
 
         Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
