@@ -101,11 +101,9 @@ Public Class EditTransceiver
         cboInt1.DataSource = m_int1IDList
         cboInt1.DisplayMember = "SelcallID"
         ' Binding a non-empty DataSource selects its first item, so the selection is cleared here
-        ' when the pack has no ID in this slot. The loop below then selects the stored entry if it
+        ' first. The loop below then selects the stored entry if it
         ' is in the list.
-        If m_Transceiver.SelfIDINT4 = -1 Then
-            cboInt1.SelectedIndex = -1
-        End If
+        cboInt1.SelectedIndex = -1
         For Each SelfID As SelfIdInfo In m_int1IDList
             If SelfID.ID = m_Transceiver.SelfIDINT4 Then
                 cboInt1.SelectedItem = SelfID
@@ -114,9 +112,7 @@ Public Class EditTransceiver
 
         cboInt2.DataSource = m_int2IDList
         cboInt2.DisplayMember = "SelcallID"
-        If m_Transceiver.SelfIDINT6 = -1 Then
-            cboInt2.SelectedIndex = -1
-        End If
+        cboInt2.SelectedIndex = -1
         For Each SelfID As SelfIdInfo In m_int2IDList
             If SelfID.ID = m_Transceiver.SelfIDINT6 Then
                 cboInt2.SelectedItem = SelfID
@@ -124,9 +120,7 @@ Public Class EditTransceiver
         Next
         cboOEM1.DataSource = m_oem1IDList
         cboOEM1.DisplayMember = "SelcallID"
-        If m_Transceiver.SelfIDOEM4 = -1 Then
-            cboOEM1.SelectedIndex = -1
-        End If
+        cboOEM1.SelectedIndex = -1
         For Each SelfID As SelfIdInfo In m_oem1IDList
             If SelfID.ID = m_Transceiver.SelfIDOEM4 Then
                 cboOEM1.SelectedItem = SelfID
@@ -134,9 +128,7 @@ Public Class EditTransceiver
         Next
         cboOEM2.DataSource = m_oem2IDList
         cboOEM2.DisplayMember = "SelcallID"
-        If m_Transceiver.SelfIDOEM6 = -1 Then
-            cboOEM2.SelectedIndex = -1
-        End If
+        cboOEM2.SelectedIndex = -1
         For Each SelfID As SelfIdInfo In m_oem2IDList
             If SelfID.ID = m_Transceiver.SelfIDOEM6 Then
                 cboOEM2.SelectedItem = SelfID
@@ -247,6 +239,7 @@ Public Class EditTransceiver
                 ' Check to see if too many Self IDs.
                 If m_Transceiver.SelfIDs.Count >= Comms.DllDeclarations.GetMaxSelfIDEntries() Then
                     ShowSelfIdOverflowError("Self ID Book")
+                    Exit Sub
                 Else
                     newSelfId = m_Transceiver.SelfIDs.Create()
                     newSelfId.TransceiverID = m_Transceiver.TransceiverID
@@ -293,6 +286,7 @@ Public Class EditTransceiver
                 ' Check to see if too many Self IDs.
                 If m_Transceiver.SelfIDs.Count >= Comms.DllDeclarations.GetMaxSelfIDEntries() Then
                     ShowSelfIdOverflowError("Self ID Book")
+                    Exit Sub
                 Else
                     newSelfId = m_Transceiver.SelfIDs.Create()
                     newSelfId.TransceiverID = m_Transceiver.TransceiverID
@@ -336,6 +330,7 @@ Public Class EditTransceiver
                 ' Check to see if too many Self IDs.
                 If m_Transceiver.SelfIDs.Count >= Comms.DllDeclarations.GetMaxSelfIDEntries() Then
                     ShowSelfIdOverflowError("Self ID Book")
+                    Exit Sub
                 Else
                     newSelfId = m_Transceiver.SelfIDs.Create()
                     newSelfId.TransceiverID = m_Transceiver.TransceiverID
@@ -379,6 +374,7 @@ Public Class EditTransceiver
                 ' Check to see if too many Self IDs.
                 If m_Transceiver.SelfIDs.Count >= Comms.DllDeclarations.GetMaxSelfIDEntries() Then
                     ShowSelfIdOverflowError("Self ID Book")
+                    Exit Sub
                 Else
                     newSelfId = m_Transceiver.SelfIDs.Create()
                     newSelfId.TransceiverID = m_Transceiver.TransceiverID
@@ -408,6 +404,9 @@ Public Class EditTransceiver
         Catch dbEx As System.Data.DBConcurrencyException
             globals.PrintErrors()
         Catch Ex As OleDb.OleDbException
+            sMsg = Ex.Message
+            sTitle = "Database Error"
+            MessageBox.Show(Me, sMsg, sTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Catch generalEx As Exception
             globals.PrintErrors()
         End Try
