@@ -105,7 +105,6 @@ Public Class IDBookEdit
     ''' dialog stays open.
     ''' </summary>
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal err As System.EventArgs) Handles btnOK.Click
-        m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
         Dim strFriendlyMessage As String = "Invalid data"
         Dim strTechMessage As String = String.Empty
 
@@ -143,7 +142,7 @@ Public Class IDBookEdit
 
         'Label
         Dim Label As Object = txtLabel.Text
-        If txtLabel.Enabled AndAlso Label Is Nothing Then
+        If txtLabel.Enabled AndAlso String.IsNullOrEmpty(CStr(Label)) Then
             strTechMessage &= "Select a Label" & vbCrLf
         End If
 
@@ -159,11 +158,18 @@ Public Class IDBookEdit
 
             ' A 4-digit entry can only link to a 4-digit self ID. The index relies on the combo
             ' listing m_selfIDList in its own order.
-            If cboSelfID.SelectedIndex >= 0 AndAlso txtSelcallID.Text.Trim.Length <> _
-                        m_selfIDList(cboSelfID.SelectedIndex).SelcallID.Trim.Length Then
+            If cboSelfID.SelectedIndex >= 0 Then
+                For Each id As IdBookEntryInfo In m_IDItems
+                    Dim selcall As String = txtSelcallID.Text
+                    If txtSelcallID.Enabled = False Then selcall = id.SelcallID
+                    If selcall.Trim.Length <> _
+                            m_selfIDList(cboSelfID.SelectedIndex).SelcallID.Trim.Length Then
 
-                strTechMessage &= "Self ID length must match Selcall ID length."
+                        strTechMessage &= "Self ID length must match Selcall ID length."
+                        Exit For
 
+                    End If
+                Next
             End If
 
         End If
@@ -229,6 +235,7 @@ Public Class IDBookEdit
             Return
         End Try
 
+        m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
         Me.Close()
     End Sub
 
