@@ -180,6 +180,7 @@ Public Class ImportTransceiver
             ' Only Abort, set by IClient_Failed, counts as failure; any other result is treated as
             ' a successful import.
             Dim hresult As Windows.Forms.DialogResult = DeviceProgressForm.ShowDialog(Me)
+            DeviceProgressForm.Dispose()
             Select Case hresult
                 Case Windows.Forms.DialogResult.Abort
                     Dim msg As String
