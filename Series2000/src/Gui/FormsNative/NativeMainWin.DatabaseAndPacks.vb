@@ -137,7 +137,7 @@ Namespace Gui.FormsNative
             Finally
                 Try
                     sendPackForm.Dispose()
-                    RemoveHandler sendPackForm.TaskFinished, AddressOf ReceivedTransceiverPackFinished
+                    RemoveHandler sendPackForm.TaskFinished, AddressOf SendTransceiverPackFinished
                 Catch ex As Exception
                 End Try
             End Try
@@ -422,6 +422,7 @@ Namespace Gui.FormsNative
                 unlockTransceiverForm.ShowDialog()
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Error on Unlock Transceiver")
+            Finally
                 Try
                     unlockTransceiverForm.Dispose()
                     RemoveHandler unlockTransceiverForm.TaskFinished, AddressOf Me.UnlockTransceiverPackFinished
@@ -450,6 +451,7 @@ Namespace Gui.FormsNative
                 eraseForm.ShowDialog()
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Error on Erase E2")
+            Finally
                 Try
                     eraseForm.Dispose()
                     RemoveHandler eraseForm.TaskFinished, AddressOf Me.EraseTransceiverE2Finished
