@@ -71,7 +71,7 @@ Partial Public Class NativeMainWin
                     MessageBox.Show("Failed to Copy Client", "Database Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
                 copyTransProgFrm.Dispose()
-                RemoveHandler copyTransProgFrm.TaskFinished, AddressOf ReceivedTransceiverPackFinished
+                RemoveHandler copyTransProgFrm.TaskFinished, AddressOf CopyTransceiverFinished
             Catch ex As Exception
 
             End Try
