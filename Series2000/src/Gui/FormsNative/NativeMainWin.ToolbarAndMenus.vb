@@ -75,7 +75,7 @@ Partial Public Class NativeMainWin
 
             ' A ThreadAbortException ends the task silently, with no message box.
             If Not TypeOf e Is System.Threading.ThreadAbortException Then
-                MsgBox(message, MsgBoxStyle.MsgBoxHelp)
+                MsgBox(message, MsgBoxStyle.Critical)
             End If
 
             m_SendTransceiverPackActive = False
@@ -242,6 +242,8 @@ Partial Public Class NativeMainWin
             ' when the task ends.
             AddHandler sendFirmware.TaskFinished, AddressOf SendFirmwareUpdateFinished
             sendFirmware.ShowDialog()
+            RemoveHandler sendFirmware.TaskFinished, AddressOf SendFirmwareUpdateFinished
+            sendFirmware.Dispose()
 
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message, "Error on Sending Firmware")
