@@ -67,8 +67,10 @@ Namespace Gui.FormsNative
 
         Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
             OnOkPress()
-            ' OkPressed is recorded even when validation fails and the dialog stays open.
-            m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
+            ' OkPressed is recorded only once the entry has been created.
+            If m_PhoneBook IsNot Nothing Then
+                m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
+            End If
         End Sub
 
         Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
