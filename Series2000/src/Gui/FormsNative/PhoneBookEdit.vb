@@ -66,6 +66,7 @@ Public Class PhoneBookEdit
         ' Reached only when the fields are valid and no other entry shares the number. The trimmed
         ' values are what get stored.
         UpdatePhoneBook(l, p)
+        Me.m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
         Me.Close()
     End Sub
     Private Sub UpdatePhoneBook(ByVal label As String, ByVal phoneNumber As String)
@@ -81,7 +82,6 @@ Public Class PhoneBookEdit
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' Enter also lands here, because btnOK is the form's AcceptButton.
         Me.OnOkPress()
-        Me.m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
     End Sub
 
     ' --------------------------------------------------------------------------
