@@ -86,6 +86,7 @@ Public Class ScanTableLabelEdit
         ' update sees the new text.
         m_ScanTableLabel.ScanTableLabel = Label
         m_ScanTableLabel.Parent.Update()
+        Me.m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
         Me.Close()
     End Sub
 
@@ -95,7 +96,6 @@ Public Class ScanTableLabelEdit
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' Enter also lands here, because btnOK is the form's AcceptButton.
         Me.OnOkPress()
-        Me.m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
     End Sub
 
     ' --------------------------------------------------------------------------
