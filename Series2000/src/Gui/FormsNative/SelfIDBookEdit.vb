@@ -75,9 +75,6 @@ Public Class SelfIDBookEdit
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal err As System.EventArgs) Handles btnOK.Click
 
         Dim locSelfID As BLL.SelfId.SelcallEnum, errorMessage As String, locLabel As Object, locSelcallID As String
-        ' Closing undoes the edits unless this state is OkPressed, so it is set before validation.
-        m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
-
         Dim msgBoxTitle As String = "Invalid data"
         errorMessage = String.Empty
 
@@ -102,7 +99,7 @@ Public Class SelfIDBookEdit
 
         locLabel = txtLabel.Text
         If txtLabel.Enabled = True Or m_Labels_Differ = False Then
-            If locLabel Is Nothing Then
+            If locLabel Is Nothing OrElse CStr(locLabel).Length = 0 Then
                 errorMessage += "Select a Label" & vbCrLf
             End If
         End If
@@ -216,6 +213,8 @@ DupCheckDone:
             Exit Sub
         End Try
 
+        ' Closing undoes the edits unless this state is OkPressed, so it is set only after the save succeeds.
+        m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
         Me.Close()
 
     End Sub
