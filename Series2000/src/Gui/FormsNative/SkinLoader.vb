@@ -74,7 +74,8 @@ Public Class SkinLoader
             If m_CurrentSkin = String.Empty Then
                 m_CurrentSkin = GetCurrentSkin()
                 If m_CurrentSkin.Equals(String.Empty) Then
-                    CurrentSkin = "B2000"
+                    SetCurrentSkin("B2000")
+                    m_CurrentSkin = "B2000"
                 End If
             End If
             Return m_CurrentSkin
