@@ -104,9 +104,11 @@ Partial Public Class TransceiverConfiguration
       scanTableEntry.ChannelAddedRefresh(channelToAdd.ID, currentScanTable)
 
     Catch ex As Exception
+      MessageBox.Show(ex.Message, "Cannot Add Channel")
+      Return False
     End Try
 
-    ' Any outcome other than a full table lets the caller go on to the next selected channel.
+    ' A successful add lets the caller go on to the next selected channel.
     Return True 'continue flag
 
   End Function
@@ -130,6 +132,7 @@ Partial Public Class TransceiverConfiguration
       scanTableEntry.Delete()
 
     Catch ex As Exception
+      MessageBox.Show(ex.Message, "Cannot Remove Channel")
     End Try
 
   End Sub
@@ -144,18 +147,20 @@ Partial Public Class TransceiverConfiguration
     Dim desiredStr As String = String.Empty
     Dim bStringFits As Boolean = False
 
+    Using g As System.Drawing.Graphics = targetLabel.CreateGraphics
     While (bStringFits = False)
 
       desiredStr = String.Format("{0}: {1}", inputStr, count)
 
       ' The fit test is strict, so text exactly as wide as the label is still shortened.
-      If targetLabel.CreateGraphics.MeasureString(desiredStr, targetLabel.Font).Width < targetLabel.Width Then
+      If g.MeasureString(desiredStr, targetLabel.Font).Width < targetLabel.Width Then
         bStringFits = True
       Else
         inputStr = inputStr.Substring(0, inputStr.Length - 1)
       End If
 
     End While
+    End Using
 
     Return desiredStr
 
@@ -195,6 +200,7 @@ Partial Public Class TransceiverConfiguration
       lblScanTable8.Text = GetDesiredScanTableString(lblScanTable8, desiredText, m_ScanTableListChannelsUnavailable(8).Count.ToString)
 
     Catch ex As Exception
+      MessageBox.Show(ex.Message, "Cannot Update Scan Table Counts")
 
 
     End Try
@@ -312,18 +318,18 @@ Partial Public Class TransceiverConfiguration
   End Sub
 
   Private Sub btnAddPhoneBook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddPhoneBook.Click
-    PopulatePhoneBookGUI(AddPhoneBook())
-  End Sub
-
-  Private Sub btnEditPhoneBook_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEditPhoneBook.Click
-
     If m_Transceiver.PhoneBookEntries.Count < Comms.DllDeclarations.GetMaxPhoneBookEntries() Then
-      PopulatePhoneBookGUI(EditPhoneBook())
+      PopulatePhoneBookGUI(AddPhoneBook())
     Else
       Dim strMessage As String = "A maximum of " & Comms.DllDeclarations.GetMaxPhoneBookEntries() & " Phone Book Entries are allowed."
       Dim strTitle As String = "Cannot Add Phone Book Entry"
       MessageBox.Show(Me, strMessage, strTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
     End If
+  End Sub
+
+  Private Sub btnEditPhoneBook_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEditPhoneBook.Click
+
+    PopulatePhoneBookGUI(EditPhoneBook())
 
   End Sub
 
@@ -354,18 +360,18 @@ Partial Public Class TransceiverConfiguration
   End Sub
 
   Private Sub btnAddChannelLabel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddChannelLabel.Click
-    PopulateChannelLabelGUI(AddChannelLabel())
-  End Sub
-
-  Private Sub btnEditChannelLabel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEditChannelLabel.Click
-
     If m_Transceiver.ChannelLabels.Count < Comms.DllDeclarations.GetMaxChannelLabels() Then
-      PopulateChannelLabelGUI(EditChannelLabel())
+      PopulateChannelLabelGUI(AddChannelLabel())
     Else
       Dim strMessage As String = "A maximum of " & Comms.DllDeclarations.GetMaxChannelLabels() & " Channel Labels are allowed."
       Dim strTitle As String = "Cannot Add Channel Label"
       MessageBox.Show(Me, strMessage, strTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
     End If
+  End Sub
+
+  Private Sub btnEditChannelLabel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEditChannelLabel.Click
+
+    PopulateChannelLabelGUI(EditChannelLabel())
 
   End Sub
 
@@ -395,7 +401,7 @@ Partial Public Class TransceiverConfiguration
 
         Dim answer As MsgBoxResult = _
           MsgBox(String.Format("Channel Label {0} in use by the following entries:" & vbCrLf & vbCrLf & slbDeletedChannels.ToString & vbCrLf & vbCrLf & "Are you sure you want to continue?", selectedLabel.ChannelLabel), _
-          MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, _
+          MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, _
           "Channel Label in use")
 
         ' Cancel skips only this label, and the remaining selected labels are still processed.
