@@ -671,11 +671,13 @@ Namespace Gui.FormsNative
                 Me.m_Transceiver.DateModified = Date.Now
                 Me.m_Transceiver.Parent.Update()
             Catch ex As Exception
-                'ignore this error ... it may arise if this is an OEM system
+                'report the error and keep the form open so the changes are not lost
+                MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             End Try
 
-            ' Runs even when the Try block exits early, so the in-memory transceiver always
-            ' carries the new timestamp.
+            ' Runs only after every save above succeeded, so the in-memory transceiver carries
+            ' the new timestamp.
             Me.m_Transceiver.DateModified = Date.Now
 
             Dim DatagridSelfIDcolumn As DataGridColumnStyle
