@@ -214,7 +214,7 @@ Namespace Gui.Printer
 
             e.Graphics.FillRectangle(Brushes.Black, _
                         New Rectangle(Me.m_marginLeft, m_ypos, m_intPrintAreaWidth, intDividerHeight))
-            m_ypos = m_ypos + intDividerHeight
+            Me.m_ypos = m_ypos + intDividerHeight
 
         End Sub
 
