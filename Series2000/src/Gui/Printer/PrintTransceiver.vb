@@ -775,8 +775,10 @@ Namespace Gui.Printer
             channels = Me.m_Transceiver.Channels
 
             ' intPageChannelNumber starts at 0 and the test is <=, so one page takes up to
-            ' MAX_CHANNELS_ON_PAGE + 1 rows, 58 with the current constant.
-            Do While currentTransceiverIndexToPrint < channels.Count And intPageChannelNumber <= MAX_CHANNELS_ON_PAGE
+            ' MAX_CHANNELS_ON_PAGE + 1 rows, 58 with the current constant, and no more rows than
+            ' fit between m_ypos and the bottom margin.
+            Do While currentTransceiverIndexToPrint < channels.Count And intPageChannelNumber <= MAX_CHANNELS_ON_PAGE _
+                    And intPageChannelNumber < Int((m_marginTop + m_intPrintAreaHeight - m_ypos) / m_font.Height)
 
                 With channels.Item(currentTransceiverIndexToPrint)
                     Dim channellabel As String
@@ -906,7 +908,7 @@ Namespace Gui.Printer
             With e.Graphics
                 .FillRectangle(Brushes.Black, New Rectangle(m_marginLeft, m_ypos, m_intPrintAreaWidth, _lineHeightMM))
             End With
-            m_ypos += _lineHeightMM
+            Me.m_ypos += _lineHeightMM
         End Sub
 
         ''' <summary>
