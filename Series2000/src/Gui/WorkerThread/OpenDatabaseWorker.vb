@@ -36,6 +36,7 @@ Public Class OpenDatabaseWorker
     End Sub
 
     Public Sub Start() Implements Background.IWorker.Start
+        Dim conn As OleDbConnection = Nothing
         Try
             If mController.Running Then
                 mController.SetPercent(50)
@@ -100,7 +101,7 @@ Public Class OpenDatabaseWorker
             m_Transceivers.GetAllTransceivers()
 
             'Patch to add first International ID for systems created with Version 4.x
-            Dim conn As New OleDbConnection(m_ConnectionString)
+            conn = New OleDbConnection(m_ConnectionString)
             conn.Open()
             Dim dt As DataTable
             Dim value As Object
@@ -240,6 +241,7 @@ Public Class OpenDatabaseWorker
         Catch ex As Exception
             'This is a background thread, you cant figure out how to get an error dialog
             'using shame.
+            If conn IsNot Nothing Then conn.Close()
             mController.Failed(ex)
         End Try
     End Sub
