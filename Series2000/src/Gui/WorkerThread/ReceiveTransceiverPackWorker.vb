@@ -171,6 +171,7 @@ Namespace Gui.WorkerThread
                 Dim NumberOfChannels As Integer = GetNumberOfChannels()
 
                 Dim Channels As New ArrayList
+                Dim ChannelSlots As New ArrayList
                 Dim ChannelHash As New Hashtable
                 Dim ChannelNumber As Integer
                 For t As Integer = 0 To ConstCHANNEL_NUMBER - 1
@@ -182,6 +183,7 @@ Namespace Gui.WorkerThread
                                              NumberOfChannels & ")")
                         Dim TXCVRChannel As Channel.ChannelInfo = Transceiver.Channels.Create
                         Channels.Add(TXCVRChannel)
+                        ChannelSlots.Add(t)
                         TXCVRChannel.TransceiverID = Transceiver.TransceiverID
                         ' Channel number and frequencies are packed BCD, one decimal digit per
                         ' nibble. For example, &H0123 becomes 123.
@@ -225,9 +227,8 @@ Namespace Gui.WorkerThread
 
                 m_Controller.SetPercent(40)
                 m_Controller.Display("Creating Scan Tables")
-                ' ChannelIndex is compared with itemA, the position in the Channels list. That
-                ' position counts only non-empty slots, so it equals the slot index t only while
-                ' no empty slot comes before the channel. One channel listed in several slots of a
+                ' ChannelIndex is compared with the memory slot index t recorded for the channel
+                ' at position itemA in the Channels list. One channel listed in several slots of a
                 ' table gets one row per slot.
                 For itemA As Integer = 0 To Channels.Count - 1
                     Dim currentChannel As Channel.ChannelInfo = Channels.Item(itemA)
@@ -236,7 +237,7 @@ Namespace Gui.WorkerThread
                         Dim ChannelIndex As Integer
                         For itemC As Integer = 0 To ConstSCANTABLESLOTS - 1
                             DllDeclarations.GetScanTableMember(itemC, ChannelIndex)
-                            If ChannelIndex = itemA Then
+                            If ChannelIndex = CInt(ChannelSlots.Item(itemA)) Then
                                 Dim newScanTable As ScanTable.ScanTableInfo = _
                                 Transceiver.ScanTables.Create
 
@@ -689,14 +690,14 @@ Namespace Gui.WorkerThread
                 ' If Address and Alias are not set then ignore the Network. '
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
                 If Not newNetworkTable.NetworkAlias.Equals(String.Empty) AndAlso _
-                    Not newNetworkTable.Address.Equals(String.Empty) Then
+                    Not newNetworkTable.Address.Equals(String.Empty) AndAlso _
+                    Not PresetMapHashTable(newNetworkTable.PresetMap.ToString()) Is Nothing Then
                     Dim newNetwork As ALE.Library.Network = ALE.Library.Network.NewNetwork(Transceiver.TransceiverID, Transceiver.Parent.ConnectionString)
 
                     newNetwork.Alias = newNetworkTable.NetworkAlias
                     newNetwork.Address = newNetworkTable.Address
                     newNetwork.NetworkSlotPad = newNetworkTable.NetworkSlotPad
-                    ' The network's preset map slot must be one of those stored above, because the
-                    ' value is cast and its ID read with no Nothing check.
+                    ' Networks whose preset map slot was not stored are skipped by the check above.
                     newNetwork.PresetMapID = DirectCast(PresetMapHashTable(newNetworkTable.PresetMap.ToString()), ALE.Library.PresetMap).ID
 
                     newNetwork.Save()
@@ -836,9 +837,11 @@ Namespace Gui.WorkerThread
             newSystemSettings.SinadThreshold = SystemSettings.SinadThreshold
             newSystemSettings.SINADVsBER = SystemSettings.SinadVsBER
             newSystemSettings.GlobalAutoResponse = SystemSettings.GlobalAutomaticResponse
-            ' CallSettings.ScanListSelection must name a stored preset map, because the lookup is
-            ' cast and its ID read with no Nothing check.
-            newSystemSettings.ScanTable = DirectCast(PresetMapHashTable(CallSettings.ScanListSelection.ToString), ALE.Library.PresetMap).ID
+            ' If CallSettings.ScanListSelection names a preset map that was not stored, ScanTable
+            ' is left unset.
+            If Not PresetMapHashTable(CallSettings.ScanListSelection.ToString) Is Nothing Then
+                newSystemSettings.ScanTable = DirectCast(PresetMapHashTable(CallSettings.ScanListSelection.ToString), ALE.Library.PresetMap).ID
+            End If
             newSystemSettings.Save()
 
             'Assign Data TxcvrSoundingSettings variable.

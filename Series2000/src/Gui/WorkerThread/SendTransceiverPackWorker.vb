@@ -92,9 +92,8 @@ Namespace Gui.WorkerThread
 
                 m_Controller.SetPercent(30)
                 m_Controller.Display("Setting Channels")
-                ' Channels fill the slots from 0 in list order, so a channel's slot is also its
-                ' position among the used slots, which the receive path's scan tables and ALE
-                ' channel presets count by. ChannelSlots gives the slot by channel ID.
+                ' Channels fill the slots from 0 in list order. ChannelSlots gives the slot by
+                ' channel ID, as the scan tables and ALE channel presets name channels by slot.
                 Dim ChannelSlots As New Hashtable
                 For t As Integer = 0 To ConstCHANNEL_NUMBER - 1
                     If t < m_Transceiver.Channels.Count Then
