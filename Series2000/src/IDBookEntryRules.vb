@@ -23,8 +23,8 @@ Public Class IDBookEntryRules
             Return False
         End If
 
-        ' IsNumeric accepts anything Visual Basic can convert to a number, for example "1.5".
-        If Not IsNumeric(SelcallID) Then
+        ' Only the digits 0 to 9 are accepted, so "1.5", "-1" or "1E2" fail.
+        If Not System.Text.RegularExpressions.Regex.IsMatch(SelcallID, "\A[0-9]+\z") Then
             Dim mssg As String = "Selcall ID must be numeric."
             Dim hdr As String = "Invalid Selcall ID"
             MessageBox.Show(owner, mssg, hdr, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
