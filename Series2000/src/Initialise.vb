@@ -28,7 +28,7 @@ Public Class Initialise
 
                     System.Diagnostics.Debug.Listeners.Add(New System.Diagnostics.TextWriterTraceListener(fs))
 
-                Catch exp As Exception
+                Catch exp As System.IO.IOException
                     MessageBox.Show("An instance of Programming Software is already running. Please close it first before trying again.", "Programming Software", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
                     Return
                 End Try
@@ -49,6 +49,7 @@ Public Class Initialise
                 ' fs is Nothing when the log could not be opened. The Return above still runs this
                 ' block.
                 If Not IsNothing(fs) Then
+                    System.Diagnostics.Debug.Flush()
                     fs.Flush()
                     fs.Close()
                 End If
