@@ -44,7 +44,13 @@ Public Class NameValueParser
 
             'given one mapping, retrieve the data field
             '<logical name>=<parse name> '<data field delimiter>
-            Dim nTemp As Integer = InStr(str, entry.Value & m_nameValueDelimiter, CompareMethod.Text) + Len(entry.Value) + Len(m_nameValueDelimiter)
+            ' Searching with a leading field delimiter matches only whole names at the start of a field.
+            Dim nFound As Integer = InStr(m_fieldDelimiter & str, m_fieldDelimiter & entry.Value & m_nameValueDelimiter, CompareMethod.Text)
+            If nFound < 1 Then
+                m_friendlyNameToValue.Item(entry.Key) = ""
+                Continue For
+            End If
+            Dim nTemp As Integer = nFound + Len(entry.Value) + Len(m_nameValueDelimiter)
             ' Example with str "A:1,B:2", parse name "B", ":" and ",": "B:" is found at 5, so
             ' nTemp = 5 + 1 + 1 = 7. No "," follows, so nField = 8 and Mid(str, 7, 1) gives "2".
             Dim nField As Integer = InStr(nTemp, str, m_fieldDelimiter, CompareMethod.Text)
