@@ -136,7 +136,7 @@ Public Class DChannel
 	''' <summary>
 	''' Sends the inserts, updates and deletes of the Channel table in ds and returns the same
 	''' data set, with inserted rows carrying their stored IDs. Any exception from Update is
-	''' caught here, so the caller sees none, and RecordsAffected keeps its earlier value.
+	''' passed on to the caller, and RecordsAffected keeps its earlier value.
 	''' </summary>
 	Public Function UpdateChannelEntries(ByVal ds As DataSet) As DataSet
 
@@ -152,6 +152,7 @@ Public Class DChannel
 			m_RecordsAffected = m_DataAdapter.Update(ds, TABLE_NAME)
 			RemoveHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
 		Catch
+			Throw
 		End Try
 
 		Return ds
@@ -184,7 +185,7 @@ Public Class DChannel
 		Dim cmdSelectRow As OleDbCommand = New OleDbCommand("SELECT * FROM " & TableName & " WHERE " & PrimaryKeyColumnName & "= ?", conn)
 		Dim dc As DataColumn
 		Dim val As Object
-		Dim newRowData As OleDbDataReader
+		Dim newRowData As OleDbDataReader = Nothing
 
 		cmdSelectRow.Parameters.Add(PARAM_ID, OleDbType.Integer).Value = ID
 
@@ -192,23 +193,28 @@ Public Class DChannel
 			conn.Open()
 		End If
 
-		' CloseConnection closes conn when the reader is closed.
-		newRowData = cmdSelectRow.ExecuteReader(CommandBehavior.CloseConnection)
-		newRowData.Read()
+		Try
+			' CloseConnection closes conn when the reader is closed.
+			newRowData = cmdSelectRow.ExecuteReader(CommandBehavior.CloseConnection)
+			newRowData.Read()
 
-		' Columns that are not read-only are overwritten with the stored values.
-		For Each dc In e.Row.Table.Columns
-			If Not (dc.ReadOnly) Then
-				val = newRowData(dc.ColumnName)
-				e.Row(dc.ColumnName) = newRowData(dc.ColumnName)
+			' Columns that are not read-only are overwritten with the stored values.
+			For Each dc In e.Row.Table.Columns
+				If Not (dc.ReadOnly) Then
+					val = newRowData(dc.ColumnName)
+					e.Row(dc.ColumnName) = newRowData(dc.ColumnName)
+				End If
+			Next
+		Finally
+			If newRowData IsNot Nothing Then
+				newRowData.Close()
 			End If
-		Next
-		newRowData.Close()
+			If conn.State <> ConnectionState.Closed Then
+				conn.Close()
+			End If
+		End Try
 		' Marks the row unchanged so the copied values are not sent back as an edit.
 		e.Row.AcceptChanges()
-		If conn.State <> ConnectionState.Closed Then
-			conn.Close()
-		End If
 
 	End Sub
 
