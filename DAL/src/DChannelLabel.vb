@@ -77,7 +77,7 @@ Public Class DChannelLabel
 	End Function
 
 	''' <summary>
-	''' ds must be a DataSet. Errors from Update are caught here, and RecordsAffected keeps its
+	''' ds must be a DataSet. Errors from Update are passed to the caller, and RecordsAffected keeps its
 	''' earlier value.
 	''' </summary>
 	Public Function UpdateChannelLabelEntries(ByVal ds As Object) As DataSet
@@ -92,6 +92,7 @@ Public Class DChannelLabel
 			m_RecordsAffected = m_DataAdapter.Update(CType(ds, DataSet), TABLE_NAME)
 			RemoveHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
 		Catch
+			Throw
 		End Try
 
 		Return CType(ds, DataSet)
