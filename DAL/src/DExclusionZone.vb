@@ -180,27 +180,35 @@ Public Class DExclusionZone
         End If
 
         'Create datareader to retrieve record from database
-        Dim dr As System.Data.OleDb.OleDbDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
-        dr.Read()
+        Dim dr As System.Data.OleDb.OleDbDataReader = Nothing
+        Try
+            dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+            If dr.Read() Then
 
-        Dim dc As DataColumn
+                Dim dc As DataColumn
 
-        'Transfer record from database to dataset
-        For Each dc In e.Row.Table.Columns
-            ' Read-only columns are skipped because assigning to them raises an exception.
-            If dc.ReadOnly = False Then
-                e.Row(dc.ColumnName) = dr(dc.ColumnName)
+                'Transfer record from database to dataset
+                For Each dc In e.Row.Table.Columns
+                    ' Read-only columns are skipped because assigning to them raises an exception.
+                    If dc.ReadOnly = False Then
+                        e.Row(dc.ColumnName) = dr(dc.ColumnName)
+                    End If
+                Next
             End If
-        Next
 
-        'Close Database
-        dr.Close()
-        ' Marks the refreshed row Unchanged, so the copied values are not sent again as an
-        ' edit.
-        e.Row.AcceptChanges()
-        If cmd.Connection.State <> ConnectionState.Closed Then
-            cmd.Connection.Close()
-        End If
+            'Close Database
+            dr.Close()
+            ' Marks the refreshed row Unchanged, so the copied values are not sent again as an
+            ' edit.
+            e.Row.AcceptChanges()
+        Finally
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then
+                dr.Close()
+            End If
+            If cmd.Connection.State <> ConnectionState.Closed Then
+                cmd.Connection.Close()
+            End If
+        End Try
 
     End Sub
 
