@@ -93,6 +93,7 @@ Public Class DIdBookEntry
         Dim cmd As OleDb.OleDbCommand = Nothing
         Dim conn As OleDb.OleDbConnection = New OleDb.OleDbConnection(ConnString)
         conn.Open()
+        Try
         ' The restrictions are catalog, schema, table and column. Zero rows returned means the
         ' column does not exist.
         Dim dt As System.Data.DataTable = conn.GetOleDbSchemaTable( _
@@ -126,7 +127,9 @@ Public Class DIdBookEntry
             cmd.ExecuteNonQuery()
         End If
 
-        conn.Close()
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
 
