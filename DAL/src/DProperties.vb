@@ -42,6 +42,7 @@ Public Class DProperties
         Dim UpdateCmd As OleDbCommand
         Dim UpdateConn As New OleDbConnection(ConnString)
         UpdateConn.Open()
+        Try
         ' The restrictions are catalog, schema, table name and table type. No rows means the
         ' table does not exist.
         Dim dt As DataTable = UpdateConn.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, TABLE_NAME, Nothing})
@@ -68,7 +69,9 @@ Public Class DProperties
             UpdateCmd.ExecuteNonQuery()
         End If
 
-        UpdateConn.Close()
+        Finally
+            UpdateConn.Close()
+        End Try
     End Sub
 
 
@@ -98,13 +101,14 @@ Public Class DProperties
         m_DataAdapter.InsertCommand = CreateInsertCommand()
         m_DataAdapter.DeleteCommand = CreateDeleteCommand()
 
-        ' Any exception from Update is swallowed. The caller gets the same DataSet back with
-        ' no sign of failure, and rows not yet sent keep their pending changes.
+        ' Any exception from Update is passed on to the caller, and rows not yet sent keep
+        ' their pending changes.
         Try
             AddHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
             m_DataAdapter.Update(CType(ds, DataSet), TABLE_NAME)
             RemoveHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
         Catch ex As Exception
+            Throw
         End Try
 
         Return CType(ds, DataSet)
