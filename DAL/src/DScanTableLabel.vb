@@ -60,7 +60,7 @@ Public Class DScanTableLabel
     End Function
 
     ''' <summary>
-    ''' Writes pending changes of the ScanTableLabel table in ds and returns the same ds. Unlike
+    ''' Writes pending changes of the ScanTableLabel table in ds and returns the same ds. As in
     ''' DScanTable, an exception from Update reaches the caller and RecordsAffected keeps its
     ''' earlier value.
     ''' </summary>
