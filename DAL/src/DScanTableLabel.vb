@@ -35,9 +35,14 @@ Public Class DScanTableLabel
     Public Function SelectAllScanTableLabelEntries() As DataSet
         Dim da As New OleDbDataAdapter(CreateSelectCommand)
         Dim dsScanTableLabel As New DataSet
-        ' FillSchema takes key and column settings from the database. The negative temporary keys
-        ' that SelectScanTableLabelEntries sets up are not applied here.
+        ' FillSchema takes key and column settings from the database. The ID column then gets the
+        ' same writable, negative temporary keys that SelectScanTableLabelEntries sets up.
         da.FillSchema(dsScanTableLabel, SchemaType.Mapped, TABLE_NAME)
+        With dsScanTableLabel.Tables(TABLE_NAME).Columns("ID")
+            .ReadOnly = False
+            .AutoIncrementSeed = -1
+            .AutoIncrementStep = -1
+        End With
         da.Fill(dsScanTableLabel, TABLE_NAME)
         Return dsScanTableLabel
     End Function
