@@ -521,6 +521,7 @@ Public Class DTransceiverSettings
         ' Opening here makes a bad connection string or a missing database fail in the constructor
         ' rather than at the first query.
         cn.Open()
+        Try
 
         ' The restrictions are catalog, schema, table and column. Any row returned means
         ' SecurityLevel already exists, so running this on every construction alters the table at
@@ -534,7 +535,9 @@ Public Class DTransceiverSettings
             ' OleDbType.Integer used for its parameter.
             cmd.ExecuteNonQuery()
         End If
-        cn.Close()
+        Finally
+            cn.Close()
+        End Try
     End Sub
 
     ''' <summary>
