@@ -72,6 +72,7 @@ Public Class DTransceivers
         Dim cmd As OleDb.OleDbCommand
         conn = New OleDb.OleDbConnection(ConnString)
         conn.Open()
+        Try
 
         ' The restriction array is catalog, schema, table, column. Zero rows back means the column
         ' is absent from Transceiver. Each check runs on every construction, so a database that
@@ -118,7 +119,9 @@ Public Class DTransceivers
             cmd.ExecuteNonQuery()
         End If
     
-        conn.Close()
+        Finally
+            conn.Close()
+        End Try
     End Sub
 
     Public Function SelectAllTransceivers() As DataSet
@@ -198,6 +201,7 @@ Public Class DTransceivers
             m_RecordsAffected = m_DataAdapter.Update(CType(ds, DataSet), TABLE_NAME)
             RemoveHandler m_DataAdapter.RowUpdated, AddressOf OnRowUpdated
         Catch
+            Throw
         End Try
         Return CType(ds, DataSet)
     End Function
