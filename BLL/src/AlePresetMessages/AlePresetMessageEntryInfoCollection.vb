@@ -90,6 +90,9 @@ Public Class AlePresetMessageEntryInfoCollection
 				Remove(line)
 			End If
 		Next
+		For Each dr In m_ds.Tables(TABLE_NAME).Select("", "", DataViewRowState.Added)
+			dr.RejectChanges()
+		Next
 	End Sub
 
 	Public Sub Sort()
