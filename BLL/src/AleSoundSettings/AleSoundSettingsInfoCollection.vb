@@ -78,11 +78,11 @@ Namespace BLL.AleSoundSettings
 
 
             Dim dr As DataRow
-            ' GetChanges returns Nothing when no row is deleted, hence the check below. Modified
+            ' Select returns the table's own deleted rows, not copies. Modified
             ' rows are left as edited.
-            Dim deletedRows As DataTable = m_ds.Tables(TABLE_NAME).GetChanges(DataRowState.Deleted)
+            Dim deletedRows As DataRow() = m_ds.Tables(TABLE_NAME).Select(Nothing, Nothing, DataViewRowState.Deleted)
             If deletedRows IsNot Nothing Then
-                For Each dr In deletedRows.Rows
+                For Each dr In deletedRows
                     dr.RejectChanges()
                     Add(New AleSoundSettingsInfo(Me, dr))
                 Next
@@ -98,6 +98,9 @@ Namespace BLL.AleSoundSettings
                 If li.RowStatus = DataRowState.Added Then
                     [Remove](li)
                 End If
+            Next
+            For Each dr In m_ds.Tables(TABLE_NAME).Select(Nothing, Nothing, DataViewRowState.Added)
+                dr.RejectChanges()
             Next
         End Sub
 
