@@ -94,7 +94,7 @@ Public Class AleSystemSettingsInfoCollection
         ' GetChanges returns Nothing when no rows are deleted, hence the check.
         deletedRows = m_ds.Tables(TABLE_NAME).GetChanges(DataRowState.Deleted)
         If Not deletedRows Is Nothing Then
-            For Each row In deletedRows.Rows
+            For Each row In m_ds.Tables(TABLE_NAME).Select("", "", DataViewRowState.Deleted)
                 row.RejectChanges()
                 Me.Add(New AleSystemSettingsInfo(Me, row))
             Next
@@ -105,6 +105,9 @@ Public Class AleSystemSettingsInfoCollection
             If t.RowStatus = DataRowState.Added Then
                 Me.Remove(t)
             End If
+        Next
+        For Each row In m_ds.Tables(TABLE_NAME).Select("", "", DataViewRowState.Added)
+            row.RejectChanges()
         Next
     End Sub
 
