@@ -111,7 +111,7 @@ Namespace BLL.Channel
             ' GetChanges returns Nothing when no row is marked Deleted, hence the check.
             Dim deletedRows As DataTable = m_ds.Tables(TABLE_NAME).GetChanges(DataRowState.Deleted)
             If deletedRows IsNot Nothing Then
-                For Each dr In deletedRows.Rows 'This is for objects that were deleted and applied to the DatBase.
+                For Each dr In m_ds.Tables(TABLE_NAME).Select("", "", DataViewRowState.Deleted) 'This is for objects that were deleted and applied to the DatBase.
                     dr.RejectChanges()
                     Me.List.Add(New ChannelInfo(Me, dr)) 'Re-add those row(s). 
                 Next
@@ -125,6 +125,11 @@ Namespace BLL.Channel
                 If oSource.RowStatus = DataRowState.Added Then 'Remove rows that were added.
                     Remove(oSource)
                 End If
+            Next
+
+            ' Take the added rows out of the table as well, so Update does not insert them.
+            For Each dr In m_ds.Tables(TABLE_NAME).Select("", "", DataViewRowState.Added)
+                dr.RejectChanges()
             Next
         End Sub
 
