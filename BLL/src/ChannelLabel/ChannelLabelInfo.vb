@@ -34,6 +34,7 @@ Namespace BLL.ChannelLabel
         Public Sub New(ByVal Container As ChannelLabelInfoCollection, ByVal Row As DataRow)
             m_Container = Container
             m_Row = Row
+            mIsNew = (Row.RowState = DataRowState.Added OrElse Row.RowState = DataRowState.Detached)
             AddHandler ChannelLabelItemChanged, AddressOf OnChannelLabelItemChanged
         End Sub
 
@@ -197,8 +198,8 @@ Namespace BLL.ChannelLabel
         End Sub
 
         ''' <summary>
-        ''' Starts True for every instance, loaded rows included, so a CancelEdit before any EndEdit
-        ''' removes the item from its collection.
+        ''' True only when the row is new (Added or Detached) at construction, so a CancelEdit before
+        ''' any EndEdit removes only a new item from its collection.
         ''' </summary>
         Dim mIsNew As Boolean = True
         Dim mOldProduct As String
