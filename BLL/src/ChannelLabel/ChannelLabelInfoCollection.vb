@@ -120,10 +120,10 @@ Namespace BLL.ChannelLabel
             Dim oSource As ChannelLabelInfo
 
             Dim dr As DataRow
-            ' GetChanges returns Nothing when no row is marked Deleted.
-            Dim deletedRows As DataTable = m_ds.Tables(TABLE_NAME).GetChanges(DataRowState.Deleted)
+            ' Select returns the rows of the table itself that are marked Deleted.
+            Dim deletedRows As DataRow() = m_ds.Tables(TABLE_NAME).Select(Nothing, Nothing, DataViewRowState.Deleted)
             If deletedRows IsNot Nothing Then
-                For Each dr In deletedRows.Rows
+                For Each dr In deletedRows
                     dr.RejectChanges()
                     Me.List.Add(New ChannelLabelInfo(Me, dr))
                 Next
@@ -135,6 +135,10 @@ Namespace BLL.ChannelLabel
                 If oSource.RowStatus = DataRowState.Added Then
                     Me.List.Remove(oSource)
                 End If
+            Next
+
+            For Each dr In m_ds.Tables(TABLE_NAME).Select(Nothing, Nothing, DataViewRowState.Added)
+                dr.RejectChanges()
             Next
         End Sub
 
