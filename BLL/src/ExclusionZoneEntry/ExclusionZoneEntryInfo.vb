@@ -42,6 +42,7 @@ Namespace BLL.ExclusionZoneEntry
         Public Sub New(ByVal Parent As ExclusionZoneEntryInfoCollection, ByVal dr As DataRow)
             m_Container = Parent
             m_Row = dr
+            mIsNew = (dr.RowState = DataRowState.Added OrElse dr.RowState = DataRowState.Detached)
             AddHandler ExclusionZoneEntryChanged, AddressOf OnExclusionZoneEntryChanged
         End Sub
 
@@ -233,8 +234,8 @@ Namespace BLL.ExclusionZoneEntry
 
         Private mEditing As Boolean
         ''' <summary>
-        ''' Starts True for every instance, including ones built from loaded rows. Only EndEdit or
-        ''' CancelEdit clears it.
+        ''' Starts True only for instances whose row is Added or Detached, not for ones built from
+        ''' loaded rows. Only EndEdit or CancelEdit clears it.
         ''' </summary>
         Private mIsNew As Boolean = True
         Private mOldProduct As String
