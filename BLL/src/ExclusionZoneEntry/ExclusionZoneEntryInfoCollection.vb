@@ -69,13 +69,13 @@ Namespace BLL.ExclusionZoneEntry
                 Return False
             End If
 
-            ' All comparisons are strict, so shared edges are allowed. With 2000000–3000000
-            ' stored, 3000000–4000000 passes, but 1500000–2500000 fails because its high edge
-            ' falls inside.
+            ' Shared edges are allowed. With 2000000–3000000 stored, 3000000–4000000 passes, but
+            ' 1500000–2500000 fails because its high edge falls inside, and 2000000–3000000 fails
+            ' because it encloses the stored zone.
             For Each zoneInfo As ExclusionZoneEntryInfo In List
                 If zoneInfo IsNot ZoneEntrySkip Then
                     ' Check to see if the new range encloses an existing entry
-                    If LowValue < zoneInfo.Low And HighValue > zoneInfo.High Then
+                    If LowValue <= zoneInfo.Low And HighValue >= zoneInfo.High Then
                         Return False
                     End If
 
@@ -159,10 +159,10 @@ Namespace BLL.ExclusionZoneEntry
 
             Dim obj As ExclusionZoneEntryInfo
             Dim dr As DataRow
-            Dim deletedRows As DataTable = m_ds.Tables(TABLE_NAME).GetChanges(DataRowState.Deleted)
+            Dim deletedRows As DataRow() = m_ds.Tables(TABLE_NAME).Select("", "", DataViewRowState.Deleted)
 
             If deletedRows IsNot Nothing Then
-                For Each dr In deletedRows.Rows
+                For Each dr In deletedRows
                     dr.RejectChanges()
                     Add(New ExclusionZoneEntryInfo(Me, dr))
                 Next
@@ -175,6 +175,10 @@ Namespace BLL.ExclusionZoneEntry
                 If obj.RowStatus = DataRowState.Added Then
                     Remove(obj)
                 End If
+            Next
+
+            For Each dr In m_ds.Tables(TABLE_NAME).Select("", "", DataViewRowState.Added)
+                dr.RejectChanges()
             Next
 
         End Sub
