@@ -61,6 +61,7 @@ Namespace BLL.IdBookEntry
 		Sub New(ByVal Parent As IdBookEntryInfoCollection, ByVal dr As DataRow)
 			m_Container = Parent
 			m_Row = dr
+			mIsNew = (dr.RowState = DataRowState.Added)
 
 			' Every setter raises IdBookEntryChanged. Forwarding it lets the collection raise
 			' ItemChanged at this entry's index, or at -1 if the entry is no longer in the list.
@@ -295,9 +296,9 @@ Namespace BLL.IdBookEntry
 #Region " IEditableObject "
 		Private mEditing As Boolean
 		''' <summary>
-		''' mIsNew starts True for every entry, loaded ones included. A CancelEdit before any
-		''' EndEdit therefore raises RemoveMe, and the collection drops the entry from the list. Its
-		''' DataRow is left untouched.
+		''' mIsNew starts True only for an entry whose row is in Added state when it is built, as
+		''' with Create. A CancelEdit before any EndEdit then raises RemoveMe, and the collection
+		''' drops the entry from the list. Its DataRow is left untouched.
 		''' </summary>
 		Private mIsNew As Boolean = True
 		Private mOldProduct As String
@@ -466,13 +467,13 @@ Namespace BLL.IdBookEntry
 		Public Sub Undo()
 			Dim IdBookEntry As IdBookEntryInfo
 			Dim row As DataRow
-			Dim deletedRows As DataTable
+			Dim deletedRows As DataRow()
 			Dim i As Integer
 
 			'Restore any deleted rows
-			deletedRows = m_ds.Tables(TABLE_NAME).GetChanges(DataRowState.Deleted)
+			deletedRows = m_ds.Tables(TABLE_NAME).Select(Nothing, Nothing, DataViewRowState.Deleted)
 			If deletedRows IsNot Nothing Then
-				For Each row In deletedRows.Rows
+				For Each row In deletedRows
 					row.RejectChanges()
 					Add(New IdBookEntryInfo(Me, row))
 				Next
@@ -485,6 +486,8 @@ Namespace BLL.IdBookEntry
 					Remove(IdBookEntry)
 				End If
 			Next
+			m_ds.Tables(TABLE_NAME).RejectChanges()
+			RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.Reset, 0))
 		End Sub
 
 		Public Sub Sort()
