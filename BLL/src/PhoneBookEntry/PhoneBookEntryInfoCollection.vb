@@ -79,11 +79,11 @@ Public Class PhoneBookEntryInfoCollection
 		'********************************************************************************
 		'Restore any rows marked for deletion
 		Dim dr As DataRow
-		' GetChanges returns Nothing when no row is marked deleted. Each deleted row gets a new
+		' Select returns the table's own rows that are marked deleted. Each deleted row gets a new
 		' wrapper appended at the end.
-		Dim deletedRows As DataTable = m_ds.Tables(TABLE_NAME).GetChanges(DataRowState.Deleted)
+		Dim deletedRows As DataRow() = m_ds.Tables(TABLE_NAME).Select(Nothing, Nothing, DataViewRowState.Deleted)
 		If deletedRows IsNot Nothing Then
-			For Each dr In deletedRows.Rows
+			For Each dr In deletedRows
 				dr.RejectChanges()
 				'need to add this row back as a PhoneBookEntryInfo object
 				Me.Add(New PhoneBookEntryInfo(Me, dr))
@@ -101,6 +101,8 @@ Public Class PhoneBookEntryInfoCollection
 			End If
 
 		Next
+		'Drop added rows and revert modified rows in the table
+		m_ds.Tables(TABLE_NAME).RejectChanges()
 	End Sub
 #End Region
 
