@@ -41,6 +41,7 @@ Public Class ScanTableInfo
 	Public Sub New(ByVal Parent As ScanTableInfoCollection, ByVal dr As DataRow)
 		m_Container = Parent
 		m_Row = dr
+		mIsNew = (dr.RowState = DataRowState.Added OrElse dr.RowState = DataRowState.Detached)
 
 		' Every setter raises ScanTableChanged, and this handler turns it into an ItemChanged
 		' notification on the container, so bound lists refresh.
@@ -90,8 +91,8 @@ Public Class ScanTableInfo
 		Dim status As DataRowState = Me.RowStatus
 
 		If status = DataRowState.Deleted Then
-			m_Container.Add(Me)
 			m_Row.RejectChanges()
+			m_Container.Add(Me)
 			RaiseEvent ScanTableChanged(Me, New System.EventArgs)
 		ElseIf status = DataRowState.Modified Then
 			m_Row.RejectChanges()
