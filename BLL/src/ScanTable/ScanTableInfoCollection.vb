@@ -166,6 +166,9 @@ Public Class ScanTableInfoCollection
 		For ndx = 0 To notInDB.Count - 1
 			Me.Remove(CType(notInDB.Item(ndx), ScanTableInfo))
 		Next
+
+		' Added rows leave the table and modified rows get their original values back.
+		m_ds.Tables(TABLE_NAME).RejectChanges()
 	End Sub
 
 	Default Public ReadOnly Property Item(ByVal index As Integer) As ScanTableInfo
