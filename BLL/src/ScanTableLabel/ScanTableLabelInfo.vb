@@ -34,6 +34,7 @@ Public Class ScanTableLabelInfo
 	Public Sub New(ByVal Parent As ScanTableLabelInfoCollection, ByVal dr As DataRow)
 		m_Container = Parent
 		m_Row = dr
+		mIsNew = (dr.RowState = DataRowState.Added OrElse dr.RowState = DataRowState.Detached)
 
 		' Every setter raises this event, which the container turns into a list-changed
 		' notification for bound lists.
