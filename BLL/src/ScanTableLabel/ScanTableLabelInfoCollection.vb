@@ -78,10 +78,10 @@ Public Class ScanTableLabelInfoCollection
 
     Public Sub Undo()
         Dim STLabelInfo As ScanTableLabelInfo
-        ' GetChanges returns a copy of the deleted rows, or Nothing when there are none.
-        Dim DeletedRows As DataTable = m_ds.Tables(TABLE_NAME).GetChanges(DataRowState.Deleted)
+        ' Select returns the table's own deleted rows, so rejecting them restores the real rows.
+        Dim DeletedRows As DataRow() = m_ds.Tables(TABLE_NAME).Select(Nothing, Nothing, DataViewRowState.Deleted)
         If Not DeletedRows Is Nothing Then
-            For Each STRow As DataRow In DeletedRows.Rows
+            For Each STRow As DataRow In DeletedRows
                 STRow.RejectChanges()
                 List.Add(New ScanTableLabelInfo(Me, STRow))
             Next
@@ -94,6 +94,9 @@ Public Class ScanTableLabelInfoCollection
             If STLabelInfo.RowStatus = DataRowState.Added Then
                 List.Remove(STLabelInfo)
             End If
+        Next
+        For Each STRow As DataRow In m_ds.Tables(TABLE_NAME).Select(Nothing, Nothing, DataViewRowState.Added)
+            STRow.RejectChanges()
         Next
 
     End Sub
