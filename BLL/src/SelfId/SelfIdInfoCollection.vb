@@ -109,9 +109,9 @@ Public Class SelfIdInfoCollection
         Dim row As DataRow
 
         'handle deletions
-        Dim deleted As DataTable = m_ds.Tables("SelfId").GetChanges(DataRowState.Deleted)
+        Dim deleted() As DataRow = m_ds.Tables("SelfId").Select("", "", DataViewRowState.Deleted)
         If deleted IsNot Nothing Then
-            For Each row In deleted.Rows
+            For Each row In deleted
                 row.RejectChanges()
                 Me.Add(New selfidInfo(Me, row))
             Next
@@ -124,6 +124,9 @@ Public Class SelfIdInfoCollection
                 Me.Remove(selfid)
             End If
         Next Ctr
+        For Each row In m_ds.Tables("SelfId").Select("", "", DataViewRowState.Added)
+            row.RejectChanges()
+        Next
     End Sub
 
     Public Sub Sort()
