@@ -207,15 +207,20 @@ Namespace BLL.Transceiver
         Public Sub Undo()
             ' Deleted rows are restored and wrapped again before the Added pass, so the restored
             ' rows, now Unchanged, are not removed by the loop below.
-            For Each DataRow As DataRow In m_ds.Tables(TABLE_NAME).GetChanges(DataRowState.Deleted).Rows
+            For Each DataRow As DataRow In m_ds.Tables(TABLE_NAME).Select(String.Empty, String.Empty, DataViewRowState.Deleted)
                 DataRow.RejectChanges()
                 Add(New TransceiverInfo(Me, DataRow))
             Next
 
-            For Each TransceiverInfo As TransceiverInfo In Me
+            For i As Integer = Count - 1 To 0 Step -1
+                Dim TransceiverInfo As TransceiverInfo = Item(i)
                 If TransceiverInfo.RowStatus = DataRowState.Added Then
                     Remove(TransceiverInfo)
                 End If
+            Next
+
+            For Each DataRow As DataRow In m_ds.Tables(TABLE_NAME).Select(String.Empty, String.Empty, DataViewRowState.Added)
+                DataRow.RejectChanges()
             Next
         End Sub
 
