@@ -112,11 +112,11 @@ Public Class TransceiverSettingsInfoCollection
         Dim dr As DataRow
         Dim TransceiverSettingItem As TransceiverSettingsInfo
 
-        ' GetChanges returns a copy, or Nothing when there are no deleted rows. The restored rows
-        ' and the items wrapping them belong to that copy, not to m_ds.
-        Dim deletedRows As DataTable = m_ds.Tables(TABLE_NAME).GetChanges(DataRowState.Deleted)
+        ' Select returns the deleted rows of m_ds itself, so the restored rows and the items
+        ' wrapping them belong to m_ds.
+        Dim deletedRows As DataRow() = m_ds.Tables(TABLE_NAME).Select(Nothing, Nothing, DataViewRowState.Deleted)
         If Not deletedRows Is Nothing Then
-            For Each dr In deletedRows.Rows
+            For Each dr In deletedRows
                 dr.RejectChanges()
                 Me.Add(New TransceiverSettingsInfo(Me, dr))
             Next
@@ -129,6 +129,10 @@ Public Class TransceiverSettingsInfoCollection
             If TransceiverSettingItem.RowStatus = DataRowState.Added Then
                 Me.Remove(TransceiverSettingItem)
             End If
+        Next
+
+        For Each dr In m_ds.Tables(TABLE_NAME).Select(Nothing, Nothing, DataViewRowState.Added)
+            dr.RejectChanges()
         Next
     End Sub
 
