@@ -30,6 +30,7 @@ Public Class AlePresetMessageEntryInfo
   Public Sub New(ByVal Parent As AlePresetMessageEntryInfoCollection, ByVal dr As DataRow)
     m_Container = Parent
     m_Row = dr
+    mIsNew = (dr.RowState = DataRowState.Added OrElse dr.RowState = DataRowState.Detached)
 
     ' Handling its own event turns every property set and undo into an ItemChanged on the
     ' container's list.
@@ -138,8 +139,8 @@ Public Class AlePresetMessageEntryInfo
   End Sub
 
   ''' <summary>
-  ''' mIsNew starts True, so CancelEdit before the first EndEdit raises RemoveMe and the collection
-  ''' drops the entry. The row is left as it is.
+  ''' mIsNew starts True for a new row only, so CancelEdit on it before the first EndEdit raises
+  ''' RemoveMe and the collection drops the entry. The row is left as it is.
   ''' </summary>
   Public Sub CancelEdit() Implements System.ComponentModel.IEditableObject.CancelEdit
     mEditing = False

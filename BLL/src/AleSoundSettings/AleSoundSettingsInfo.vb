@@ -79,6 +79,7 @@ Namespace BLL.AleSoundSettings
                        ByVal dr As DataRow)
             m_Container = Parent
             m_Row = dr
+            mIsNew = (dr.RowState = DataRowState.Added OrElse dr.RowState = DataRowState.Detached)
             AddHandler AleSoundSettingsChanged, AddressOf OnAleSoundSettingsChanged
         End Sub
 

@@ -84,6 +84,7 @@ Namespace BLL.AleSystemSettings
             m_Container = Parent
 
             m_Row = dr
+            mIsNew = (dr.RowState = DataRowState.Added OrElse dr.RowState = DataRowState.Detached)
             ' Each setter raises AleSystemSettingsChanged, and this handler forwards it to the
             ' container, so every assignment reaches the collection even when the new value equals
             ' the old one.

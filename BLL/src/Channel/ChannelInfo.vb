@@ -65,6 +65,7 @@ Namespace BLL.Channel
     Public Sub New(ByVal Container As ChannelInfoCollection, ByVal Row As DataRow)
       Me.m_Container = Container
       Me.m_Row = Row
+      Me.mIsNew = (Row.RowState = DataRowState.Added OrElse Row.RowState = DataRowState.Detached)
       ' Every setter raises ChannelChanged after its own event, so through this handler the
       ' collection hears about each field change.
       AddHandler ChannelChanged, AddressOf OnChannelChanged

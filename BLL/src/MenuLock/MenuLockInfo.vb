@@ -138,6 +138,7 @@ Public Class MenuLockInfo
     Public Sub New(ByVal Parent As MenuLockInfoCollection, ByVal dr As DataRow)
         m_Container = Parent
         m_Row = dr
+        mIsNew = (dr.RowState = DataRowState.Added OrElse dr.RowState = DataRowState.Detached)
         AddHandler Me.MenuLockEntryChanged, AddressOf OnMenuLockEntryChanged
     End Sub
 

@@ -33,6 +33,7 @@ Implements IEditableObject, IDataErrorInfo
 	Public Sub New(ByVal Parent As PhoneBookEntryInfoCollection, ByVal dr As DataRow)
         m_Container = Parent
         m_Row = dr
+        mIsNew = (dr.RowState = DataRowState.Added OrElse dr.RowState = DataRowState.Detached)
 
         ' Routes the general change event to the container, so a bound grid gets ItemChanged for
         ' this entry.
@@ -180,8 +181,8 @@ Implements IEditableObject, IDataErrorInfo
         mIsNew = False
     End Sub
     ''' <summary>
-    ''' Starts True for every instance, including wrappers of loaded rows. Until EndEdit runs,
-    ''' CancelEdit raises RemoveMe and the container drops the entry.
+    ''' Starts True for a new row only, not for wrappers of loaded rows. Until EndEdit runs,
+    ''' CancelEdit on it raises RemoveMe and the container drops the entry.
     ''' </summary>
     Private mIsNew As Boolean = True
 

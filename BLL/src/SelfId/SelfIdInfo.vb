@@ -24,6 +24,7 @@ Public Class SelfIdInfo
     Public Sub New(ByVal Container As SelfIdInfoCollection, ByVal Row As DataRow)
         m_Container = Container
         m_Row = Row
+        mIsNew = (Row.RowState = DataRowState.Added OrElse Row.RowState = DataRowState.Detached)
         ' Container must not be Nothing, or the first property change fails when it is forwarded.
         AddHandler SelfIDChanged, AddressOf OnSelfIDChanged
     End Sub

@@ -92,6 +92,7 @@ Namespace BLL.Transceiver
         Public Sub New(ByVal Parent As TransceiverInfoCollection, ByVal TransceiverDataRow As DataRow)
             m_Container = Parent
             m_Row = TransceiverDataRow
+            mIsNew = (TransceiverDataRow.RowState = DataRowState.Added OrElse TransceiverDataRow.RowState = DataRowState.Detached)
             ' The self ID list is loaded eagerly, so the AsString properties and the deletion
             ' handler work from the start. This reads Parent.ConnectionString, so m_Container must
             ' already be set above.

@@ -1441,6 +1441,7 @@ Namespace BLL.TransceiverSettings
       MyBase.New()
       Me.m_Container = Parent
       Me.m_Row = dr
+      Me.mIsNew = (dr.RowState = DataRowState.Added OrElse dr.RowState = DataRowState.Detached)
     End Sub
 
     ''' <summary>
@@ -1877,9 +1878,9 @@ Namespace BLL.TransceiverSettings
 
     Public Sub CancelEdit() Implements IEditableObject.CancelEdit
       mEditing = False
-      ' mIsNew starts True for every instance and only EndEdit or CancelEdit clears it. So the
-      ' first CancelEdit on any instance raises RemoveMe unless EndEdit ran first, and that
-      ' includes an instance wrapping a row loaded from storage. The flag is cleared before the
+      ' mIsNew starts True for a new row only, and only EndEdit or CancelEdit clears it. So the
+      ' first CancelEdit on a new instance raises RemoveMe unless EndEdit ran first; an instance
+      ' wrapping a row loaded from storage never raises it. The flag is cleared before the
       ' event, so a second CancelEdit raises nothing.
       If mIsNew Then
         mIsNew = False
