@@ -244,6 +244,7 @@ Public Class SystemSettings
                 ' A rejected value such as 601 or -1 leaves the stored timeout as it was.
                 If (Value >= ACTIVITY_TIMEOUT_MIN And Value <= ACTIVITY_TIMEOUT_MAX) Or Value = ACTIVITY_TIMEOUT_OFF Then
                     m_ActivityTimeout = Value
+                    BrokenRules.Assert("ActivityTimeout", "Activity Timeout must be between 0 and 600 inclusive", False)
                     MarkDirty()
                 Else
                     BrokenRules.Assert("ActivityTimeout", "Activity Timeout must be between 0 and 600 inclusive", True)
@@ -268,6 +269,8 @@ Public Class SystemSettings
                 If (Value > RETRIES_PER_SCAN_FIELD_MAX) Or (Value < RETRIES_PER_SCAN_FIELD_MIN) Then
                     BrokenRules.Assert("RetriesPerScanField", _
                         "RetriesPerScanFieldInvalid", True)
+                Else
+                    BrokenRules.Assert("RetriesPerScanField", "RetriesPerScanFieldInvalid", False)
                 End If
 
                 ' This runs whether or not the range check failed. A value of 150 is stored and
@@ -291,6 +294,8 @@ Public Class SystemSettings
                 If (Value > CALL_RETRY_LIMIT_MAX) Or (Value < CALL_RETRY_LIMIT_MIN) Then
                     BrokenRules.Assert("CallRetryLimit", _
                         "CallRetryLimitInvalid", True)
+                Else
+                    BrokenRules.Assert("CallRetryLimit", "CallRetryLimitInvalid", False)
                 End If
 
                 ' As with RetriesPerScanField, an out-of-range value is still stored.
@@ -315,6 +320,7 @@ Public Class SystemSettings
                     Case AutomaticTransmitEnum.Disable, _
                     AutomaticTransmitEnum.Enable
                         m_AutoTransmit = Value
+                        BrokenRules.Assert("AutomaticTransmit", "AutomaticTransmitInvalid", False)
                         MarkDirty()
                     Case Else
                         BrokenRules.Assert("AutomaticTransmit", "AutomaticTransmitInvalid", True)
@@ -337,6 +343,8 @@ Public Class SystemSettings
                 If (Value > LISTEN_TIME_MAX) Or (Value < LISTEN_TIME_MIN) Then
                     BrokenRules.Assert("ListenTime", String.Format( _
                     "Listen Time must be between {0} and {1} inclusive", LISTEN_TIME_MIN, LISTEN_TIME_MAX), True)
+                Else
+                    BrokenRules.Assert("ListenTime", String.Empty, False)
                 End If
 
                 ' As with RetriesPerScanField, an out-of-range value is still stored.
@@ -359,6 +367,7 @@ Public Class SystemSettings
                     Case StateEnum.Disable, StateEnum.Enable
 
                         m_AcceptAnycall = Value
+                        BrokenRules.Assert("AcceptAnycall", "AcceptAnycallInvalid", False)
                         MarkDirty()
                     Case Else
                         BrokenRules.Assert("AcceptAnycall", "AcceptAnycallInvalid", True)
@@ -378,6 +387,7 @@ Public Class SystemSettings
                 Select Case Value
                     Case StateEnum.Disable, StateEnum.Enable
                         m_AcceptAllcall = Value
+                        BrokenRules.Assert("AcceptAllcall", "AcceptAllcallInvalid", False)
                         MarkDirty()
                     Case Else
                         BrokenRules.Assert("AcceptAllcall", "AcceptAllcallInvalid", True)
@@ -395,6 +405,7 @@ Public Class SystemSettings
                 Select Case Value
                     Case StateEnum.Disable, StateEnum.Enable
                         m_AcceptWildcardCall = Value
+                        BrokenRules.Assert("AcceptWildcardCall", "AcceptWildcardCallInvalid", False)
                         MarkDirty()
                     Case Else
                         BrokenRules.Assert("AcceptWildcardCall", "AcceptWildcardCallInvalid", True)
@@ -421,6 +432,7 @@ Public Class SystemSettings
             If Not (m_ScanningCallLength = Value) Then
                 If ((Value >= SCANNING_CALL_LENGTH_MIN) And (Value <= SCANNING_CALL_LENGTH_MAX)) Or Value = SCANNING_CALL_LENGTH_AUTO Then
                     m_ScanningCallLength = Value
+                    BrokenRules.Assert("ScanningCallLength", "ScanningCallLengthInvalid", False)
                     MarkDirty()
                 Else
                     BrokenRules.Assert("ScanningCallLength", "ScanningCallLengthInvalid", True)
@@ -439,6 +451,7 @@ Public Class SystemSettings
                 Select Case Value
                     Case StateEnum.Disable, StateEnum.Enable
                         m_LQAExchange = Value
+                        BrokenRules.Assert("LQAExchangeInvalid", "LQA Exchange must either disabled or enabled", False)
                         MarkDirty()
 
                     Case Else
@@ -464,6 +477,7 @@ Public Class SystemSettings
                 Select Case Value
                     Case LQAExchangeModeEnum.ImmediateMeasurement, LQAExchangeModeEnum.LQAMemory
                         m_LQAExchangeMode = Value
+                        BrokenRules.Assert("LQAExchangeModeInvalid", "LQA Exchange Mode value is invalid", False)
                         MarkDirty()
                     Case Else
                         BrokenRules.Assert("LQAExchangeModeInvalid", "LQA Exchange Mode value is invalid", True)
@@ -501,6 +515,7 @@ Public Class SystemSettings
                     LQADecayRateEnum._24_hr, _
                     LQADecayRateEnum._48_hr
                         m_LQADecayRate = Value
+                        BrokenRules.Assert("LQADecayRateInvalid", "LQA Decay Rate is invalid", False)
                         MarkDirty()
 
                     Case Else
@@ -533,6 +548,7 @@ Public Class SystemSettings
                     LQAAveragingEnum.OldDominant, _
                     LQAAveragingEnum.OldVeryDominant
                         m_LQAAveraging = Value
+                        BrokenRules.Assert("LQAAveragingInvalid", "LQA Averaging is invalid", False)
                         MarkDirty()
 
                     Case Else
@@ -558,6 +574,7 @@ Public Class SystemSettings
                 ' out-of-range value such as 31 is not stored.
                 If (Value >= BER_THRESHOLD_MIN And Value <= BER_THRESHOLD_MAX) Then
                     m_BERThreshold = Value
+                    BrokenRules.Assert("BERThresholdInvalid", "BER Threshold is invalid", False)
                     MarkDirty()
                 Else
                     BrokenRules.Assert("BERThresholdInvalid", "BER Threshold is invalid", True)
@@ -578,6 +595,7 @@ Public Class SystemSettings
             If Not (m_SinadThreshold = Value) Then
                 If (Value >= SINAD_THRESHOLD_MIN And Value <= SINAD_THRESHOLD_MAX) Then
                     m_SinadThreshold = Value
+                    BrokenRules.Assert("SinadThresholdInvalid", "Sinad Threshold is invalid", False)
                     MarkDirty()
                 Else
                     BrokenRules.Assert("SinadThresholdInvalid", "Sinad Threshold is invalid", True)
@@ -610,6 +628,7 @@ Public Class SystemSettings
                     SINADVsBEREnum.SINAD, _
                     SINADVsBEREnum.Both
                         m_SinadVsBER = Value
+                        BrokenRules.Assert("SINADVsBER", "SINAD Versus BER is invalid", False)
                         MarkDirty()
 
                     Case Else
@@ -638,6 +657,7 @@ Public Class SystemSettings
                     GlobalAutomaticResponseEnum.Enable, GlobalAutomaticResponseEnum.IndividualPreset
 
                         m_GlobalAutoResponse = Value
+                        BrokenRules.Assert("GlobalAutoResponse", "Global Auto Response is invalid", False)
                         MarkDirty()
 
                     Case Else
