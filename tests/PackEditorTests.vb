@@ -233,6 +233,26 @@ Public Class PackEditorTests
         t.GetScanTableLabelEntries()
         Assert.Equal("Charlie", t.ChannelLabels(2).ChannelLabel)
         Assert.Equal("MARINE", t.ScanTableLabels.GetScanTableLabel(2).ScanTableLabel)
+
+        ' At VCDLL's GetMaxChannelLabels Edit still renames a label, also to its own text in
+        ' capitals.
+        For n As Integer = t.ChannelLabels.Count + 1 To Comms.DllDeclarations.GetMaxChannelLabels()
+            With t.ChannelLabels.Create() : .TransceiverID = t.TransceiverID : .ChannelLabel = "L" & n : End With
+        Next
+        t.ChannelLabels.Update()
+        form = OpenEditor(conn, "TabPageLabels")
+        Dim labels As ListBox = Find(Of ListBox)(form, "lstChannelLabel")
+        labels.SelectedIndex = labels.FindStringExact("Charlie")
+        Steps(Act(Of ChannelLabelEdit)(Sub(d)
+                Type(d, "txtLabel", "CHARLIE")
+                Click(d, "btnOK")
+            End Sub),
+            Function(f As Form) TypeOf f Is TransceiverConfiguration)
+        Click(form, "btnEditChannelLabel")
+        form.Close()
+        t = Reload(conn)
+        t.GetChannelLabelEntries()
+        Assert.Equal("CHARLIE", t.ChannelLabels(2).ChannelLabel)
     End Sub
 
     ' Self IDs: added through the dialog; at VCDLL's GetMaxSelfIDEntries the Add is refused.
