@@ -209,6 +209,29 @@ Public Class PackEditorTests
         Assert.Equal("5678", t.IdBookEntries(0).SelcallID)
         Assert.Equal("Depot", t.IdBookEntries(0).Label)
         Assert.Equal("0755512345", t.PhoneBookEntries(0).PhoneNumber)
+
+        ' Two entries with different Selcall IDs are linked together to a self ID of their length.
+        Dim base As BLL.SelfId.SelfIdInfo = t.SelfIDs.Create()
+        base.TransceiverID = t.TransceiverID : base.Label = "Base" : base.SelcallID = "1234"
+        t.SelfIDs.Update()
+        With t.IdBookEntries.Create() : .TransceiverID = t.TransceiverID : .Label = "Yard" : .SelcallID = "5679" : .SelfID = -1 : End With
+        t.IdBookEntries.Update()
+        form = OpenEditor(conn, "TabPageContacts")
+        Dim grid As DataGrid = Find(Of DataGrid)(form, "DatagridIDBook")
+        grid.Select(0) : grid.Select(1)
+        grid.Refresh()
+        Steps(Act(Of IDBookEdit)(Sub(d)
+                Find(Of CheckBox)(d, "chkLinkedToSelfID").Checked = True
+                Find(Of ComboBox)(d, "cboSelfID").SelectedIndex = 0
+                Click(d, "btnOK")
+            End Sub),
+            Function(f As Form) TypeOf f Is TransceiverConfiguration)
+        Click(form, "btnEditIDEntry")
+        form.Close()
+        t = Reload(conn)
+        t.GetIdBookEntries()
+        Assert.Equal(base.ID, t.IdBookEntries(0).SelfID)
+        Assert.Equal(base.ID, t.IdBookEntries(1).SelfID)
     End Sub
 
     ' Labels: Add (channel label) and Edit (scan table label) reach their dialogs.
