@@ -305,7 +305,8 @@ Public Class PackEditorTests
         Assert.Equal(1, seen.Count)
     End Sub
 
-    ' Exclusion zones: Add refuses a zone whose low end is above its high end; Edit moves it.
+    ' Exclusion zones: Add refuses a zone whose low end is above its high end; Edit moves it, but
+    ' not onto another zone.
     <Fact>
     Public Sub ExclusionZoneAddedAndEdited()
         Dim conn As String = NewPack()
@@ -328,10 +329,29 @@ Public Class PackEditorTests
                 Click(d, "btnOK")
             End Sub))
         Click(form, "btnExclusionZoneEdit")
+        ' A second zone is not moved onto the first.
+        Steps(Act(Of ExclusionZoneAdd)(Sub(d)
+                Type(d, "txtLow", 8000)
+                Type(d, "txtHigh", 9000)
+                Click(d, "btnOK")
+            End Sub))
+        Click(form, "btnExclusionZoneAdd")
+        Dim zones As DataGrid = Find(Of DataGrid)(form, "DataGridExclusionZone")
+        zones.Refresh()
+        zones.CurrentRowIndex = 1
+        Steps(Act(Of ExclusionZoneEdit)(Sub(d)
+                Type(d, "txtLow", 5000)
+                Type(d, "txtHigh", 7000)
+                Click(d, "btnOK")
+            End Sub),
+            Answer("Invalid Entry", seen),
+            Act(Of ExclusionZoneEdit)(Sub(d) Click(d, "btnCancel")))
+        Click(form, "btnExclusionZoneEdit")
         form.Close()
-        Assert.Equal(1, seen.Count)
+        Assert.Equal(2, seen.Count)
         Dim t As TransceiverInfo = Reload(conn)
         t.GetExclusionZoneEnries()
+        Assert.Equal(8000000, t.ExclusionZoneEntries(1).Low)
         Assert.Equal(5000000, t.ExclusionZoneEntries(0).Low)
         Assert.Equal(7000000, t.ExclusionZoneEntries(0).High)
     End Sub
