@@ -133,6 +133,23 @@ Public Class TransceiverJobsTests
         Assert.Equal(2, AleData.AddressList.Count)
         Assert.Equal(1, AleData.ChannelPresetList.Count)
         Assert.Equal(Got.Channels(0).ID, AleData.ChannelPresetList(0).ChannelID)
+
+        ' With the first channel slot emptied on the transceiver, scan table 3 still finds the
+        ' channel in the slot after it.
+        m_Device.Kill()
+        m_Device.WaitForExit()
+        Comms.DllDeclarations.SetE2MemoryMap(State("E2"))
+        Comms.DllDeclarations.SetChannelMember("ChannelNumber", &HFFFF)
+        Comms.DllDeclarations.WriteChannel(0)
+        Dim E2Map(SharedConstants.Constants.SizeofEntireE2() - 1) As Byte
+        Comms.DllDeclarations.GetE2MemoryMap(E2Map(0))
+        File.WriteAllText(m_StateFile, "E2=" & Text.Encoding.ASCII.GetString(E2Map) & vbLf)
+        Assert.Null(RunWorker(New ReceiveTransceiverPackWorker(Transceivers, Start(""))))
+        Got = Transceivers.LastTransceiverCreated
+        Got.GetChannelEntries()
+        Got.GetScanTableEntries()
+        Assert.Equal(12L, Got.Channels(0).ChannelNumber)
+        Assert.True(Got.Channels(0).InScanTable(3))
     End Sub
 
     ' A transceiver without ALE, never written, holds an erased image: the pack gets the ALE rows
