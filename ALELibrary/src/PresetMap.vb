@@ -340,9 +340,9 @@ Public Class PresetMapChannels : Inherits Csla.BusinessCollectionBase
 
     Public Function Contains(ByVal Assignment As ChannelPreset) As Boolean
 
-        Dim ChannelPreset As PresetMapChannel
-        For Each ChannelPreset In List
-            If ChannelPreset.ID.Equals(Assignment.ID) Then
+        Dim PresetMapChannel As PresetMapChannel
+        For Each PresetMapChannel In List
+            If PresetMapChannel.ID.Equals(Assignment.ID) Then
                 Return True
             End If
         Next
@@ -352,9 +352,9 @@ Public Class PresetMapChannels : Inherits Csla.BusinessCollectionBase
 
     Public Function ContainsDeleted(ByVal Assignment As ChannelPreset) As Boolean
 
-        Dim ChannelPreset As PresetMapChannel
-        For Each ChannelPreset In deletedList
-            If ChannelPreset.ID.Equals(Assignment.ID) Then
+        Dim PresetMapChannel As PresetMapChannel
+        For Each PresetMapChannel In deletedList
+            If PresetMapChannel.ID.Equals(Assignment.ID) Then
                 Return True
             End If
         Next
@@ -364,9 +364,9 @@ Public Class PresetMapChannels : Inherits Csla.BusinessCollectionBase
 
     Public Function Contains(ByVal ChannelPresetID As Guid) As Boolean
 
-        Dim ChannelPreset As PresetMapChannel
-        For Each ChannelPreset In List
-            If ChannelPreset.ID.Equals(ChannelPresetID) Then
+        Dim PresetMapChannel As PresetMapChannel
+        For Each PresetMapChannel In List
+            If PresetMapChannel.ID.Equals(ChannelPresetID) Then
                 Return True
             End If
         Next
@@ -376,9 +376,9 @@ Public Class PresetMapChannels : Inherits Csla.BusinessCollectionBase
 
     Public Function ContainsDeleted(ByVal ChannelPresetID As Guid) As Boolean
 
-        Dim ChannelPreset As PresetMapChannel
-        For Each ChannelPreset In deletedList
-            If ChannelPreset.ID.Equals(ChannelPresetID) Then
+        Dim PresetMapChannel As PresetMapChannel
+        For Each PresetMapChannel In deletedList
+            If PresetMapChannel.ID.Equals(ChannelPresetID) Then
                 Return True
             End If
         Next
