@@ -210,6 +210,7 @@ Public Class DAleSoundingSettings
             cmd.Connection.Open()
         End If
 
+        Try
         reader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         reader.Read()
 
@@ -224,10 +225,12 @@ Public Class DAleSoundingSettings
         reader.Close()
         e.Row.AcceptChanges()
 
+        Finally
         ' Close the Connection
         If (cmd.Connection.State <> ConnectionState.Closed) Then
             cmd.Connection.Close()
         End If
+        End Try
 
     End Sub 'UpdateRow
 

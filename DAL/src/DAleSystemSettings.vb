@@ -279,6 +279,7 @@ Public Class DAleSystemSettings
             cmd.Connection.Open()
         End If
 
+        Try
         reader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         reader.Read()
 
@@ -293,10 +294,12 @@ Public Class DAleSystemSettings
         reader.Close()
         e.Row.AcceptChanges()
 
+        Finally
         ' Close the Connection
         If (cmd.Connection.State <> ConnectionState.Closed) Then
             cmd.Connection.Close()
         End If
+        End Try
 
     End Sub 'UpdateRow()
 

@@ -127,6 +127,7 @@ Public Class DChannelLabel
 			conn.Open()
 		End If
 
+		Try
 		' The reader closes conn when it is closed.
 		newRowData = cmdSelectRow.ExecuteReader(CommandBehavior.CloseConnection)
 		newRowData.Read()
@@ -139,9 +140,11 @@ Public Class DChannelLabel
 		newRowData.Close()
 		' Marks the row unchanged so the copied values are not sent again as an edit.
 		e.Row.AcceptChanges()
+		Finally
 		If conn.State <> ConnectionState.Closed Then
 			conn.Close()
 		End If
+		End Try
 
 	End Sub
 

@@ -252,6 +252,7 @@ Public Class DIdBookEntry
             cmd.Connection.Open()
         End If
 
+        Try
         'Create datareader to retrieve record from database
         Dim dr As System.Data.OleDb.OleDbDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         dr.Read()
@@ -271,9 +272,11 @@ Public Class DIdBookEntry
         ' Marks the refreshed row Unchanged, so the copied values are not sent again as an
         ' edit.
         e.Row.AcceptChanges()
+        Finally
         If cmd.Connection.State <> ConnectionState.Closed Then
             cmd.Connection.Close()
         End If
+        End Try
 
     End Sub
 

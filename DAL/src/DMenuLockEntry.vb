@@ -304,6 +304,7 @@ Public Class DMenuLockEntry
 			conn.Open()
 		End If
 
+		Try
 		' CloseConnection closes conn when the reader closes, which is why the close further
 		' down is guarded by a state check.
 		reader = command.ExecuteReader(CommandBehavior.CloseConnection)
@@ -330,9 +331,11 @@ Public Class DMenuLockEntry
 		' modified again.
 		e.Row.AcceptChanges()
 
+		Finally
 		If conn.State <> ConnectionState.Closed Then
 			conn.Close()
 		End If
+		End Try
 	End Sub
 
 	''' <summary>

@@ -148,6 +148,7 @@ Public Class DPhoneBookEntry
             Conn.Open()
         End If
 
+        Try
         ' Closing the reader also closes the connection.
         Reader = Command.ExecuteReader(CommandBehavior.CloseConnection)
         Reader.Read()
@@ -163,10 +164,12 @@ Public Class DPhoneBookEntry
         ' Accept the changes 
         e.Row.AcceptChanges()
 
+        Finally
         ' Close the connection if we opened it 
         If Conn.State <> System.Data.ConnectionState.Closed Then
             Conn.Close()
         End If
+        End Try
 
     End Sub
 

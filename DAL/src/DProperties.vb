@@ -143,6 +143,7 @@ Public Class DProperties
             Conn.Open()
         End If
 
+        Try
         ' Closing the reader also closes the connection.
         Reader = Command.ExecuteReader(CommandBehavior.CloseConnection)
         Reader.Read()
@@ -158,10 +159,12 @@ Public Class DProperties
         ' Accept the changes 
         e.Row.AcceptChanges()
 
+        Finally
         ' Close the connection if we opened it 
         If Conn.State <> System.Data.ConnectionState.Closed Then
             Conn.Close()
         End If
+        End Try
 
     End Sub
 

@@ -170,6 +170,7 @@ Public Class DScanTable
             conn.Open()
         End If
 
+        Try
         ' CloseConnection closes conn as soon as dr is closed.
         dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
@@ -189,10 +190,12 @@ Public Class DScanTable
         dr.Close()
         e.Row.AcceptChanges()
 
+        Finally
         'Close the connection
         If conn.State <> ConnectionState.Closed Then
             conn.Close()
         End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -125,6 +125,7 @@ Public Class DScanTableLabel
             conn.Open()
         End If
 
+        Try
         ' CloseConnection closes conn as soon as dr is closed.
         dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
@@ -143,10 +144,12 @@ Public Class DScanTableLabel
         dr.Close()
         e.Row.AcceptChanges()
 
+        Finally
         'Close the connection
         If conn.State <> ConnectionState.Closed Then
             conn.Close()
         End If
+        End Try
     End Sub
 
     Public ReadOnly Property RecordsAffected() As Integer

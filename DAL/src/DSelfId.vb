@@ -213,6 +213,7 @@ Public Class DSelfId
         ' Open the connection if not open
         If conn.State <> ConnectionState.Open Then conn.Open()
 
+        Try
         ' Fill the reader with data
         dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
@@ -238,10 +239,12 @@ Public Class DSelfId
         ' in the DataAdapters internal state
         e.Row.AcceptChanges()
 
+        Finally
         ' Close the connection
         If Not conn.State = ConnectionState.Closed Then
             conn.Close()
         End If
+        End Try
     End Sub
 #End Region
 

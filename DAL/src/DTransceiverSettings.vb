@@ -619,6 +619,7 @@ Public Class DTransceiverSettings
             conn.Open()
         End If
         Dim dr As OleDbDataReader
+        Try
         dr = cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         ' Read the row data into the table in the DataSet
@@ -636,9 +637,11 @@ Public Class DTransceiverSettings
         ' Call AcceptChanges since RefreshRow is not called
         e.Row.AcceptChanges()
 
+        Finally
         If conn.State <> ConnectionState.Closed Then
             conn.Close()
         End If
+        End Try
     End Sub
 
 

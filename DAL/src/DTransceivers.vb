@@ -248,6 +248,7 @@ Public Class DTransceivers
                             PrimaryKeyColumnName & "=" & ID.ToString, conn)
 
         If conn.State <> ConnectionState.Open Then conn.Open()
+        Try
         ' CloseConnection makes dr.Close also close conn, so the state check at the end normally
         ' finds it closed already.
         Dim dr As OleDb.OleDbDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
@@ -268,7 +269,9 @@ Public Class DTransceivers
         ' Accept changes so that the row's RowState is reset to Unchanged.
         e.Row.AcceptChanges()
 
+        Finally
         If conn.State <> ConnectionState.Closed Then conn.Close()
+        End Try
 
     End Sub
 
