@@ -440,6 +440,7 @@ Public Class ChannelConfigurationAdd
     m_ChannelInfo.Transceiver.Parent.Update()
 
     ' The Closing handler runs here with OkPressed, so the saved changes are kept.
+    m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
     Me.Close()
 
     Counter = DateTime.Now.Subtract(counterStart)
@@ -591,12 +592,11 @@ Public Class ChannelConfigurationAdd
 
 #Region "Buttons"
   ''' <summary>
-  ''' The state is set before ProcessFormData because that method calls Close itself. The Closing
-  ''' handler must already see OkPressed there, or it would undo the saved channel.
+  ''' ProcessFormData sets the OkPressed state just before it calls Close itself, so a failed
+  ''' check leaves the state as it was and a later close undoes the channel.
   ''' </summary>
   Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
     '   Validate data entry
-    m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
     ProcessFormData()
   End Sub
 

@@ -163,6 +163,8 @@ Public Class IDBookAdd
         ' The entry is saved first, then the transceiver is stamped and saved as modified.
         m_IdBookEntry.Transceiver.DateModified = DateTime.Now
         m_IdBookEntry.Transceiver.Parent.Update()
+        ' Set before Close, so the Closing handler keeps the saved entry instead of undoing it.
+        m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
         Me.Close()
 
         Dim finished2 As Date = finished1
@@ -173,9 +175,6 @@ Public Class IDBookAdd
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        ' This is set before processing so that, when ProcessFormData calls Close, the Closing
-        ' handler keeps the saved entry instead of undoing it.
-        m_WindowCloseState = GuiEnumerations.WindowCloseState.OkPressed
         ProcessFormData()
     End Sub
 
