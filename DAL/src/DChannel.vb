@@ -184,7 +184,6 @@ Public Class DChannel
 		' The ? is bound by position to the ID added below.
 		Dim cmdSelectRow As OleDbCommand = New OleDbCommand("SELECT * FROM " & TableName & " WHERE " & PrimaryKeyColumnName & "= ?", conn)
 		Dim dc As DataColumn
-		Dim val As Object
 		Dim newRowData As OleDbDataReader = Nothing
 
 		cmdSelectRow.Parameters.Add(PARAM_ID, OleDbType.Integer).Value = ID
@@ -201,7 +200,6 @@ Public Class DChannel
 			' Columns that are not read-only are overwritten with the stored values.
 			For Each dc In e.Row.Table.Columns
 				If Not (dc.ReadOnly) Then
-					val = newRowData(dc.ColumnName)
 					e.Row(dc.ColumnName) = newRowData(dc.ColumnName)
 				End If
 			Next
