@@ -32,7 +32,8 @@ Public Class PackEditorTests
 
     ' Runs the steps in turn from a timer while the dialogs' own loops run; a step returns True once
     ' it has acted on the top form. After 10 s the dialog shown is closed (the asserts then fail).
-    Private Shared Sub Steps(ByVal ParamArray todo() As Func(Of Form, Boolean))
+    ' Gives the timer, for a caller to stop steps that are left once its dialog has closed.
+    Private Shared Function Steps(ByVal ParamArray todo() As Func(Of Form, Boolean)) As Timer
         Dim queue As New Queue(Of Func(Of Form, Boolean))(todo)
         Dim poll As New Timer With {.Interval = 100}
         Dim ticks As Integer = 0
@@ -48,7 +49,8 @@ Public Class PackEditorTests
                 If top IsNot Nothing AndAlso queue.Peek()(top) Then queue.Dequeue()
             End Sub
         poll.Start()
-    End Sub
+        Return poll
+    End Function
 
     ' A step acting on a dialog of type T (posted, so a box it opens has its own loop).
     Private Shared Function Act(Of T As Form)(ByVal action As Action(Of T)) As Func(Of Form, Boolean)
@@ -220,13 +222,14 @@ Public Class PackEditorTests
         Dim grid As DataGrid = Find(Of DataGrid)(form, "DatagridIDBook")
         grid.Select(0) : grid.Select(1)
         grid.Refresh()
-        Steps(Act(Of IDBookEdit)(Sub(d)
+        Dim poll As Timer = Steps(Act(Of IDBookEdit)(Sub(d)
                 Find(Of CheckBox)(d, "chkLinkedToSelfID").Checked = True
                 Find(Of ComboBox)(d, "cboSelfID").SelectedIndex = 0
                 Click(d, "btnOK")
             End Sub),
             Function(f As Form) TypeOf f Is TransceiverConfiguration)
         Click(form, "btnEditIDEntry")
+        poll.Stop()
         form.Close()
         t = Reload(conn)
         t.GetIdBookEntries()
@@ -266,12 +269,13 @@ Public Class PackEditorTests
         form = OpenEditor(conn, "TabPageLabels")
         Dim labels As ListBox = Find(Of ListBox)(form, "lstChannelLabel")
         labels.SelectedIndex = labels.FindStringExact("Charlie")
-        Steps(Act(Of ChannelLabelEdit)(Sub(d)
+        Dim poll As Timer = Steps(Act(Of ChannelLabelEdit)(Sub(d)
                 Type(d, "txtLabel", "CHARLIE")
                 Click(d, "btnOK")
             End Sub),
             Function(f As Form) TypeOf f Is TransceiverConfiguration)
         Click(form, "btnEditChannelLabel")
+        poll.Stop()
         form.Close()
         t = Reload(conn)
         t.GetChannelLabelEntries()
@@ -339,7 +343,7 @@ Public Class PackEditorTests
         Dim zones As DataGrid = Find(Of DataGrid)(form, "DataGridExclusionZone")
         zones.Refresh()
         zones.CurrentRowIndex = 1
-        Steps(Act(Of ExclusionZoneEdit)(Sub(d)
+        Dim poll As Timer = Steps(Act(Of ExclusionZoneEdit)(Sub(d)
                 Type(d, "txtLow", 5000)
                 Type(d, "txtHigh", 7000)
                 Click(d, "btnOK")
@@ -347,6 +351,7 @@ Public Class PackEditorTests
             Answer("Invalid Entry", seen),
             Act(Of ExclusionZoneEdit)(Sub(d) Click(d, "btnCancel")))
         Click(form, "btnExclusionZoneEdit")
+        poll.Stop()
         form.Close()
         Assert.Equal(2, seen.Count)
         Dim t As TransceiverInfo = Reload(conn)
