@@ -145,15 +145,11 @@ Public Class DChannel
 		m_DataAdapter.InsertCommand = CreateInsertCommand()
 		m_DataAdapter.DeleteCommand = CreateDeleteCommand()
 
-		Try
-			' A new adapter is built on every call, so this handler serves only this one
-			' Update.
-			AddHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
-			m_RecordsAffected = m_DataAdapter.Update(ds, TABLE_NAME)
-			RemoveHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
-		Catch
-			Throw
-		End Try
+		' A new adapter is built on every call, so this handler serves only this one
+		' Update.
+		AddHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
+		m_RecordsAffected = m_DataAdapter.Update(ds, TABLE_NAME)
+		RemoveHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
 
 		Return ds
 

@@ -87,13 +87,9 @@ Public Class DChannelLabel
 		m_DataAdapter.InsertCommand = CreateInsertCommand()
 		m_DataAdapter.DeleteCommand = CreateDeleteCommand()
 
-		Try
-			AddHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
-			m_RecordsAffected = m_DataAdapter.Update(CType(ds, DataSet), TABLE_NAME)
-			RemoveHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
-		Catch
-			Throw
-		End Try
+		AddHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
+		m_RecordsAffected = m_DataAdapter.Update(CType(ds, DataSet), TABLE_NAME)
+		RemoveHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
 
 		Return CType(ds, DataSet)
 

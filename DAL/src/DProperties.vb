@@ -103,13 +103,9 @@ Public Class DProperties
 
         ' Any exception from Update is passed on to the caller, and rows not yet sent keep
         ' their pending changes.
-        Try
-            AddHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
-            m_DataAdapter.Update(CType(ds, DataSet), TABLE_NAME)
-            RemoveHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
-        Catch ex As Exception
-            Throw
-        End Try
+        AddHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
+        m_DataAdapter.Update(CType(ds, DataSet), TABLE_NAME)
+        RemoveHandler m_DataAdapter.RowUpdated, New OleDbRowUpdatedEventHandler(AddressOf OnRowUpdated)
 
         Return CType(ds, DataSet)
     End Function

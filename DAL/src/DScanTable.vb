@@ -94,17 +94,13 @@ Public Class DScanTable
         m_DataAdapter.DeleteCommand = CreateDeleteCommand()
 
         ' Update the Source file
-        Try
-            ' The handler runs after each row while the insert's connection is still open, which
-            ' the @@IDENTITY query relies on.
-            AddHandler m_DataAdapter.RowUpdated, AddressOf OnRowUpdated
-            ' If Update throws, m_RecordsAffected keeps its earlier value and the exception is
-            ' passed on to the caller.
-            m_RecordsAffected = m_DataAdapter.Update(ds, TABLE_NAME)
-            RemoveHandler m_DataAdapter.RowUpdated, AddressOf OnRowUpdated
-        Catch e As System.Exception
-            Throw
-        End Try
+        ' The handler runs after each row while the insert's connection is still open, which
+        ' the @@IDENTITY query relies on.
+        AddHandler m_DataAdapter.RowUpdated, AddressOf OnRowUpdated
+        ' If Update throws, m_RecordsAffected keeps its earlier value and the exception is
+        ' passed on to the caller.
+        m_RecordsAffected = m_DataAdapter.Update(ds, TABLE_NAME)
+        RemoveHandler m_DataAdapter.RowUpdated, AddressOf OnRowUpdated
 
         Return ds
     End Function

@@ -193,16 +193,12 @@ Public Class DTransceivers
         m_DataAdapter.DeleteCommand = CreateDeleteCommand()
 
         ' Append the updated/inserted row to the DataSet and update the database.
-        Try
-            AddHandler m_DataAdapter.RowUpdated, AddressOf OnRowUpdated
-            ' ds must be a DataSet holding a table named TABLE_NAME, as the select methods return.
-            ' Update sends each added, modified and deleted row through the matching command and
-            ' raises RowUpdated after each statement.
-            m_RecordsAffected = m_DataAdapter.Update(CType(ds, DataSet), TABLE_NAME)
-            RemoveHandler m_DataAdapter.RowUpdated, AddressOf OnRowUpdated
-        Catch
-            Throw
-        End Try
+        AddHandler m_DataAdapter.RowUpdated, AddressOf OnRowUpdated
+        ' ds must be a DataSet holding a table named TABLE_NAME, as the select methods return.
+        ' Update sends each added, modified and deleted row through the matching command and
+        ' raises RowUpdated after each statement.
+        m_RecordsAffected = m_DataAdapter.Update(CType(ds, DataSet), TABLE_NAME)
+        RemoveHandler m_DataAdapter.RowUpdated, AddressOf OnRowUpdated
         Return CType(ds, DataSet)
     End Function
 

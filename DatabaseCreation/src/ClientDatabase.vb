@@ -84,12 +84,8 @@ Public Class ClientDatabase
             oDs.Tables("Transceiver").Rows.Add(oRowMain)
         Next
 
-        Try
-            ' A failed save is passed on to the caller.
-            oDa.Update(oDs, "Transceiver")
-        Catch
-            Throw
-        End Try
+        ' A failed save is passed on to the caller.
+        oDa.Update(oDs, "Transceiver")
 
         oDs = Nothing
         oDa = Nothing
@@ -125,11 +121,7 @@ Public Class ClientDatabase
             oDs_Channel.Tables("Channel").Rows.Add(oRowMain)
         Next
 
-        Try
-            oDa.Update(oDs_Channel, "Channel")
-        Catch
-            Throw
-        End Try
+        oDa.Update(oDs_Channel, "Channel")
 
         oDs = Nothing
         oDa = Nothing
@@ -156,11 +148,7 @@ Public Class ClientDatabase
             oDs_Settings.Tables("TransceiverSettings").Rows.Add(oRowMain)
         Next
 
-        Try
-            oDa.Update(oDs_Settings, "TransceiverSettings")
-        Catch
-            Throw
-        End Try
+        oDa.Update(oDs_Settings, "TransceiverSettings")
 
         oDs_Settings = Nothing
         oDa = Nothing
@@ -181,11 +169,7 @@ Public Class ClientDatabase
             oDs_ALE.Tables("ALESettings").Rows.Add(oRowMain)
         Next
 
-        Try
-            oDa.Update(oDs_ALE, "ALESettings")
-        Catch
-            Throw
-        End Try
+        oDa.Update(oDs_ALE, "ALESettings")
 
         oDs_ALE = Nothing
         oDa = Nothing
@@ -221,11 +205,7 @@ Public Class ClientDatabase
 
         Next
 
-        Try
-            oDa.Update(oDs, "ScanTable")
-        Catch
-            Throw
-        End Try
+        oDa.Update(oDs, "ScanTable")
 
         strSql = "SELECT * FROM ScanTableLabel"
         oDa = New OleDbDataAdapter(strSql, sqlConn)
@@ -258,11 +238,7 @@ Public Class ClientDatabase
 
         Next
 
-        Try
-            oDa.Update(oDs, "ScanTableLabel")
-        Catch
-            Throw
-        End Try
+        oDa.Update(oDs, "ScanTableLabel")
 
 
         oDs = Nothing
