@@ -120,11 +120,7 @@ Public Class InfraredTransceiverTransport
     ''' </summary>
     Private Sub InstructTransceiverToPrepareALEData()
 
-        Dim path As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData)
-        If path = String.Empty Then
-            path = "C:"
-        End If
-        Dim prepareTxcvr As String = String.Format("{0}\{1}", path, PREPARE_ALE_PACK_FILENAME)
+        Dim prepareTxcvr As String = PackFilePath(PREPARE_ALE_PACK_FILENAME)
         If File.Exists(prepareTxcvr) Then
             File.Delete(prepareTxcvr)
         End If
@@ -182,11 +178,7 @@ Public Class InfraredTransceiverTransport
             Throw New TransceiverNotFoundThroughIRException("No Infrared Connection")
         End If
 
-        Dim path As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData)
-        If path = String.Empty Then
-            path = "C:"
-        End If
-        Dim fileName As String = String.Format("{0}\{1}", path, SEND_TRANSCEIVER_PACK_FILENAME)
+        Dim fileName As String = PackFilePath(SEND_TRANSCEIVER_PACK_FILENAME)
         If File.Exists(fileName) Then
             File.Delete(fileName)
         End If
@@ -219,6 +211,18 @@ Public Class InfraredTransceiverTransport
     End Sub
 
 
+    ''' <summary>
+    ''' Where a pack file for the infrared push is written: the local application data folder, or
+    ''' drive C when there is none.
+    ''' </summary>
+    Private Shared Function PackFilePath(ByVal name As String) As String
+        Dim path As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData)
+        If path = String.Empty Then
+            path = "C:"
+        End If
+        Return String.Format("{0}\{1}", path, name)
+    End Function
+
     Public Sub SetTransceiverTime() Implements ITransceiverTransport.SetTransceiverTime
 
         Dim data As String
@@ -238,11 +242,7 @@ Public Class InfraredTransceiverTransport
 
         ' This pack is written to the local application data folder. The file
         ' is deleted once PushFile returns.
-        Dim path As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData)
-        If path = String.Empty Then
-            path = "C:"
-        End If
-        Dim fileName As String = String.Format("{0}\{1}", path, "SetTTPack.dat")
+        Dim fileName As String = PackFilePath("SetTTPack.dat")
         If File.Exists(fileName) Then
             File.Delete(fileName)
         End If
@@ -272,11 +272,7 @@ Public Class InfraredTransceiverTransport
         Dim ErasePack As FileStream
         Dim Bytes() As Byte
 
-        Dim path As String = System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData)
-        If path = String.Empty Then
-            path = "C:"
-        End If
-        Dim fileName As String = String.Format("{0}\{1}", path, "ErasePack.dat")
+        Dim fileName As String = PackFilePath("ErasePack.dat")
         If File.Exists(fileName) Then
             File.Delete(fileName)
         End If
