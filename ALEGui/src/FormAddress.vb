@@ -313,9 +313,9 @@ Transition0:
                     'containing another self address
                     Dim CurrentAddress As ALE.Library.Address
                     ' For every edited entry and every network that assigns it, any other member
-                    ' already stored as Self, or also being edited, blocks the change. This loads each network, and each
-                    ' member address, from the database once per edited entry. Only the last Self
-                    ' member found is named.
+                    ' already stored as Self, or also being edited, blocks the change. This loads
+                    ' each network, and each member address, from the database once per edited
+                    ' entry. Only the last Self member found is named.
                     For Each CurrentAddress In m_AddressItems
                         Dim TempNetwork As ALE.Library.Network
                         Dim CurrentNetInfo As ALE.Library.NetworkList.NetworkInfo
