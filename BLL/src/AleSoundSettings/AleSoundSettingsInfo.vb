@@ -89,7 +89,7 @@ Namespace BLL.AleSoundSettings
         End Sub
 
         ''' <summary>
-        ''' The row is marked deleted first, so that Undo can find it through GetChanges(Deleted).
+        ''' The row is marked deleted first, so that Undo can find it among the table's deleted rows.
         ''' </summary>
         Public Sub Delete()
             m_Row.Delete()

@@ -88,13 +88,13 @@ Public Class AleSystemSettingsInfoCollection
     Public Sub Undo()
         Dim row As DataRow
         Dim t As AleSystemSettingsInfo
-        Dim deletedRows As DataTable
+        Dim deletedRows As DataRow()
         Dim i As Integer
 
-        ' GetChanges returns Nothing when no rows are deleted, hence the check.
-        deletedRows = m_ds.Tables(TABLE_NAME).GetChanges(DataRowState.Deleted)
+        ' Select returns the table's own deleted rows, not copies.
+        deletedRows = m_ds.Tables(TABLE_NAME).Select("", "", DataViewRowState.Deleted)
         If Not deletedRows Is Nothing Then
-            For Each row In m_ds.Tables(TABLE_NAME).Select("", "", DataViewRowState.Deleted)
+            For Each row In deletedRows
                 row.RejectChanges()
                 Me.Add(New AleSystemSettingsInfo(Me, row))
             Next

@@ -108,10 +108,10 @@ Namespace BLL.Channel
             Dim oSource As ChannelInfo
 
             Dim dr As DataRow
-            ' GetChanges returns Nothing when no row is marked Deleted, hence the check.
-            Dim deletedRows As DataTable = m_ds.Tables(TABLE_NAME).GetChanges(DataRowState.Deleted)
+            ' Select returns the table's own rows marked Deleted, not copies.
+            Dim deletedRows As DataRow() = m_ds.Tables(TABLE_NAME).Select("", "", DataViewRowState.Deleted)
             If deletedRows IsNot Nothing Then
-                For Each dr In m_ds.Tables(TABLE_NAME).Select("", "", DataViewRowState.Deleted) 'This is for objects that were deleted and applied to the DatBase.
+                For Each dr In deletedRows 'This is for objects that were deleted and applied to the DatBase.
                     dr.RejectChanges()
                     Me.List.Add(New ChannelInfo(Me, dr)) 'Re-add those row(s). 
                 Next
