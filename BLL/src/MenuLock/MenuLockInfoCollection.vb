@@ -95,11 +95,10 @@ Implements IBindingList
 
         ' Restore any rows marked for deletion
         Dim dr As DataRow
-        ' GetChanges returns Nothing, not an empty table, when no row is marked deleted, hence the
-        ' check.
-        Dim deletedRows As DataTable = m_ds.Tables(TABLE_NAME).GetChanges(DataRowState.Deleted)
+        ' Select returns the table's own rows marked deleted, not copies.
+        Dim deletedRows As DataRow() = m_ds.Tables(TABLE_NAME).Select(Nothing, Nothing, DataViewRowState.Deleted)
         If deletedRows IsNot Nothing Then
-            For Each dr In deletedRows.Rows
+            For Each dr In deletedRows
                 ' Each row returned as deleted gets a new wrapper appended at the end, so list
                 ' order after Undo can differ from the order before the delete.
                 dr.RejectChanges()
@@ -119,6 +118,9 @@ Implements IBindingList
             If menuLock.RowStatus = DataRowState.Added Then
                 Me.Remove(menuLock)
             End If
+        Next
+        For Each dr In m_ds.Tables(TABLE_NAME).Select(Nothing, Nothing, DataViewRowState.Added)
+            dr.RejectChanges()
         Next
 
     End Sub
