@@ -60,8 +60,9 @@ Public Class AleConfigJobsTests
         Assert.Empty(m_Errors)
     End Sub
 
-    ' Once a form of that type shows, action runs on it and OK is pressed if it is still open; one
-    ' left open 5 s after is shut.
+    ' Once a form of that type shows on top (so its Load, which may show a progress dialog of its
+    ' own, is done), action runs on it and OK is pressed if it is still open; one left open 5 s
+    ' after is shut.
     Private Sub WhenShown(ByVal typeName As String, ByVal action As Action(Of Form))
         Dim poll As New Timer With {.Interval = 100}
         Dim shown As Form = Nothing
@@ -70,8 +71,8 @@ Public Class AleConfigJobsTests
         AddHandler poll.Tick, Sub()
             If busy Then Return
             If shown Is Nothing Then
-                shown = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = typeName AndAlso f.Visible)
-                If shown Is Nothing Then Return
+                shown = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
+                If shown Is Nothing OrElse shown.GetType().Name <> typeName Then shown = Nothing : Return
                 busy = True
                 Try
                     action(shown)
