@@ -76,6 +76,14 @@ Public Class AleFillObjectsTests
                 m(100) = True
             End Sub)
         Assert.Equal("100", ex.DataValue)
+
+        ' Scanning call length is 0 (automatic) to 99: the default and a read of 120 are 0.
+        Dim settings As New SystemSettings()
+        Dim record() As Byte = settings.extractData()
+        Assert.Equal(0, record(10))
+        record(10) = 120
+        settings.populateWithData(record)
+        Assert.Equal(0, settings.ScanningCallLength)
     End Sub
 
 End Class

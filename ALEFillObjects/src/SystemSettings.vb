@@ -82,7 +82,7 @@ Public Class SystemSettings
     Private Const m_DefaultAcceptAnycall As e_DisableEnable = e_DisableEnable.Enable
     Private Const m_DefaultAcceptAllcall As e_DisableEnable = e_DisableEnable.Enable
     Private Const m_DefaultAcceptWildcardcall As e_DisableEnable = e_DisableEnable.Enable
-    Private Const m_DefaultScanningCallLength As Byte = 100
+    Private Const m_DefaultScanningCallLength As Byte = 0
     Private Const m_DefaultLQAExchange As e_DisableEnable = e_DisableEnable.Enable
     Private Const m_DefaultLQAExchangeMode As e_LQAExchangeMode = e_LQAExchangeMode.ReturnImmediateMeasurement
     Private Const m_DefaultLQADecayRate As Byte = 3
@@ -104,7 +104,7 @@ Public Class SystemSettings
         m_AcceptAnycall = e_DisableEnable.Enable
         m_AcceptAllcall = e_DisableEnable.Enable
         m_AcceptWildcardcall = e_DisableEnable.Enable
-        ScanningCallLength = 100
+        ScanningCallLength = 0
         LQAExchange = e_DisableEnable.Enable
         LQAExchangeMode = e_LQAExchangeMode.ReturnImmediateMeasurement
         LQADecayRate = 3
