@@ -206,8 +206,9 @@ Public Class ChannelList
     "SELECT c.ID, c.TransceiverID, c.ChannelNumber, " & _
                   "c.RXFrequency, c.TXFrequency, " & _
                   "c.Mode, c.SelcallType, c.PowerSelect " & _
-    "FROM PresetMap AS p, Channel AS c " & _
-    "WHERE p.ID = ? AND c.ID = ? " & _
+    "FROM (Channel AS c INNER JOIN ChannelPresets AS cp ON c.ID = cp.ChannelID) " & _
+    "INNER JOIN PresetMapChannels AS pc ON cp.ID = pc.ChannelPresetID " & _
+    "WHERE c.TransceiverID = ? AND pc.PresetMapID = ? " & _
     "ORDER BY c.ChannelNumber ASC;"
 
 #End Region
