@@ -168,6 +168,10 @@ Public Class PackJobsTests
     Public Sub ClonePackMakesAFullCopyWithItsALEData()
         Dim list As String = NewList("Alpha")
         Dim source As TransceiverInfo = FilledPack(list, "Alpha", "1234", True)
+        source.GetChannelEntries()
+        source.GetScanTableEntries()
+        With source.ScanTables.Create() : .TransceiverID = source.TransceiverID : .ScanTableNumber = 2 : .ChannelID = source.Channels(0).ID : End With
+        source.ScanTables.Update()
         Dim form As NativeMainWin = ShowMainWin(list)
         Pick(form, "Alpha")
         Item(form, "MenuItemClientsCopy").PerformClick()
@@ -186,6 +190,8 @@ Public Class PackJobsTests
         Assert.Equal(1, presets.Count)
         clone.GetChannelEntries()
         Assert.Equal(clone.Channels(0).ID, presets(0).ChannelID)
+        clone.GetScanTableEntries()
+        Assert.True(clone.Channels(0).InScanTable(2))
         Assert.Equal(2, ALE.Library.AddressList.GetAddressList(clone.TransceiverID, conn).Count)
     End Sub
 

@@ -486,10 +486,8 @@ Namespace BLL.Transceiver
                             newScanTable = TargetTransceiver.ScanTables.Create
                             newScanTable.TransceiverID = TargetTransceiver.TransceiverID
                             newScanTable.ScanTableNumber = intscantablenumber
-                            ' Target channel i is assumed to be the copy of source channel i. This
-                            ' holds only if the target list holds the new channels in the same
-                            ' order as the source, with no earlier channels ahead of them.
-                            newScanTable.ChannelID = TargetTransceiver.Channels.Item(i).ID
+                            ' The row links to the copy of the source channel, saved above.
+                            newScanTable.ChannelID = CType(ChannelHashTable(sourceChannel.ID), BLL.Channel.ChannelInfo).ID
                         End If
                     Next intscantablenumber
                 Next i
