@@ -61,6 +61,25 @@ Public Class DatabaseTests
         Assert.Equal(0, New DAL.DIdBookEntry(conn).SelectIdBookEntries(id).Tables(0).Rows.Count)
     End Sub
 
+    ' A saved entry deleted and then undone is in its list once, so a CancelEdit before any
+    ' EndEdit takes it out a single time.
+    <Fact>
+    Public Sub EntryDeletedAndUndoneLeavesItsListOnCancelEdit()
+        Dim t As TransceiverInfo = NewTransceiver()
+        t.GetPhoneBookEntries()
+        Dim phone As BLL.PhoneBookEntry.PhoneBookEntryInfo = t.PhoneBookEntries.Create()
+        phone.TransceiverID = t.TransceiverID : phone.Label = "Depot" : phone.PhoneNumber = "5551234"
+        t.PhoneBookEntries.Update()
+        phone.Delete() : phone.Undo() : phone.CancelEdit()
+        Assert.Equal(0, t.PhoneBookEntries.Count)
+        t.GetExclusionZoneEnries()
+        Dim zone As BLL.ExclusionZoneEntry.ExclusionZoneEntryInfo = t.ExclusionZoneEntries.Create()
+        zone.TransceiverID = t.TransceiverID : zone.Low = 5000000 : zone.High = 5100000
+        t.ExclusionZoneEntries.Update()
+        zone.Delete() : zone.Undo() : zone.CancelEdit()
+        Assert.Equal(0, t.ExclusionZoneEntries.Count)
+    End Sub
+
     <Fact>
     Public Sub MissingOrNonDatabaseFileFailsWithOleDbException()
         Dim missing As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".mdb")

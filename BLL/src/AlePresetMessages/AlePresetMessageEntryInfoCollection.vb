@@ -240,6 +240,7 @@ Public Class AlePresetMessageEntryInfoCollection
 	End Sub
 
 	Protected Overrides Sub OnRemoveComplete(ByVal index As Integer, ByVal value As Object)
+		RemoveHandler CType(value, AlePresetMessageEntryInfo).RemoveMe, AddressOf RemoveChild
 		RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.ItemDeleted, index))
 	End Sub
 

@@ -483,6 +483,7 @@ Namespace BLL.Channel
         End Sub
 
         Protected Overrides Sub OnRemoveComplete(ByVal index As Integer, ByVal value As Object)
+            RemoveHandler CType(value, ChannelInfo).RemoveMe, AddressOf RemoveChild
             RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.ItemDeleted, index, -1))
         End Sub
 

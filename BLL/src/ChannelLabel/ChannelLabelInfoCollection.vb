@@ -318,6 +318,7 @@ Namespace BLL.ChannelLabel
         End Sub
 
         Protected Overrides Sub OnRemoveComplete(ByVal index As Integer, ByVal value As Object)
+            RemoveHandler CType(value, ChannelLabelInfo).RemoveMe, AddressOf RemoveChild
             RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.ItemDeleted, index))
         End Sub
 

@@ -372,6 +372,7 @@ Namespace BLL.ExclusionZoneEntry
         End Sub
 
         Protected Overrides Sub OnRemoveComplete(ByVal index As Integer, ByVal value As Object)
+            RemoveHandler CType(value, ExclusionZoneEntryInfo).RemoveMe, AddressOf Me.RemoveChild
             RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.ItemDeleted, index))
         End Sub
 

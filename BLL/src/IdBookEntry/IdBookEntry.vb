@@ -652,6 +652,7 @@ Namespace BLL.IdBookEntry
 		End Sub
 
 		Protected Overrides Sub OnRemoveComplete(ByVal index As Integer, ByVal value As Object)
+			RemoveHandler DirectCast(value, BLL.IdBookEntry.IdBookEntryInfo).RemoveMe, AddressOf RemoveChild
 			RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.ItemDeleted, index))
 		End Sub
 

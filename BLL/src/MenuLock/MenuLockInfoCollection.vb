@@ -349,6 +349,7 @@ Implements IBindingList
     End Sub
 
     Protected Overrides Sub OnRemoveComplete(ByVal index As Integer, ByVal value As Object)
+        RemoveHandler CType(value, MenuLockInfo).RemoveMe, AddressOf RemoveChild
         RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.ItemDeleted, index))
     End Sub
 

@@ -291,7 +291,7 @@ Public Class PhoneBookEntryInfoCollection
 
 	''' <summary>
 	''' Subscribes to RemoveMe so that CancelEdit on a new entry takes it out of this list. The
-	''' handler is never detached, so re-adding the same object attaches a second one.
+	''' handler is detached when the entry leaves the list.
 	''' </summary>
 	Protected Overrides Sub OnInsertComplete(ByVal index As Integer, ByVal value As Object)
 		AddHandler CType(value, PhoneBookEntryInfo).RemoveMe, _
@@ -300,6 +300,7 @@ Public Class PhoneBookEntryInfoCollection
 	End Sub
 
 	Protected Overrides Sub OnRemoveComplete(ByVal index As Integer, ByVal value As Object)
+		RemoveHandler CType(value, PhoneBookEntryInfo).RemoveMe, AddressOf RemoveChild
 		RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.ItemDeleted, index))
 	End Sub
 

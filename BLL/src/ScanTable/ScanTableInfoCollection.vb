@@ -302,6 +302,7 @@ Public Class ScanTableInfoCollection
 	End Sub
 
 	Protected Overrides Sub OnRemoveComplete(ByVal index As Integer, ByVal value As Object)
+		RemoveHandler CType(value, ScanTableInfo).RemoveMe, AddressOf RemoveChild
 		RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.ItemDeleted, index))
 	End Sub
 

@@ -148,6 +148,7 @@ Public Class ScanTableLabelInfoCollection
     End Sub
 
     Protected Overrides Sub OnRemoveComplete(ByVal index As Integer, ByVal value As Object)
+        RemoveHandler CType(value, ScanTableLabelInfo).RemoveMe, AddressOf RemoveChild
         RaiseEvent ListChanged(Me, New ListChangedEventArgs(ListChangedType.ItemDeleted, index))
     End Sub
 

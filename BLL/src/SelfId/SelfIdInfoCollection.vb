@@ -356,6 +356,7 @@ Public Class SelfIdInfoCollection
     End Sub
 
     Protected Overrides Sub OnRemoveComplete(ByVal index As Integer, ByVal value As Object)
+        RemoveHandler CType(value, SelfIdInfo).RemoveMe, AddressOf RemoveChild
         RaiseEvent ListChanged(Me, New System.ComponentModel.ListChangedEventArgs(System.ComponentModel.ListChangedType.ItemDeleted, index, -1))
     End Sub
 
