@@ -369,7 +369,7 @@ namespace DormeRix
 		}
 
 		[DllImport("Winmm.dll", CharSet=CharSet.Auto)]
-		public static extern IntPtr mmioOpen(string strFilename, MMIOINFO minfo, uint flags);
+		public static extern IntPtr mmioOpen(string strFilename, ref MMIOINFO minfo, uint flags);
 
 		[DllImport("Winmm.dll", CharSet=CharSet.Auto)]
 		public static extern int mmioClose(IntPtr hIO, ushort flags);
@@ -388,11 +388,11 @@ namespace DormeRix
 		[DllImport("Advapi32.dll", CharSet=CharSet.Auto)]
 		public static extern int RegEnumValue(UIntPtr hKey, 
 			                                      uint nIndex, 
-			                                      ref string strName, 
+			                                      System.Text.StringBuilder strName, 
 			                                      ref uint nNameLen, 
 			                                      uint nRes, 
 			                                      out uint nType, 
-			                                      ref string strData, 
+			                                      System.Text.StringBuilder strData, 
 			                                      ref uint nDataLen);
 
 		[DllImport("Advapi32.dll", CharSet=CharSet.Auto)]
