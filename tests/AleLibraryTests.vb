@@ -114,7 +114,7 @@ Public Class AleLibraryTests
         Assert.Equal(1, back.Assignments.Count)
         Assert.Equal(preset.ID, back.Assignments(0).ID)
         Assert.Equal(7, back.Assignments(0).ChannelNumber)
-        Assert.Equal(7, CType(AL.ChannelList.GetChannelList(m_TransceiverID, map.ID, m_Conn).Cast(Of Object)().Single(), AL.ChannelList.ChannelInfo).ChannelNumber)
+        Assert.Equal(7, AL.ChannelList.GetChannelList(m_TransceiverID, map.ID, m_Conn).Cast(Of AL.ChannelList.ChannelInfo)().Single().ChannelNumber)
         Assert.Equal(0, AL.ChannelPresetList.GetChannelsNotInPresetMap(m_TransceiverID, map.ID, m_Conn).Count)
         Assert.Equal(2, AL.ChannelPreset.GetChannelPreset(preset.ID, m_Conn).Assignments.Count)
     End Sub
